@@ -1,0 +1,55 @@
+Partial Class frmEditor
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents SetCharacterHighlightToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SetLocationsColourToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SetItemsColourToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator15 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents SetSpellCheckColourToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DefaultsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmDefaultSpellColour As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator17 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents TypewriterSoundsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TiledEditorWindowsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents lblUnusedIndicator As System.Windows.Forms.Label
+    Friend WithEvents ctxCharFromSelection As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ctxLocationFromSelection As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ctxItemFromSelection As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator18 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tssToday As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ctxReplaceWith As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator19 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsbCopy As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbCut As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbPaste As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator20 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsmAddListItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsbLeftAlign As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbAlignRight As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbAlignCentre As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator21 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents cmdClear As System.Windows.Forms.Button
+    Friend WithEvents tssSpeed As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents TimerSpeed As System.Windows.Forms.Timer
+    Friend WithEvents TabExporting As System.Windows.Forms.TabPage
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Friend WithEvents PanelExportCondAll As System.Windows.Forms.Panel
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents PanelSpecificExportOpts As System.Windows.Forms.Panel
+    Friend WithEvents chkWhenHTML As System.Windows.Forms.CheckBox
+    Friend WithEvents chkWhenText As System.Windows.Forms.CheckBox
+    Friend WithEvents chkWhenRTF As System.Windows.Forms.CheckBox
+    Friend WithEvents chkWhenLatex As System.Windows.Forms.CheckBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents optConditions As System.Windows.Forms.RadioButton
+    Friend WithEvents optAlways As System.Windows.Forms.RadioButton
+    Friend WithEvents SpecialCodesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tssClearSelectedFormatting As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ViewInReverseOrderToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents chkWhenRTFChapters As System.Windows.Forms.CheckBox
+    Friend WithEvents PanelMainTextPadding As System.Windows.Forms.Panel
+    Friend WithEvents PanelTabs As System.Windows.Forms.Panel
+    Private WithEvents MainMenu1 As System.Windows.Forms.MenuStrip
+    Friend WithEvents CapitaliseFirstLetterOfSentenceToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AlwaysCapitaliseIToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+End Class

@@ -1,0 +1,53 @@
+Partial Class frmEditor
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents tabTime As System.Windows.Forms.TabPage
+    Public WithEvents txtDesc As System.Windows.Forms.RichTextBox
+    Friend WithEvents cmdComment As System.Windows.Forms.ToolStripButton
+    Public WithEvents txtTitle As System.Windows.Forms.TextBox
+    Friend WithEvents ChangeThirdToFirstToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tabMarkup As System.Windows.Forms.TabPage
+    Friend WithEvents rtbMarkup As System.Windows.Forms.RichTextBox
+    Friend WithEvents rtbRawRTF As System.Windows.Forms.RichTextBox
+    Friend WithEvents LineSpacingToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SingleToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsbOnePointFiveSpacing As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DoubleToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ReloadTheDictionaryFilesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TimerBackup As System.Windows.Forms.Timer
+    Friend WithEvents ParagraphSpacingToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents DisplayTextRighttoleftToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ConfigurePronunciationsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PanelDescMain As System.Windows.Forms.Panel
+    Friend WithEvents Panel4 As System.Windows.Forms.Panel
+    Friend WithEvents lblRawMarkup As System.Windows.Forms.Label
+    Friend WithEvents Panel5 As System.Windows.Forms.Panel
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents cmdStore As System.Windows.Forms.Button
+    Friend WithEvents rtbGenRTF As System.Windows.Forms.RichTextBox
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents RealtimeSpellCheckingToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tssToCursor As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents rtbPlainText As System.Windows.Forms.RichTextBox
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents SpecialKeywordshelpToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator23 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ctxCopyObjects As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ctxPasteObjects As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ChooseDictionariesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsbPrevError As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbNextError As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbOnePointTwoSpacing As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PanelDescAlt As System.Windows.Forms.Panel
+    Friend WithEvents EditorSettingsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents TabControlDebug As System.Windows.Forms.TabControl
+    Friend WithEvents TabPageDebugMarkup As System.Windows.Forms.TabPage
+    Friend WithEvents TabPageDebugRawRTF As System.Windows.Forms.TabPage
+    Friend WithEvents TabPageDebugGeneratedRTF As System.Windows.Forms.TabPage
+    Friend WithEvents TabPageDebugPlainText As System.Windows.Forms.TabPage
+    Friend WithEvents SetupHighlightColoursToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SpellingCharacterLocationItemColoursToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+End Class

@@ -1,0 +1,14 @@
+Imports System.ComponentModel
+Imports System.Web
+Imports System.Runtime.Serialization.Formatters.Binary
+Imports System.Xml.XPath
+Imports System.Windows.Forms
+Imports synoza
+Imports yWriter7.TextBlockCollection
+
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+#Region "Windows Form Designer generated code "
+#End Region
+End Class

@@ -1,0 +1,8 @@
+Imports LibYW7DotNet35
+Imports System.Web
+
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+
+End Class

@@ -1,0 +1,7 @@
+Module modVersion
+
+    Public Function yWriterVersion() As Integer
+        Return System.Reflection.Assembly.GetExecutingAssembly.GetName.Version.Major
+    End Function
+
+End Module

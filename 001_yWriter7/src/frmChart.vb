@@ -1,5 +1,5 @@
 Imports LibYW7.modFilteredScenesChapters
-Imports LibLorbetoWin.Globals.modGlobals
+Imports LibSpacejockWin.Globals.modGlobals
 
 Friend Class frmChart
 
@@ -137,23 +137,23 @@ Friend Class frmChart
             Dim G As Graphics = Graphics.FromImage(Surface)
 
             If Show0 Then
-                DrawChart(1, LibLorbeto.cColours.BlueInk, G)
+                DrawChart(1, LibSpacejock.cColours.BlueInk, G)
             Else
                 ' DrawChart restores the title when the field is shown again.
                 lblLegend(0).Text = "---"
             End If
             If Show1 Then
-                DrawChart(2, LibLorbeto.cColours.DarkGreenInk, G)
+                DrawChart(2, LibSpacejock.cColours.DarkGreenInk, G)
             Else
                 lblLegend(1).Text = "---"
             End If
             If Show2 Then
-                DrawChart(3, LibLorbeto.cColours.RedInk, G)
+                DrawChart(3, LibSpacejock.cColours.RedInk, G)
             Else
                 lblLegend(2).Text = "---"
             End If
             If Show3 Then
-                DrawChart(4, LibLorbeto.cColours.GreyInk, G)
+                DrawChart(4, LibSpacejock.cColours.GreyInk, G)
             Else
                 lblLegend(3).Text = "---"
             End If

@@ -62,7 +62,7 @@
 		Me.cmdCancel = New System.Windows.Forms.Button
 		Me.cmdSave = New System.Windows.Forms.Button
 		Me.Image1 = New System.Windows.Forms.PictureBox
-		Me.TabControl1 = New LibLorbetoControls.clsTabControl
+		Me.TabControl1 = New LibSpacejockControls.clsTabControl
 		Me.TabPage1 = New System.Windows.Forms.TabPage
 		Me.TableLayoutPanel1 = New System.Windows.Forms.TableLayoutPanel
 		Me.TabPage2 = New System.Windows.Forms.TabPage
@@ -642,7 +642,7 @@
 		Me.PerformLayout()
 
 	End Sub
-	Friend WithEvents TabControl1 As LibLorbetoControls.clsTabControl
+	Friend WithEvents TabControl1 As LibSpacejockControls.clsTabControl
 	Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
 	Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
 	Friend WithEvents TabPage3 As System.Windows.Forms.TabPage

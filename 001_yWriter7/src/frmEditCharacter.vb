@@ -1,5 +1,5 @@
 Imports LibYW7
-Imports LibLorbetoWin.Globals.modGlobals
+Imports LibSpacejockWin.Globals.modGlobals
 Imports yWriter7.YWSubs.modSubs
 Imports yWriter7.modVariables
 
@@ -28,7 +28,7 @@ Friend Class frmEditCharacter
 
 
             'Get the row from the array
-            CurrentChar = cProject.get_CharByID(CharID)
+            CurrentChar = cProject.CharByID(CharID)
             DataToForm(CurrentChar)
             ' Tab indices follow the order the pages are added: 0 Name, 1 Bio, 2 Notes, 3 Goals, 4
             ' Picture. The fields are filled first, whichever tab opens.

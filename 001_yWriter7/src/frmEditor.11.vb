@@ -10,10 +10,10 @@ Imports System.Windows.Forms.PrintPreviewDialog
 
 Imports yWriter7.YWSubs
 Imports LibYW7
-Imports LibLorbeto
-Imports LibLorbeto.Compat
-Imports LibLorbetoWin
-Imports LibLorbetoWin.Globals
+Imports LibSpacejock
+Imports LibSpacejock.Compat
+Imports LibSpacejockWin
+Imports LibSpacejockWin.Globals
 
 Partial Friend Class frmEditor
     Inherits System.Windows.Forms.Form
@@ -25,10 +25,10 @@ Partial Friend Class frmEditor
                 ' A closed form is disposed and cannot be shown again, so a new one is made if
                 ' none exists or the old one is disposed.
                 If Find Is Nothing Then
-                    Find = New LibLorbetoWin.frmFind
+                    Find = New LibSpacejockWin.frmFind
                 End If
                 If Find.IsDisposed Then
-                    Find = New LibLorbetoWin.frmFind
+                    Find = New LibSpacejockWin.frmFind
                 End If
             Catch ex As Exception
             End Try

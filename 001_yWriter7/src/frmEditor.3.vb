@@ -3,10 +3,10 @@ Option Explicit On
 
 Imports System.Reflection
 Imports System.Windows.Forms
-Imports LibLorbeto
-Imports LibLorbetoControls.CustomControls
-Imports LibLorbetoWin
-Imports LibLorbetoWin.Globals
+Imports LibSpacejock
+Imports LibSpacejockControls.CustomControls
+Imports LibSpacejockWin
+Imports LibSpacejockWin.Globals
 Imports LibYW7
 Imports yWriter7.YWSubs
 
@@ -33,7 +33,7 @@ Partial Friend Class frmEditor
         End Set
     End Property
 
-    Private WithEvents Find As LibLorbetoWin.frmFind
+    Private WithEvents Find As LibSpacejockWin.frmFind
 #End Region
 
 #Region "Speech"
@@ -49,7 +49,7 @@ Partial Friend Class frmEditor
 #End Region
 
 #Region "Routines"
-    Private Sub OverrideWindow(WinParam As LibLorbetoWin.clsWinParam)
+    Private Sub OverrideWindow(WinParam As LibSpacejockWin.clsWinParam)
         WindowState = WinParam.WindowState
         Location = WinParam.WindowLoc
         Width = WinParam.WindowSize.Width
@@ -128,7 +128,7 @@ Partial Friend Class frmEditor
             Try
                 ' Speech is only started outside Mono. Any failure marks speech unavailable
                 ' instead of aborting the form.
-                If (Not LibLorbetoWin.App.App.IsMono()) Then
+                If (Not LibSpacejockWin.App.App.IsMono()) Then
                     SpeechEngine = New SJSpeech.clsTalker()
                     ' SpeechEngine is typed Object, so the SpeakCompleted handler is attached
                     ' through a cast rather than a Handles clause.
@@ -144,7 +144,7 @@ Partial Friend Class frmEditor
 
             Try
                 ' If this fails the error is logged and Find stays Nothing.
-                Find = New LibLorbetoWin.frmFind
+                Find = New LibSpacejockWin.frmFind
             Catch ex As Exception
                 cLog.AddAction(ex, MethodInfo.GetCurrentMethod)
             End Try

@@ -3,16 +3,16 @@ Option Explicit On
 
 Imports System.IO
 Imports System.Reflection
-Imports LibLorbeto
-Imports LibLorbeto.Compat.CompatStd
-Imports LibLorbetoWin.Globals
-Imports LibLorbetoWin
+Imports LibSpacejock
+Imports LibSpacejock.Compat.CompatStd
+Imports LibSpacejockWin.Globals
+Imports LibSpacejockWin
 Imports LibYW7.Structures
 Imports LibYW7.clsScene
 Imports LibYW7
 Imports yWriter7.YWSubs
-Imports LibLorbetoControls
-Imports LibLorbetoControls.CustomControls
+Imports LibSpacejockControls
+Imports LibSpacejockControls.CustomControls
 
 Partial Friend Class frmEditor
     Inherits System.Windows.Forms.Form

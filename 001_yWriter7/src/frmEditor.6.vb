@@ -1,11 +1,11 @@
 Option Explicit On
 Imports System.IO
-Imports LibLorbeto.SJFind
-Imports LibLorbeto
-Imports LibLorbeto.Compat
-Imports LibLorbetoControls
-Imports LibLorbetoWin
-Imports LibLorbetoWin.Globals
+Imports LibSpacejock.SJFind
+Imports LibSpacejock
+Imports LibSpacejock.Compat
+Imports LibSpacejockControls
+Imports LibSpacejockWin
+Imports LibSpacejockWin.Globals
 Imports LibYW7
 
 Partial Friend Class frmEditor
@@ -87,12 +87,12 @@ Partial Friend Class frmEditor
             If eventArgs.Control Then
                 'Send Left
                 If eventArgs.KeyCode = System.Windows.Forms.Keys.Oemcomma Then
-                    LibLorbetoWin.modMy.MyComputer.Keyboard.SendKeys("«")
+                    LibSpacejockWin.modMy.MyComputer.Keyboard.SendKeys("«")
                     eventArgs.Handled = True
                     eventArgs.SuppressKeyPress = True
                 'Send Right
                 ElseIf eventArgs.KeyCode = System.Windows.Forms.Keys.OemPeriod Then
-                    LibLorbetoWin.modMy.MyComputer.Keyboard.SendKeys("»")
+                    LibSpacejockWin.modMy.MyComputer.Keyboard.SendKeys("»")
                     eventArgs.Handled = True
                     eventArgs.SuppressKeyPress = True
                 End If
@@ -394,7 +394,7 @@ Partial Friend Class frmEditor
 
 #Region "Find I/O"
 
-	Private Sub Find_DoReplace(ByVal Options As LibLorbeto.SJFind.FindOptions) Handles Find.ReplaceEvent
+	Private Sub Find_DoReplace(ByVal Options As LibSpacejock.SJFind.FindOptions) Handles Find.ReplaceEvent
 		' The options are stored first, so the next Ctrl+F or Ctrl+H opens with the last ones
 		' used.
 		CurrentFind.CopyFrom(Options)

@@ -51,7 +51,7 @@ Partial Class frmEditorSettings
         Me.cmdOK = New System.Windows.Forms.Button()
         Me.Label5 = New System.Windows.Forms.Label()
         Me.Label2 = New System.Windows.Forms.Label()
-        Me.TabControl1 = New LibLorbetoControls.clsTabControl
+        Me.TabControl1 = New LibSpacejockControls.clsTabControl
         Me.TabPage1 = New System.Windows.Forms.TabPage
         Me.TabPage2 = New System.Windows.Forms.TabPage
         Me.TabPageURLs = New System.Windows.Forms.TabPage
@@ -515,7 +515,7 @@ Partial Class frmEditorSettings
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents TabControl1 As LibLorbetoControls.clsTabControl
+    Friend WithEvents TabControl1 As LibSpacejockControls.clsTabControl
     Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
     Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
     Friend WithEvents Label6 As System.Windows.Forms.Label

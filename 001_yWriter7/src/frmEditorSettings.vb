@@ -1,6 +1,6 @@
 Imports yWriter7.frmMain
-Imports LibLorbetoWin.Globals.modGlobals
-Imports LibLorbeto.SJSpell
+Imports LibSpacejockWin.Globals.modGlobals
+Imports LibSpacejock.SJSpell
 
 Friend Class frmEditorSettings
 

@@ -3,11 +3,11 @@
 Imports System.IO
 Imports LibYW7
 
-Imports LibLorbeto
-Imports LibLorbeto.DocX
-Imports LibLorbeto.SJFile
-Imports LibLorbetoWin
-Imports LibLorbetoWin.Globals
+Imports LibSpacejock
+Imports LibSpacejock.DocX
+Imports LibSpacejock.SJFile
+Imports LibSpacejockWin
+Imports LibSpacejockWin.Globals
 
 
 #End Region

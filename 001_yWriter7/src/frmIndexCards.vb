@@ -1,4 +1,4 @@
-Imports LibLorbetoWin.Globals
+Imports LibSpacejockWin.Globals
 
 Public Class frmIndexCards
 

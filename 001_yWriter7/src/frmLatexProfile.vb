@@ -1,7 +1,7 @@
 Imports System.Text
-Imports LibLorbeto.SJFile
-Imports LibLorbeto
-Imports LibLorbetoWin.Globals
+Imports LibSpacejock.SJFile
+Imports LibSpacejock
+Imports LibSpacejockWin.Globals
 Imports System.IO
 Imports LibYW7
 

@@ -486,7 +486,7 @@ Partial Friend Class frmMain
                     Me.Show()
                     Exit Sub
                 End Try
-                UnlockProject(cProject, cProject.FileWithPath)
+                modLockUnlock.UnlockProject(cProject, cProject.FileWithPath)
             Else
                 ' With no project open, the last-project keys are deleted so the next start does
                 ' not try to reopen a closed project. LastProjectLoadedV7 is left as it is.

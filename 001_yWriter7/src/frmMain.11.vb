@@ -583,7 +583,7 @@ ExitFunction:
 
             wrds = ChapterWordcount(cProject, ChID, False)
             scns = ch.SceneCount()
-            prgs = ch.ProgressiveCount()
+            prgs = ch.ProgressiveCount
 
             oItem.Subitems(1).Text = CStr(wrds)
             oItem.Subitems(2).Text = scns.ToString

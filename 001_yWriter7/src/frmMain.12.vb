@@ -8,10 +8,6 @@ Imports yWriter7.MainFormSubs
 Partial Class frmMain
     Inherits System.Windows.Forms.Form
 
-    Private Property CurrentFind As SJFind.FindOptions
-
-    Friend Property ShowingChID As Integer
-
     ''' <summary>
     ''' Changing the search text, case sensitivity or regex mode restarts the search from the top;
     ''' any other change continues from the last match.

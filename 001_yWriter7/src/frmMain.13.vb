@@ -1,11 +1,11 @@
 Imports System.ComponentModel
 Imports System.IO
 Imports System.Xml.Serialization
-Imports LibLorbeto
-Imports LibLorbetoControls
-Imports LibLorbetoControls.CustomControls
-Imports LibLorbetoWin
-Imports LibLorbetoWin.Globals.modGlobals
+Imports LibSpacejock
+Imports LibSpacejockControls
+Imports LibSpacejockControls.CustomControls
+Imports LibSpacejockWin
+Imports LibSpacejockWin.Globals.modGlobals
 Imports LibYW7
 Imports LibYW7.SupportingProcedures
 Imports Timer = System.Threading.Timer

@@ -5,10 +5,10 @@ Imports System.Reflection
 Imports System.ComponentModel
 Imports System.Linq
 
-Imports LibLorbeto
-Imports LibLorbetoWin
-Imports LibLorbetoControls
-Imports LibLorbetoWin.Globals.modGlobals
+Imports LibSpacejock
+Imports LibSpacejockWin
+Imports LibSpacejockControls
+Imports LibSpacejockWin.Globals.modGlobals
 Imports LibYW7
 
 Partial Friend Class frmMain

@@ -1,11 +1,11 @@
-Imports LibLorbeto
-Imports LibLorbeto.SJFind
-Imports LibLorbeto.SJZip
-Imports LibLorbetoWin
-Imports LibLorbetoWin.Globals
-Imports LibLorbetoWin.modMy
-Imports LibLorbeto.XMLClasses
-Imports LibLorbetoControls
+Imports LibSpacejock
+Imports LibSpacejock.SJFind
+Imports LibSpacejock.SJZip
+Imports LibSpacejockWin
+Imports LibSpacejockWin.Globals
+Imports LibSpacejockWin.modMy
+Imports LibSpacejock.XMLClasses
+Imports LibSpacejockControls
 Imports LibYW7
 Imports yWriter7.MainFormSubs
 
@@ -13,8 +13,6 @@ Partial Friend Class frmMain
     Inherits System.Windows.Forms.Form
 
 #Region "Declarations"
-
-    Private WithEvents CurrentFind As FindOptions
 
 #End Region
 
@@ -224,7 +222,7 @@ Partial Friend Class frmMain
     ''' <summary>
     ''' Returns -1 when no row is focused or the row key is not a number.
     ''' </summary>
-    Private Function GetIDFromFocusedNew2(SelectedList As LibLorbetoControls.CustomControls.SJList) As Integer
+    Private Function GetIDFromFocusedNew2(SelectedList As LibSpacejockControls.CustomControls.SJList) As Integer
         Try
             Dim lvi = SelectedList.FocusedRow
             If lvi IsNot Nothing Then
@@ -237,7 +235,7 @@ Partial Friend Class frmMain
     End Function
 
     Private Sub OpenSettingsFolderToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenSettingsFolderToolStripMenuItem.Click
-        Global.LibLorbetoWin.Globals.modGlobals.cFile.RunFile(modVariables.DATAPATH)
+        Global.LibSpacejockWin.Globals.modGlobals.cFile.RunFile(modVariables.DATAPATH)
     End Sub
 
     Private Sub txtSceneTitle_LostFocus(ByVal Sender As Object, ByVal e As EventArgs) Handles txtSceneTitle.LostFocus

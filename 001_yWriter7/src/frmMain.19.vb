@@ -1,8 +1,8 @@
 Imports System.Text
 Imports LibYW7
-Imports LibLorbeto
-Imports LibLorbetoWin
-Imports LibLorbetoWin.Globals
+Imports LibSpacejock
+Imports LibSpacejockWin
+Imports LibSpacejockWin.Globals
 Imports yWriter7.MainFormSubs
 
 Partial Friend Class frmMain
@@ -144,7 +144,7 @@ Partial Friend Class frmMain
         ' The selection collection is 1-based. The first selected scene survives and receives the
         ' others in selection order, so its viewpoint is the one kept.
         lngScID = colChaps.Item(1)
-        Dim intChID As Integer = cProject.ChapterThatOwns(lngScID)   'Get Chapter ID of scene
+        Dim intChID As Integer = cProject.ChapterThatOwns(lngScID).ID   'Get Chapter ID of scene
         scMain = cProject.SceneByID(lngScID)
         With scMain
             For intIndex = 2 To colChaps.Count()
@@ -554,7 +554,7 @@ Partial Friend Class frmMain
   Private Sub SelectedScenesToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles mnuToSelectedScenesTitle.Click
     ' Each selected scene's existing title is overwritten by its own first line.
     If cLang.TransMsgBox("Warning! This will update the TITLE for all selected scenes, using the first line from each. Are you sure?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-      CopyFirstLineTo(eCopyWhat.ToTitle, eCopyWhere.toSelectedScene, False, False)
+      CopyFirstLineTo(eCopyWhat.SelectedScenes, eCopyWhere.Title, False, False)
     End If
   End Sub
 End Class

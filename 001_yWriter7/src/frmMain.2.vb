@@ -7,20 +7,20 @@ Partial Friend Class frmMain
 #Region "Data"
 
     ''' Project information
-    Public cProject As New LibYW7.clsProject
+    Public WithEvents cProject As New LibYW7.clsProject
 
     Public cFill As New clsFillList
 
     ''' Other forms
-    Public colEditors As New LibLorbeto.clsCollection(Of frmEditor)
-    Public colSpareEditors As New LibLorbeto.clsCollection(Of frmEditor)
+    Public colEditors As New LibSpacejock.clsCollection(Of frmEditor)
+    Public colSpareEditors As New LibSpacejock.clsCollection(Of frmEditor)
 
 
     Public UseNewSceneList As Boolean = False
     Public UseNewChapterList As Boolean = False
 
     ' Use the DragHandler class to implement drag and drop
-    Public DragHandler As New LibLorbetoControls.CustomControls.clsDragDrop
+    Public DragHandler As New LibSpacejockControls.CustomControls.clsDragDrop
 
     ' Generate eBook and Quit automatically
     Public GenEbookAndQuit As Boolean = False
@@ -41,12 +41,12 @@ Partial Friend Class frmMain
     Public HighlightedNote As New Rectangle
 
     ' Program name
-    Public ProgName As String = LibLorbetoWin.App.App.ExeRoot
+    Public ProgName As String = LibSpacejockWin.App.App.ExeRoot
 
     Private RunOnExit As String = ""
 
     ' Find & Replace functions
-    Public cFind As New LibLorbeto.SJFind.clsFind
+    Public cFind As New LibSpacejock.SJFind.clsFind
     Public ProblemWordReplacement As String = ""
     Public SearchChapterIndex As Integer = -1
     Public SearchSceneIndex As Integer = -1

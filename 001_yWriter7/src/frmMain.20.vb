@@ -200,7 +200,7 @@ Partial Friend Class frmMain
         End Try
     End Sub
 
-    Private Sub IxvoVikOnTwitterToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles IxvoVikOnTwitterToolStripMenuItem.Click
+    Private Sub IxvoVikOnTwitterToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrinomexLordeliaOnTwitterToolStripMenuItem.Click
         cWWW.WebSiteVisit("http://www.twitter.com/example_author")
     End Sub
 

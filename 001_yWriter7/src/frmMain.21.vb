@@ -15,7 +15,7 @@ Imports yWriter7.MainFormSubs.modMainDisplay
 
 #End Region ' Imports 
 
-Partial Public Class frmMain
+Partial Class frmMain
     Inherits System.Windows.Forms.Form
 
 #Region " Variables "

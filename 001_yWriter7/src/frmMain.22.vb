@@ -30,9 +30,6 @@ Imports LibSpacejockWin.Globals
 Partial Class frmMain
 	Inherits System.Windows.Forms.Form
 
-	Friend Property CurrentScID As Integer
-	Friend Property TabDisplayedScID As Integer
-
 	''' <summary>
 	''' Errors while clearing are logged rather than shown, so a failure leaves the remaining tab
 	''' icons as they were.
@@ -86,7 +83,7 @@ Partial Class frmMain
 
 	End Sub
 
-	Private Sub SimonLordeliaHowToWriteANovelToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SimonLordeliaHowToWriteANovelToolStripMenuItem.Click
+	Private Sub SimonLordeliaHowToWriteANovelToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrinomexLordeliaHowToWriteANovelToolStripMenuItem.Click
 		cWWW.VisitSpacejockComAu("HowToWriteANovel.html?yWriter")
 	End Sub
 	Private Sub ListScenes_DrawColumnHeader(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawListViewColumnHeaderEventArgs)
@@ -344,7 +341,7 @@ Partial Class frmMain
 			Dim opts As New clsPickOpts
 			opts.PrintSceneListWithTags = True
 
-            Dim cTags As clsCollection(Of String) = SceneTags(cProject)
+            Dim cTags As clsCollection(Of String) = SceneTags(cProject, False)
 			Dim fPickTag = New frmPickTags(cTags)
 			fPickTag.ShowDialog()
 			' Closing the tag picker with no tags picked produces no report.

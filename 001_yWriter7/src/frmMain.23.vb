@@ -1,8 +1,8 @@
 Imports System.ComponentModel
-Imports LibLorbeto
-Imports LibLorbetoControls.CustomControls
-Imports LibLorbetoWin
-Imports LibLorbetoWin.Globals
+Imports LibSpacejock
+Imports LibSpacejockControls.CustomControls
+Imports LibSpacejockWin
+Imports LibSpacejockWin.Globals
 Imports LibYW7
 
 Imports yWriter7.MainFormSubs.modMainCutPaste
@@ -334,7 +334,7 @@ Partial Class frmMain
                 Dim id As Integer = -1
                 'Default to pasting as first chapter.
                 If SJLChapters.SelectedItems.Count() > 0 Then id = CInt(SJLChapters.SelectedItems(0).Name())
-                modMainCutPaste.PasteIDsToChapterList(Me, cProject, id)
+                MainFormSubs.modMainCutPaste.PasteIDsToChapterList(Me, cProject, id)
                 e.Handled = True
             End If
         End If

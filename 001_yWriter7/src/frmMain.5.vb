@@ -12,8 +12,6 @@ Partial Friend Class frmMain
 
 #Region "Declarations"
 
-    Private WithEvents cProject As clsProject
-
     Private WithEvents Find As LibSpacejockWin.frmFind
     Private WithEvents ExternalSceneList As frmSceneList
     Private WithEvents Storyboard As frmStoryBoard

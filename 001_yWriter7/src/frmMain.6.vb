@@ -1,4 +1,4 @@
-Imports LibLorbetoWin.Globals
+Imports LibSpacejockWin.Globals
 Imports LibYW7
 Imports yWriter7.YWSubs
 Imports yWriter7.MainFormSubs
@@ -31,13 +31,13 @@ Partial Friend Class frmMain
             Console.WriteLine("Setting up base path")
             ' A failure here is ignored. Every later path is built from DATAPATH, so its value
             ' decides where settings, logs, themes and dictionaries live.
-            DATAPATH = (New LibLorbetoWin.clsFindSettingsFolder).FindSettingsFolder(ProgName & ".ini", False)
+            DATAPATH = (New LibSpacejockWin.clsFindSettingsFolder).FindSettingsFolder(ProgName & ".ini", False)
         Catch ex As Exception
             ' ignore failures
         End Try
 
         Try
-            cMailAccounts = New LibLorbeto.SJMail.clsAccounts(DATAPATH)
+            cMailAccounts = New LibSpacejock.SJMail.clsAccounts(DATAPATH)
             cMailAccounts.LoadAccounts()
 
         Catch ' ignore errors
@@ -64,9 +64,9 @@ Partial Friend Class frmMain
         Console.WriteLine("Creating logfile")
 
         Try
-            cLog.AddAction(LibLorbetoWin.App.Title & " " & LibLorbetoWin.App.Version & " startup", True)
+            cLog.AddAction(LibSpacejockWin.App.Title & " " & LibSpacejockWin.App.Version & " startup", True)
             Console.WriteLine("Logging system details")
-            cLog.Add(LibLorbetoWin.cSubs.SystemData)
+            cLog.Add(LibSpacejockWin.cSubs.SystemData)
             cLog.Add("")
 
         Catch ex As Exception
@@ -78,13 +78,13 @@ Partial Friend Class frmMain
         'setup splash screen
         Try
             Console.WriteLine("Creating splash screen")
-            Splash = New LibLorbetoWin.frmSplash(SplashImage)
+            Splash = New LibSpacejockWin.frmSplash(SplashImage)
             Splash.UpdateSplash("Starting Application")
             Console.WriteLine("Showing splash")
             Splash.Show()
             ' This pumps messages so the splash paints before the long, blocking startup work
             ' begins.
-            LibLorbetoWin.cDelay.DoEventsForced()
+            LibSpacejockWin.cDelay.DoEventsForced()
 
 
         Catch ex As Exception
@@ -123,7 +123,7 @@ Partial Friend Class frmMain
 
                 'no dictionaries yet - so copy in the dictionary folder included
                 'with yWriter
-                cFile.CopyFolder(IO.Path.Combine(LibLorbetoWin.App.Path, "Dict"), cSpell.DictPath, "txt")
+                cFile.CopyFolder(IO.Path.Combine(LibSpacejockWin.App.Path, "Dict"), cSpell.DictPath, "txt")
             End If
 
         Catch
@@ -143,7 +143,7 @@ Partial Friend Class frmMain
         'setup the window
         Try
 
-            Find = New LibLorbetoWin.frmFind
+            Find = New LibSpacejockWin.frmFind
 
         Catch ex As Exception
             cLog.AddAction(ex, Reflection.MethodBase.GetCurrentMethod)
@@ -151,7 +151,7 @@ Partial Friend Class frmMain
 
         Try
             'now dropdown stuff and upload object
-            cUploader = New LibLorbetoWin.FTPUpload.clsMain(DATAPATH)
+            cUploader = New LibSpacejockWin.FTPUpload.clsMain(DATAPATH)
 
             FillFTPDropDowns()
         Catch ex As Exception
@@ -164,7 +164,7 @@ Partial Friend Class frmMain
 
         ' A first run means no ini and no command-line arguments. Command-line runs, such as an
         ' unattended ebook export, never see these dialogs.
-        If Not cFile.FileExists(SETTINGS_FILE) AndAlso LibLorbetoWin.modMy.MyApplication.CommandLineArgs.Count = 0 Then
+        If Not cFile.FileExists(SETTINGS_FILE) AndAlso LibSpacejockWin.modMy.MyApplication.CommandLineArgs.Count = 0 Then
             cLog.AddWarning("Very first run of yWriter (no ini, no command line options.", Reflection.MethodBase.GetCurrentMethod)
 
             cLang.TransMsgBox("You seem to be running yWriter for the first time.@1@@1@" & _
@@ -224,7 +224,7 @@ Partial Friend Class frmMain
         cSettings.LoadSettings(SETTINGS_FILE)
 
 
-        Updater = New LibLorbetoWin.frmUpdater(SETTINGS_FILE, False)
+        Updater = New LibSpacejockWin.frmUpdater(SETTINGS_FILE, False)
 
         ' and the theme
         Try
@@ -254,7 +254,7 @@ Partial Friend Class frmMain
 
 
         Try
-            cLang.Init(LibLorbetoWin.App.Path)
+            cLang.Init(LibSpacejockWin.App.Path)
             ' The language must be set before the menu is filled and the form translated. The form
             ' is only translated for languages other than English.
             cLang.SetLanguage(cSettings.sGet("LangID", "English"))
@@ -283,7 +283,7 @@ Partial Friend Class frmMain
         End Try
 
         Try
-            tssVersion.Text = "v:" & LibLorbetoWin.App.Version
+            tssVersion.Text = "v:" & LibSpacejockWin.App.Version
         Catch ex As Exception
             cLog.AddAction(ex, Reflection.MethodBase.GetCurrentMethod)
         End Try
@@ -408,7 +408,7 @@ Partial Friend Class frmMain
                 TimerUpdate.Enabled = True
             End If
         Catch ex As Exception
-            LibLorbetoWin.modShowError.LogAndShow(ex, Reflection.MethodBase.GetCurrentMethod)
+            LibSpacejockWin.modShowError.LogAndShow(ex, Reflection.MethodBase.GetCurrentMethod)
         End Try
 
     End Sub
@@ -462,12 +462,12 @@ Partial Friend Class frmMain
             If cFile.FileExists(THEMEFILE) Then
                 Success = cTheme.LoadTheme(THEMEFILE)
             Else
-                cTheme.Colour(LibLorbetoWin.Themes.ColourNames.Spelling) = cSettings.sGet("EditorSpellingColour", DefaultSpellingColour)
-                cTheme.Colour(LibLorbetoWin.Themes.ColourNames.Characters) = cSettings.sGet("EditorCharColour", DefaultCharColour)
-                cTheme.Colour(LibLorbetoWin.Themes.ColourNames.Locations) = cSettings.sGet("EditorLocationsColour", DefaultLocationsColour)
-                cTheme.Colour(LibLorbetoWin.Themes.ColourNames.Items) = cSettings.sGet("EditorItemsColour", DefaultItemsColour)
-                cTheme.Colour(LibLorbetoWin.Themes.ColourNames.EditorBG) = cSettings.sGet("EditorBG5", DefaultEditorBGColour)
-                cTheme.Colour(LibLorbetoWin.Themes.ColourNames.EditorFG) = cSettings.sGet("EditorFG5", DefaultEditorFGColour)
+                cTheme.Colour(LibSpacejockWin.Themes.ColourNames.Spelling) = cSettings.sGet("EditorSpellingColour", DefaultSpellingColour)
+                cTheme.Colour(LibSpacejockWin.Themes.ColourNames.Characters) = cSettings.sGet("EditorCharColour", DefaultCharColour)
+                cTheme.Colour(LibSpacejockWin.Themes.ColourNames.Locations) = cSettings.sGet("EditorLocationsColour", DefaultLocationsColour)
+                cTheme.Colour(LibSpacejockWin.Themes.ColourNames.Items) = cSettings.sGet("EditorItemsColour", DefaultItemsColour)
+                cTheme.Colour(LibSpacejockWin.Themes.ColourNames.EditorBG) = cSettings.sGet("EditorBG5", DefaultEditorBGColour)
+                cTheme.Colour(LibSpacejockWin.Themes.ColourNames.EditorFG) = cSettings.sGet("EditorFG5", DefaultEditorFGColour)
 
                 cTheme.SaveTheme(THEMEFILE)
             End If
@@ -588,7 +588,7 @@ Partial Friend Class frmMain
 
             ' All three item lists share this handler. The sender decides which list's selection
             ' is edited.
-            EditSelected(CType(sender, LibLorbetoControls.CustomControls.SJList), LibYW7.eRecord.Item)
+            EditSelected(CType(sender, LibSpacejockControls.CustomControls.SJList), LibYW7.eRecord.Item)
 
         Catch ex As Exception
             cLog.AddAction(ex, Reflection.MethodBase.GetCurrentMethod)
@@ -605,7 +605,7 @@ Partial Friend Class frmMain
 
             ' All three location lists share this handler. The sender decides which list's
             ' selection is edited.
-            EditSelected(CType(Sender, LibLorbetoControls.CustomControls.SJList), LibYW7.eRecord.Loc)
+            EditSelected(CType(Sender, LibSpacejockControls.CustomControls.SJList), LibYW7.eRecord.Loc)
 
         Catch ex As Exception
             cLog.AddAction(ex, Reflection.MethodBase.GetCurrentMethod)
@@ -649,7 +649,7 @@ Partial Friend Class frmMain
             DraggingWhat = eRecord.Note
             ' The dragged rows are captured at drag start, because the drop handler moves those
             ' stored rows rather than the current selection.
-            DragHandler.StoreDraggingRows(CType(Sender, LibLorbetoControls.CustomControls.SJList))
+            DragHandler.StoreDraggingRows(CType(Sender, LibSpacejockControls.CustomControls.SJList))
 
         Catch ex As Exception
             cLog.AddAction(ex, Reflection.MethodBase.GetCurrentMethod)

@@ -23,11 +23,6 @@ Imports yWriter7.YWSubs.modSubs
 Partial Friend Class frmMain
 	Inherits System.Windows.Forms.Form
 
-	Private Property CurrentFind As SJFind.FindOptions
-	Friend Property CurrentScID As Integer
-	Friend Property TabDisplayedScID As Integer
-	Friend Property ShowingChID As Integer
-
 	Public Sub mnuAddMultiScenes_Click(eventSender As Object, eventArgs As EventArgs) Handles mnuAddMultiScenes.Click
 
 		Try

@@ -12,9 +12,9 @@ Partial Class frmMain
     Friend WithEvents mnuToAllScenesDesc As ToolStripMenuItem
     Friend WithEvents mnuSelectedHighlights As ToolStripMenuItem
     Friend WithEvents tsmRemoveBlankLines As ToolStripMenuItem
-    Friend WithEvents SJLProjectItems As LibLorbetoControls.CustomControls.SJList
-    Friend WithEvents SJLItemsUsed As LibLorbetoControls.CustomControls.SJList
-    Friend WithEvents SJLItemsAll As LibLorbetoControls.CustomControls.SJList
+    Friend WithEvents SJLProjectItems As LibSpacejockControls.CustomControls.SJList
+    Friend WithEvents SJLItemsUsed As LibSpacejockControls.CustomControls.SJList
+    Friend WithEvents SJLItemsAll As LibSpacejockControls.CustomControls.SJList
     Friend WithEvents ctxSJLRC As ContextMenuStrip
     Friend WithEvents ctxSetVPSJ As ToolStripMenuItem
     Friend WithEvents ctxRemoveSJ As ToolStripMenuItem
@@ -24,11 +24,11 @@ Partial Class frmMain
     Friend WithEvents ToolStripSeparator46 As ToolStripSeparator
     Friend WithEvents ctxCopySJ As ToolStripMenuItem
     Friend WithEvents ctxPasteSJ As ToolStripMenuItem
-    Friend WithEvents SJLLocUsed As LibLorbetoControls.CustomControls.SJList
-    Friend WithEvents SJLLocAll As LibLorbetoControls.CustomControls.SJList
-    Friend WithEvents SJLProjectChars As LibLorbetoControls.CustomControls.SJList
-    Friend WithEvents SJLProjectLoc As LibLorbetoControls.CustomControls.SJList
-    Friend WithEvents SJLCharAll As LibLorbetoControls.CustomControls.SJList
-    Friend WithEvents SJLCharUsed As LibLorbetoControls.CustomControls.SJList
+    Friend WithEvents SJLLocUsed As LibSpacejockControls.CustomControls.SJList
+    Friend WithEvents SJLLocAll As LibSpacejockControls.CustomControls.SJList
+    Friend WithEvents SJLProjectChars As LibSpacejockControls.CustomControls.SJList
+    Friend WithEvents SJLProjectLoc As LibSpacejockControls.CustomControls.SJList
+    Friend WithEvents SJLCharAll As LibSpacejockControls.CustomControls.SJList
+    Friend WithEvents SJLCharUsed As LibSpacejockControls.CustomControls.SJList
     Friend WithEvents ctxAddToAllSelectedScenes As ToolStripMenuItem
 End Class

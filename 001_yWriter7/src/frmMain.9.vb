@@ -3,9 +3,9 @@ Imports yWriter7.My.Resources
 Imports System.IO
 Imports System.Reflection
 
-Imports LibLorbeto
-Imports LibLorbetoWin
-Imports LibLorbetoWin.Globals
+Imports LibSpacejock
+Imports LibSpacejockWin
+Imports LibSpacejockWin.Globals
 Imports LibYW7
 Imports Microsoft.VisualBasic.FileIO
 Imports yWriter7.YWSubs
@@ -23,8 +23,6 @@ Partial Friend Class frmMain
 
 #Region "Subs & Functions"
 #Region "Find text"
-    Private Property CurrentFind As SJFind.FindOptions
-
     'part of the find & replace system
     Private Sub StartNewSearch(ByVal Searchstring As String, ByVal Sensitive As Boolean, ByVal WholeWord As Boolean, ByVal UseRegex As Boolean)
         ResetFind()

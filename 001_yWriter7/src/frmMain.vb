@@ -59,7 +59,6 @@ Partial Friend Class frmMain
     Friend WithEvents AppendYWriter5ProjectToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents QuickstartGuidePDFToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents IxvoVikOnTwitterToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents AddChapterAfterSelectedToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents tsmyWriterSettings As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ShowAllSpellingMistakesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
@@ -68,7 +67,7 @@ Partial Friend Class frmMain
     Friend WithEvents ExportContentRTFToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents NextSceneWithOddNumberOfDoubleQuotesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ctxStartBackmatter As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents IxvoVikHowToWriteANovelToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PrinomexLordeliaHowToWriteANovelToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents AndroidIOSKindleVersionOutNowToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ShowCharacterAppearancesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ctxCutChapters As System.Windows.Forms.ToolStripMenuItem

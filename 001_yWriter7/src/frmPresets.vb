@@ -1,5 +1,5 @@
-Imports LibLorbeto
-Imports LibLorbetoWin.Globals
+Imports LibSpacejock
+Imports LibSpacejockWin.Globals
 Imports LibYW7
 Imports yWriter7.YWSubs
 Imports System.Windows.Forms

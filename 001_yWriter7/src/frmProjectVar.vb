@@ -1,4 +1,4 @@
-Imports LibLorbetoWin.Globals
+Imports LibSpacejockWin.Globals
 Imports LibYW7
 
 Public Class frmProjectVar

@@ -5,10 +5,10 @@ Imports LibYW7.modConst
 Imports LibYW7
 Imports System.Reflection
 Imports System.Text
-Imports LibLorbeto
-Imports LibLorbeto.XMLClasses
-Imports LibLorbetoWin
-Imports LibLorbetoWin.Globals.modGlobals
+Imports LibSpacejock
+Imports LibSpacejock.XMLClasses
+Imports LibSpacejockWin
+Imports LibSpacejockWin.Globals.modGlobals
 
 
 Friend Class frmSceneList
@@ -401,7 +401,7 @@ Friend Class frmSceneList
 
             ' In specific-date mode, D holds the date and H holds HH:mm, with M blank. Otherwise
             ' the three columns hold the day, hour and minute values.
-            If cScene.SpecificDateMode() = True Then
+            If cScene.SpecificDateMode = True Then
 
                 Item.SubItems(4).Text = CStr(cScene.SpecificDateTime.Date)
                 Item.SubItems(5).Text = Format(cScene.SpecificDateTime, "HH:mm")

@@ -639,7 +639,7 @@ Friend Class frmStoryBoard
                     Me.tssLocations.Text = cLang.GetTranslation("Locations", ": " & modLists.LocationList(cProject, ID, ", "))
                     Me.tssItems.Text = cLang.GetTranslation("Items", ": " & modLists.ItemList(cProject, ID, ", "))
                     Me.tssWordCount.Text = cLang.GetTranslation("Words", ": " & CStr(.Wordcount))
-                    Me.tssStatus.Text = cLang.GetTranslation(modConst.StatusNames(.Status))
+                    Me.tssStatus.Text = cLang.GetTranslation(LibYW7.modConst.StatusNames(.Status))
                 End With
             Else
                 ' Only the character label is cleared. The other labels keep the last scene's

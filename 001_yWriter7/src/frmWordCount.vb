@@ -2,9 +2,9 @@ Option Strict Off
 Option Explicit On
 
 
-Imports LibLorbeto
-Imports LibLorbetoWin
-Imports LibLorbetoWin.Globals
+Imports LibSpacejock
+Imports LibSpacejockWin
+Imports LibSpacejockWin.Globals
 Imports System.Diagnostics.Process
 Imports System.ComponentModel
 Imports LibYW = LibYW7
@@ -15,7 +15,7 @@ Friend Class frmWordCount
 
 	'---------------------------------------------------------------------------
     Public Event ShowWordInScene(ByVal strToFind As String)
-    Private lvwColumnSorter As LibLorbetoWin.clsListViewSort = New LibLorbetoWin.clsListViewSort
+    Private lvwColumnSorter As LibSpacejockWin.clsListViewSort = New LibSpacejockWin.clsListViewSort
 
     Private Sub cmdOK_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOK.Click
         ' Hide keeps the form instance and its filled list alive for later reuse.

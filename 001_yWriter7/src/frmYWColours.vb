@@ -1,11 +1,11 @@
 Imports System.IO
-Imports LibLorbeto
-Imports LibLorbeto.SJFile
-Imports LibLorbetoWin.Globals
+Imports LibSpacejock
+Imports LibSpacejock.SJFile
+Imports LibSpacejockWin.Globals
 Imports LibYW7.modGlobals
 Imports LibYW7
 Imports yWriter7.YWSubs
-Imports LibLorbetoWin
+Imports LibSpacejockWin
 
 Public Class frmYWColours
 
@@ -34,7 +34,7 @@ Public Class frmYWColours
         cmbThemes.Items.Clear()
 
         Dim theme_files As New clsCollection(Of String)
-        Dim theme_path As String = Path.Combine(LibLorbetoWin.App.Path, "Themes")
+        Dim theme_path As String = Path.Combine(LibSpacejockWin.App.Path, "Themes")
 
         'Check that all the themes files exist in the yWriter themes folder
         Try

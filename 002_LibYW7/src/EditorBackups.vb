@@ -1,9 +1,9 @@
 Option Strict On
 Option Explicit On
 
-Imports LibLorbeto
-Imports LibLorbeto.Compat
-Imports LibLorbeto.Globals
+Imports LibSpacejock
+Imports LibSpacejock.Compat
+Imports LibSpacejock.Globals
 
 Public Module EditorBackups
 

@@ -1,9 +1,9 @@
 Imports System
 Imports System.Text
-Imports LibLorbeto
-Imports LibLorbeto.XMLClasses
-Imports LibLorbeto.Globals
-Imports LibLorbeto.Compat
+Imports LibSpacejock
+Imports LibSpacejock.XMLClasses
+Imports LibSpacejock.Globals
+Imports LibSpacejock.Compat
 
 
 ''' <summary>
@@ -141,6 +141,33 @@ Public Class clsChapter
 
         End Get
 
+    End Property
+
+    ''' <summary>
+    ''' Other names the callers use for SceneIDByIndex.
+    ''' </summary>
+    Public ReadOnly Property SceneID(ByVal Index As Integer) As Integer
+        Get
+            Return SceneIDByIndex(Index)
+        End Get
+    End Property
+
+    Public ReadOnly Property ScID(ByVal Index As Integer) As Integer
+        Get
+            Return SceneIDByIndex(Index)
+        End Get
+    End Property
+
+    Public ReadOnly Property Scene(ByVal Index As Integer) As Integer
+        Get
+            Return SceneIDByIndex(Index)
+        End Get
+    End Property
+
+    Public ReadOnly Property SceneIDBySortOrder(ByVal Index As Integer) As Integer
+        Get
+            Return SceneIDByIndex(Index)
+        End Get
     End Property
 
     Public Function ShortTitle() As String

@@ -1,8 +1,8 @@
 Imports System.Text
-Imports LibLorbeto
-Imports LibLorbeto.XMLClasses
-Imports LibLorbeto.Compat
-Imports LibLorbeto.Globals
+Imports LibSpacejock
+Imports LibSpacejock.XMLClasses
+Imports LibSpacejock.Compat
+Imports LibSpacejock.Globals
 
 ''' <summary>
 ''' The project's chapters. Each chapter's Saved and DidSomething are relayed as this collection's

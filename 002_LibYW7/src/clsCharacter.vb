@@ -1,8 +1,8 @@
 Imports System.Text
-Imports LibLorbeto
-Imports LibLorbeto.XMLClasses
-Imports LibLorbeto.Compat
-Imports LibLorbeto.Globals
+Imports LibSpacejock
+Imports LibSpacejock.XMLClasses
+Imports LibSpacejock.Compat
+Imports LibSpacejock.Globals
 
 ''' <summary>
 ''' A character with a full name, biography, goals and a major flag. The scene and word counts are

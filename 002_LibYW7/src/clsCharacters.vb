@@ -1,9 +1,9 @@
 Imports System
 Imports System.Text
-Imports LibLorbeto
-Imports LibLorbeto.XMLClasses
-Imports LibLorbeto.Compat
-Imports LibLorbeto.Globals
+Imports LibSpacejock
+Imports LibSpacejock.XMLClasses
+Imports LibSpacejock.Compat
+Imports LibSpacejock.Globals
 
 ''' <summary>
 ''' The project's characters. Only each character's Saved is relayed, as a character save update.

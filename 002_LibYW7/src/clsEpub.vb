@@ -1,4 +1,4 @@
-Imports LibLorbeto.Globals
+Imports LibSpacejock.Globals
 Public Class clsEpub
 
 
@@ -33,7 +33,7 @@ Public Class clsEpub
 
     Public Shared Sub MoveEBKFiles(ByVal cProject As LibYW7.clsProject)
 
-        Dim colEBKFiles As New LibLorbeto.clsCollection(Of String)
+        Dim colEBKFiles As New LibSpacejock.clsCollection(Of String)
         ' Each found name is combined with both folders below, so names are taken as relative to
         ' the project folder.
         cFile.FillFiles(cProject.ProjectPath, "*.ybebk", colEBKFiles)

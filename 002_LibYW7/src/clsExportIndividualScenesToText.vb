@@ -1,8 +1,8 @@
-Imports LibLorbeto.Globals
+Imports LibSpacejock.Globals
 Public Class clsExportIndividualScenesToText
     Public Sub ExportToText(ByVal cProject As clsProject)
 
-        Dim colPickedChIDs As New LibLorbeto.clsCollection(Of Integer)
+        Dim colPickedChIDs As New LibSpacejock.clsCollection(Of Integer)
 
         Dim strExport As String
         Dim sc As clsScene

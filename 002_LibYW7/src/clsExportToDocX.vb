@@ -1,5 +1,5 @@
-Imports LibLorbeto.Globals
-Imports LibLorbeto.Compat
+Imports LibSpacejock.Globals
+Imports LibSpacejock.Compat
 
 ''' <summary>
 ''' Builds bracket markup for picked chapters and writes it as .docx. Output is one file per
@@ -24,7 +24,7 @@ Public Class clsExportToDocX
     ''' <summary>
     ''' One writer instance serves every file this object writes.
     ''' </summary>
-    Dim CW As New LibLorbeto.DocX.clsWriteDocX
+    Dim CW As New LibSpacejock.DocX.clsWriteDocX
 
     Public Sub ExportToDocX(ByVal ProjectClass As LibYW7.clsProject, ByVal cOpt As clsPickOpts)
 
@@ -88,7 +88,7 @@ Public Class clsExportToDocX
         Dim sc, scNext As clsScene
         Dim sbAll As New Text.StringBuilder
         Dim ps As New clsParseScene(cProject)
-        Dim colPickedChIDs As LibLorbeto.clsCollection(Of Integer) = cOpt.colPickedChIDs
+        Dim colPickedChIDs As LibSpacejock.clsCollection(Of Integer) = cOpt.colPickedChIDs
         Dim intChCount As Integer = 0
         ' Example: divider "* * *" becomes [c]* * *[/c] between scenes.
         Dim strBreak As String = "[c]" & cProject.DocxSceneDivider & "[/c]"
@@ -137,7 +137,7 @@ Public Class clsExportToDocX
                                 End If
                                 sbAll.AppendLine("[/l]")
                             End If
-                            Dim strParsed As String = ps.MarkupWithParsedVars(sc, New LibLorbeto.clsCollection(Of String), eFinalExportType.DocX, "")
+                            Dim strParsed As String = ps.MarkupWithParsedVars(sc, New LibSpacejock.clsCollection(Of String), eFinalExportType.DocX, "")
                             ' Scenes whose parsed markup is blank add nothing here.
                             If strParsed.Trim.Length > 0 Then
                                 If cOpt.SaveComments = False Then

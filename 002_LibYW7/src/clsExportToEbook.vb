@@ -1,7 +1,7 @@
 Imports System.IO
-Imports LibLorbeto
-Imports LibLorbeto.Globals
-Imports LibLorbeto.Compat
+Imports LibSpacejock
+Imports LibSpacejock.Globals
+Imports LibSpacejock.Compat
 
 Public Class clsExportToEbook
 

@@ -1,5 +1,5 @@
-Imports LibLorbeto
-Imports LibLorbeto.Globals
+Imports LibSpacejock
+Imports LibSpacejock.Globals
 Imports System.IO
 Imports System.Reflection
 Imports System.Text
@@ -22,7 +22,7 @@ Public Class clsExportToHTML
         If cProject.ChapterCount = 0 Then Exit Sub
         Try
             Dim cParseScene As New clsParseScene(cProject)
-            Dim colPickedChIDs As New LibLorbeto.clsCollection(Of Int32)
+            Dim colPickedChIDs As New LibSpacejock.clsCollection(Of Int32)
 
             ' Get the list of chapters to save
 
@@ -104,7 +104,7 @@ Public Class clsExportToHTML
                             If myScene.Unused = False Or cOpt.WithUnused = True Then
 
                                 If myScene.ExportCondSpecific = False Or myScene.ExportWhenHTML = True Then
-                                    strLine = cParseScene.MarkupWithParsedVars(myScene, New LibLorbeto.clsCollection(Of String), eFinalExportType.Html, strSceneDivider)
+                                    strLine = cParseScene.MarkupWithParsedVars(myScene, New LibSpacejock.clsCollection(Of String), eFinalExportType.Html, strSceneDivider)
                                     ' Raw HTML is protected here so that conversion and the
                                     ' stripping below leave it alone. It is restored afterwards.
                                     strLine = cPreserve.PreserveHtml(strLine, True)

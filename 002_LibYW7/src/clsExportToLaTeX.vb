@@ -1,9 +1,9 @@
 Option Explicit On
 
-Imports LibLorbeto
-Imports LibLorbeto.Compat
-Imports LibLorbeto.Compat.CompatStd
-Imports LibLorbeto.Globals
+Imports LibSpacejock
+Imports LibSpacejock.Compat
+Imports LibSpacejock.Compat.CompatStd
+Imports LibSpacejock.Globals
 
 Public Class clsExportToLaTeX
     ''' <summary>

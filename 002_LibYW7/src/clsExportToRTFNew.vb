@@ -1,7 +1,7 @@
-Imports LibLorbeto
-Imports LibLorbeto.Globals
-Imports LibLorbeto.Compat
-Imports LibLorbeto.RTB
+Imports LibSpacejock
+Imports LibSpacejock.Globals
+Imports LibSpacejock.Compat
+Imports LibSpacejock.RTB
 
 ''' <summary>
 ''' Builds markup ([c] centre, [b] bold, [l], [pb] page break) from the picked chapters and scenes,

@@ -1,6 +1,6 @@
 Imports System
-Imports LibLorbeto
-Imports LibLorbeto.Globals
+Imports LibSpacejock
+Imports LibSpacejock.Globals
 
 Public Class clsExportToText
     ''' <summary>

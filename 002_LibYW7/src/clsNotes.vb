@@ -1,8 +1,8 @@
 Option Explicit On 
 
-Imports LibLorbeto
-Imports LibLorbeto.Compat
-Imports LibLorbeto.Globals.modGlobals
+Imports LibSpacejock
+Imports LibSpacejock.Compat
+Imports LibSpacejock.Globals.modGlobals
 
 Public Class clsNotes
 	Inherits XMLClasses.clsGenericBase(Of clsNote)

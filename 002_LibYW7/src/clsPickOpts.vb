@@ -1,5 +1,5 @@
 Imports Microsoft.VisualBasic.FileIO
-Imports LibLorbeto
+Imports LibSpacejock
 
 ''' <summary>
 ''' Options carried from the pick form to the exporters and report classes. The report classes read

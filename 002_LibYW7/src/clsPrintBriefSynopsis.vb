@@ -1,5 +1,5 @@
-Imports LibLorbeto
-Imports LibLorbeto.Globals.modGlobals
+Imports LibSpacejock
+Imports LibSpacejock.Globals.modGlobals
 
 ''' <summary>
 ''' HTML synopsis with two rows per scene: chapter, scene number with viewpoint and title, then a

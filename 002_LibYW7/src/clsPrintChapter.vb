@@ -1,5 +1,5 @@
-Imports LibLorbeto
-Imports LibLorbeto.Globals.modGlobals
+Imports LibSpacejock
+Imports LibSpacejock.Globals.modGlobals
 
 ''' <summary>
 ''' Prints the full text of the picked chapters. Scene bodies are written by one clsPrintScene

@@ -1,5 +1,5 @@
-Imports LibLorbeto
-Imports LibLorbeto.Globals.modGlobals
+Imports LibSpacejock
+Imports LibSpacejock.Globals.modGlobals
 
 ''' <summary>
 ''' Lists every character in the project. Picked chapters and filters are ignored, and cOpts

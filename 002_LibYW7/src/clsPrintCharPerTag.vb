@@ -1,5 +1,5 @@
-Imports LibLorbeto
-Imports LibLorbeto.Globals
+Imports LibSpacejock
+Imports LibSpacejock.Globals
 
 ''' <summary>
 ''' Lists, for each tag in the options, every character whose tags pass that tag's filter.

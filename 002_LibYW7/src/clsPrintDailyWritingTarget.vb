@@ -1,5 +1,5 @@
-Imports LibLorbeto
-Imports LibLorbeto.Globals
+Imports LibSpacejock
+Imports LibSpacejock.Globals
 
 ''' <summary>
 ''' Schedule with one row per day, spreading the words still needed evenly up to the target end

@@ -1,5 +1,5 @@
-Imports LibLorbeto
-Imports LibLorbeto.Globals
+Imports LibSpacejock
+Imports LibSpacejock.Globals
 
 ''' <summary>
 ''' Lists picked chapters with each scene that passes the unused, viewpoint and tag filters. Each

@@ -1,5 +1,5 @@
-Imports LibLorbeto
-Imports LibLorbeto.Globals
+Imports LibSpacejock
+Imports LibSpacejock.Globals
 
 ''' <summary>
 ''' One row per project item: a details cell and an image cell.

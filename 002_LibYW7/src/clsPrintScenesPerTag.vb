@@ -1,8 +1,8 @@
 Option Strict On
 Option Explicit On
 
-Imports LibLorbeto.Compat
-Imports LibLorbeto.Globals
+Imports LibSpacejock.Compat
+Imports LibSpacejock.Globals
 ''' <summary>
 ''' Lists, for each tag in the options, every scene passing that tag's filter, in scene order, with
 ''' its chapter's short title in brackets.
@@ -24,8 +24,8 @@ Public Class clsPrintScenesPerTag
 
     Public Sub Print(ByVal cOpts As clsPickOpts) Implements IReport.Print
         Dim strFilename As String = cOpts.ReportFile
-        Dim colTags As LibLorbeto.clsCollection(Of String) = cOpts.colTags
-        Dim colSceneIDs As LibLorbeto.clsCollection(Of Integer)
+        Dim colTags As LibSpacejock.clsCollection(Of String) = cOpts.colTags
+        Dim colSceneIDs As LibSpacejock.clsCollection(Of Integer)
 
         Try
 

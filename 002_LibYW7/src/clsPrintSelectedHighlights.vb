@@ -1,5 +1,5 @@
-Imports LibLorbeto
-Imports LibLorbeto.Globals
+Imports LibSpacejock
+Imports LibSpacejock.Globals
 
 ''' <summary>
 ''' Lists picked chapters with each passing scene's number, viewpoint name, title and description.

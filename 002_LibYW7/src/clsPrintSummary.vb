@@ -1,8 +1,8 @@
 Option Strict On
 Option Explicit On
 
-Imports LibLorbeto.Compat
-Imports LibLorbeto.Globals
+Imports LibSpacejock.Compat
+Imports LibSpacejock.Globals
 
 ''' <summary>
 ''' Table of the picked chapters in the order given. Each scene row shows the scene's index,
@@ -26,7 +26,7 @@ Public Class clsPrintSummary
 
     Public Sub Print(ByVal cOpts As clsPickOpts) Implements IReport.Print
         Dim strFilename As String = cOpts.ReportFile
-        Dim colChapterIDs As LibLorbeto.clsCollection(Of Integer) = cOpts.colPickedChIDs
+        Dim colChapterIDs As LibSpacejock.clsCollection(Of Integer) = cOpts.colPickedChIDs
 
         Try
             ' Holds the highest day that has had a separator. It starts at 1, so day 1 never gets

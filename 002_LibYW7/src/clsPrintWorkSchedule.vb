@@ -1,8 +1,8 @@
 Option Strict On
 Option Explicit On
 
-Imports LibLorbeto.Compat
-Imports LibLorbeto.Globals
+Imports LibSpacejock.Compat
+Imports LibSpacejock.Globals
 ''' <summary>
 ''' Day-by-day plan of which scenes must reach each status by that status's completion date, with a
 ''' per-day word total.

@@ -1,6 +1,6 @@
-Imports LibLorbeto
-Imports LibLorbeto.Globals
-Imports LibLorbeto.XMLClasses
+Imports LibSpacejock
+Imports LibSpacejock.Globals
+Imports LibSpacejock.XMLClasses
 
 #Region "Project"
 Public Class clsProject
@@ -621,6 +621,14 @@ Public Class clsProject
             Catch
             End Try
         End Set
+    End Property
+    ''' <summary>
+    ''' The name the work schedule reads DeadlineDate by.
+    ''' </summary>
+    Public ReadOnly Property CompletionDate(ByVal Index As Integer) As Date
+        Get
+            Return DeadlineDate(Index)
+        End Get
     End Property
     Public Overloads Property DeadlineStartDate(ByVal Index As Integer) As Date
         Get

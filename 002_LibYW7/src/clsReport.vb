@@ -1,6 +1,6 @@
 Imports System.Text
-Imports LibLorbeto.Compat
-Imports LibLorbeto.Globals.modGlobals
+Imports LibSpacejock.Compat
+Imports LibSpacejock.Globals.modGlobals
 
 
 ''' <summary>

@@ -1,9 +1,9 @@
 Option Strict On
 Option Explicit On
 
-Imports LibLorbeto
-Imports LibLorbeto.Globals
-Imports LibLorbeto.Compat
+Imports LibSpacejock
+Imports LibSpacejock.Globals
+Imports LibSpacejock.Compat
 
 ''' <summary>
 ''' Prints the whole project by passing the same options to clsPrintChapter and forwarding its
@@ -145,7 +145,7 @@ Public Class clsPrintOneDayWorksheet
 
             cReport.CloseTable()
 
-            cReport.AddFooter(LibLorbeto.Compat.App.Title())
+            cReport.AddFooter(LibSpacejock.Compat.App.Title())
             cReport.CreateAndShow(ReportFile)
 
             RaiseEvent PrintProgress("Printing Complete")
@@ -236,7 +236,7 @@ Public Class clsPrintLocationList
             Next
             cReport.CloseTable()
 
-            cReport.AddFooter(LibLorbeto.Compat.App.Title())
+            cReport.AddFooter(LibSpacejock.Compat.App.Title())
             cReport.CreateAndShow(ReportFile)
             RaiseEvent PrintProgress("Printing Complete")
 
@@ -316,7 +316,7 @@ Public Class clsPrintLocPerTag
             Next
             cReport.CloseTable()
 
-            cReport.AddFooter(LibLorbeto.Compat.App.Title())
+            cReport.AddFooter(LibSpacejock.Compat.App.Title())
             cReport.CreateAndShow(ReportFile)
             RaiseEvent PrintProgress("Printing Complete")
 
@@ -414,7 +414,7 @@ Public Class clsPrintNotes
             Next
             cReport.CloseTable()
 
-            cReport.AddFooter(LibLorbeto.Compat.App.Title())
+            cReport.AddFooter(LibSpacejock.Compat.App.Title())
             cReport.CreateAndShow(Tempfile)
             RaiseEvent PrintProgress("Printing Complete")
 
@@ -503,7 +503,7 @@ Public Class clsPrintScene
             End If
         Next
 
-        cReport.AddFooter(LibLorbeto.Compat.App.Title())
+        cReport.AddFooter(LibSpacejock.Compat.App.Title())
         cReport.CreateAndShow(ReportFile)
 
         RaiseEvent PrintProgress("Printing Complete")
@@ -525,7 +525,7 @@ Public Class clsPrintScene
 
             ReportFile = cOpts.ReportFile
             WriteSceneToReport(cOpts, ScID, cReport)
-            cReport.AddFooter(LibLorbeto.Compat.App.Title())
+            cReport.AddFooter(LibSpacejock.Compat.App.Title())
             cReport.GenFilenameCreateAndShow(cProject.ExportFolder)
 
             RaiseEvent PrintProgress("Printing Complete")

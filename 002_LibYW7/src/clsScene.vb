@@ -1,7 +1,7 @@
-Imports LibLorbeto
-Imports LibLorbeto.Compat
-Imports LibLorbeto.Globals.modGlobals
-Imports LibLorbeto.XMLClasses
+Imports LibSpacejock
+Imports LibSpacejock.Compat
+Imports LibSpacejock.Globals.modGlobals
+Imports LibSpacejock.XMLClasses
 
 Public Class clsScene
     Inherits clsBase
@@ -338,6 +338,14 @@ Public Class clsScene
         Set(ByVal Value As Integer)
             mvarDay = Value
         End Set
+    End Property
+    ''' <summary>
+    ''' The name the reports read Day_Renamed by.
+    ''' </summary>
+    Public ReadOnly Property Day() As Integer
+        Get
+            Return mvarDay
+        End Get
     End Property
     Public Property LastsMinutes() As Integer
         Get

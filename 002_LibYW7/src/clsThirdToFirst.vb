@@ -1,4 +1,4 @@
-Imports LibLorbeto.Compat
+Imports LibSpacejock.Compat
 ''' <summary>
 ''' Rewrites third-person pronouns as first person by plain, case-sensitive text replacement, run in
 ''' this fixed order over the whole markup.

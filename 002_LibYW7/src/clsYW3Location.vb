@@ -1,5 +1,5 @@
-Imports LibLorbeto
-Imports LibLorbeto.Globals.modGlobals
+Imports LibSpacejock
+Imports LibSpacejock.Globals.modGlobals
 
 ''' <summary>
 ''' Holds one location read from its own settings file in the project's Data folder. AddedToProject

@@ -1,5 +1,5 @@
-Imports LibLorbeto
-Imports LibLorbeto.Globals.modGlobals
+Imports LibSpacejock
+Imports LibSpacejock.Globals.modGlobals
 
 ''' <summary>
 ''' Ordered set of locations, filled in the order that the locations settings file lists them.

@@ -1,5 +1,5 @@
-Imports LibLorbeto
-Imports LibLorbeto.Globals.modGlobals
+Imports LibSpacejock
+Imports LibSpacejock.Globals.modGlobals
 Imports LibYW7.YW3Const.modConst
 
 ''' <summary>
@@ -242,7 +242,7 @@ Public Class clsYW3Project
     ''' </summary>
     Public ReadOnly Property SceneByChIDAndIndex(ChID As Integer, IDX As Integer) As clsYW3Scene
         Get
-            Return ChapterByID(ChID).SceneByIndex(IDX)
+            Return SceneByID(ChapterByID(ChID).SceneIDByIndex(IDX))
         End Get
     End Property
 

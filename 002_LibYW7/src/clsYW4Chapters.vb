@@ -25,7 +25,7 @@ Public Class clsYW4Chapters
     End Function
 
     Public Function ChapterByID(ByVal ID As Integer) As clsYW4Chapter
-        Return Me.Item(ID)
+        Return Me.ByID(ID)
     End Function
 
     Public Function ChapterByIndex(ByVal Index As Integer) As clsYW4Chapter

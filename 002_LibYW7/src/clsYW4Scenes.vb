@@ -8,7 +8,7 @@ Public Class clsYW4Scenes
         SceneByIndex = MyBase.ByIndex(Index)
     End Function
     Public Function SceneByID(ByVal ID As Integer) As clsYW4Scene
-        SceneByID = MyBase.Item(ID)
+        SceneByID = MyBase.ByID(ID)
     End Function
     Public Function AddScene(ByVal Scene As clsYW4Scene) As Boolean
 

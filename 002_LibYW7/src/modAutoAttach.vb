@@ -1,7 +1,7 @@
 Option Strict On
 Option Explicit On
 
-Imports LibLorbeto.Compat
+Imports LibSpacejock.Compat
 
 Public Module modAutoAttach
 

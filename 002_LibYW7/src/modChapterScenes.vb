@@ -2,7 +2,7 @@ Option Strict On
 Option Explicit On
 
 Imports System.Text
-Imports LibLorbeto.Globals
+Imports LibSpacejock.Globals
 
 Public Module modChapterScenes
 

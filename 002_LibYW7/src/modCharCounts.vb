@@ -1,8 +1,8 @@
 Option Strict On
 Option Explicit On
 
-Imports LibLorbeto.Compat
-Imports LibLorbeto.Globals
+Imports LibSpacejock.Compat
+Imports LibSpacejock.Globals
 
 Public Module modCharCounts
 

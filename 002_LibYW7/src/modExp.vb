@@ -4,7 +4,7 @@ Public Module modExp
     ''' Returns the IDs of chapters whose ID appears among the named export's AKA entries. An
     ''' unknown title gives an empty collection.
     ''' </summary>
-    Public Function ReadCustomExport(ByVal P As clsProject, ByVal ExportTitle As String) As LibLorbeto.clsCollection(Of Integer)
+    Public Function ReadCustomExport(ByVal P As clsProject, ByVal ExportTitle As String) As LibSpacejock.clsCollection(Of Integer)
         Try
             '.export files always contain a number of AKAs
             'use these AKAs to find the IDs for the given export
@@ -13,8 +13,8 @@ Public Module modExp
             If ID > 0 Then
                 Dim cExp As clsExport = P.cExports.ByID(ID)
 
-                Dim colCh As New LibLorbeto.clsCollection(Of String)
-                Dim colChIDs As New LibLorbeto.clsCollection(Of Integer)
+                Dim colCh As New LibSpacejock.clsCollection(Of String)
+                Dim colChIDs As New LibSpacejock.clsCollection(Of Integer)
 
                 ' Empty AKA entries are skipped so they can't become a blank key.
                 For Each s As String In cExp.AKAArray
@@ -34,7 +34,7 @@ Public Module modExp
                 Return colChIDs
 
             Else
-                Return New LibLorbeto.clsCollection(Of Integer)
+                Return New LibSpacejock.clsCollection(Of Integer)
             End If
         Catch excp As Exception
             Throw excp

@@ -1,6 +1,6 @@
 Imports System.Text
-Imports LibLorbeto
-Imports LibLorbeto.Globals
+Imports LibSpacejock
+Imports LibSpacejock.Globals
 
 Public Module modExportOutline
     ''' <summary>

@@ -1,8 +1,8 @@
 Imports System.Text
 Imports System.Text.RegularExpressions
-Imports LibLorbeto
-Imports LibLorbeto.Globals
-Imports LibLorbeto.Compat
+Imports LibSpacejock
+Imports LibSpacejock.Globals
+Imports LibSpacejock.Compat
 
 Public Module modExportToNano
     'export to text file with special formatting

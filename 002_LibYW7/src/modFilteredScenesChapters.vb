@@ -1,27 +1,27 @@
-Imports LibLorbeto.Globals
+Imports LibSpacejock.Globals
 
 Public Module modFilteredScenesChapters
     ''' <summary>
     ''' Every chapter, used or not, of every type.
     ''' </summary>
-    Public Function AllChapters(ByVal P As clsProject) As LibLorbeto.clsCollection(Of clsChapter)
+    Public Function AllChapters(ByVal P As clsProject) As LibSpacejock.clsCollection(Of clsChapter)
         Return FilteredChapters(P, True, True)
     End Function
     ''' <summary>
     ''' Drops unused chapters but keeps all types.
     ''' </summary>
-    Public Function AllChaptersUsedAllTypes(ByVal P As clsProject) As LibLorbeto.clsCollection(Of clsChapter)
+    Public Function AllChaptersUsedAllTypes(ByVal P As clsProject) As LibSpacejock.clsCollection(Of clsChapter)
         Return FilteredChapters(P, False, True)
     End Function
     ''' <summary>
     ''' Drops unused chapters and any chapter whose Type isn't Normal.
     ''' </summary>
-    Public Function AllChaptersUsedNoInfoType(ByVal P As clsProject) As LibLorbeto.clsCollection(Of clsChapter)
+    Public Function AllChaptersUsedNoInfoType(ByVal P As clsProject) As LibSpacejock.clsCollection(Of clsChapter)
         Return FilteredChapters(P, False, False)
     End Function
-    Public Function FilteredChapters(ByVal P As clsProject, ByVal WithUnused As Boolean, ByVal WithInfoType As Boolean) As LibLorbeto.clsCollection(Of clsChapter)
+    Public Function FilteredChapters(ByVal P As clsProject, ByVal WithUnused As Boolean, ByVal WithInfoType As Boolean) As LibSpacejock.clsCollection(Of clsChapter)
         Try
-            Dim colChapters As New LibLorbeto.clsCollection(Of clsChapter)
+            Dim colChapters As New LibSpacejock.clsCollection(Of clsChapter)
 
             For Each ch As clsChapter In P.Chapters
                 ' A chapter passes when it is used or WithUnused is set, and when it is Normal
@@ -41,7 +41,7 @@ Public Module modFilteredScenesChapters
 
     End Function
 
-    Public Function SceneIDsInOrder(ByVal P As clsProject, ByVal WithUnused As Boolean) As LibLorbeto.clsCollection(Of Integer)
+    Public Function SceneIDsInOrder(ByVal P As clsProject, ByVal WithUnused As Boolean) As LibSpacejock.clsCollection(Of Integer)
         Return SceneIDsInOrder(P, P.Chapters.colObjects, WithUnused)
     End Function
 
@@ -49,9 +49,9 @@ Public Module modFilteredScenesChapters
     ''' Returns scene IDs in chapter order, then in scene index order within each chapter, with
     ''' indexes running from 1 to SceneCount.
     ''' </summary>
-    Public Function SceneIDsInOrder(ByVal P As clsProject, ByVal colChapters As LibLorbeto.clsCollection(Of clsChapter), ByVal WithUnused As Boolean) As LibLorbeto.clsCollection(Of Integer)
+    Public Function SceneIDsInOrder(ByVal P As clsProject, ByVal colChapters As LibSpacejock.clsCollection(Of clsChapter), ByVal WithUnused As Boolean) As LibSpacejock.clsCollection(Of Integer)
         Try
-            Dim colScenes As New LibLorbeto.clsCollection(Of Integer)
+            Dim colScenes As New LibSpacejock.clsCollection(Of Integer)
 
             For Each ch As clsChapter In colChapters
 

@@ -1,13 +1,13 @@
-Imports LibLorbeto.Globals
+Imports LibSpacejock.Globals
 
 Public Module modGetNames
 
     ''' <summary>
     ''' Collects each character's title, full name and AKAs without duplicates.
     ''' </summary>
-    Public Function AllCharNames(ByVal P As clsProject) As LibLorbeto.clsCollection(Of String)
+    Public Function AllCharNames(ByVal P As clsProject) As LibSpacejock.clsCollection(Of String)
         Try
-            Dim colNames As New LibLorbeto.clsCollection(Of String)
+            Dim colNames As New LibSpacejock.clsCollection(Of String)
             For Each c As clsCharacter In P.Chars
                 AddWord(colNames, c.Title)
                 AddWord(colNames, c.FullName)
@@ -23,9 +23,9 @@ Public Module modGetNames
     ''' <summary>
     ''' Locations contribute their title and AKAs only.
     ''' </summary>
-    Public Function AllLocationNames(ByVal P As clsProject) As LibLorbeto.clsCollection(Of String)
+    Public Function AllLocationNames(ByVal P As clsProject) As LibSpacejock.clsCollection(Of String)
         Try
-            Dim colNames As New LibLorbeto.clsCollection(Of String)
+            Dim colNames As New LibSpacejock.clsCollection(Of String)
             For Each l As clsLocation In P.Locations
                 AddWord(colNames, l.Title)
                 For Each s As String In l.AKAArray
@@ -37,9 +37,9 @@ Public Module modGetNames
             Throw excp
         End Try
     End Function
-    Public Function AllItemNames(ByVal P As clsProject) As LibLorbeto.clsCollection(Of String)
+    Public Function AllItemNames(ByVal P As clsProject) As LibSpacejock.clsCollection(Of String)
         Try
-            Dim colNames As New LibLorbeto.clsCollection(Of String)
+            Dim colNames As New LibSpacejock.clsCollection(Of String)
             For Each l As clsItem In P.Items
 
                 AddWord(colNames, l.Title)
@@ -56,7 +56,7 @@ Public Module modGetNames
     ''' <summary>
     ''' Null and empty names are dropped before anything else.
     ''' </summary>
-    Private Sub AddWord(ByVal colWords As LibLorbeto.clsCollection(Of String), ByVal Word As String)
+    Private Sub AddWord(ByVal colWords As LibSpacejock.clsCollection(Of String), ByVal Word As String)
         If Not String.IsNullOrEmpty(Word) Then
             Try
                 Word = Word.Trim

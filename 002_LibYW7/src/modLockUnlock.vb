@@ -1,4 +1,4 @@
-Imports LibLorbeto.Globals
+Imports LibSpacejock.Globals
 
 Public Module modLockUnlock
 

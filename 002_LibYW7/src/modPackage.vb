@@ -5,7 +5,7 @@ Public Module modPackage
     ''' <summary>
     ''' A record type not listed here returns an empty string.
     ''' </summary>
-    Public Function Copy(P As clsProject, Type As eRecord, colIDs As LibLorbeto.clsCollection(Of Integer)) As String
+    Public Function Copy(P As clsProject, Type As eRecord, colIDs As LibSpacejock.clsCollection(Of Integer)) As String
 
         Select Case Type
             Case eRecord.eCharacter
@@ -31,14 +31,14 @@ Public Module modPackage
         Return ""
 
     End Function
-    Public Function PackageChapters(P As clsProject, colChIDs As LibLorbeto.clsCollection(Of Integer)) As String
+    Public Function PackageChapters(P As clsProject, colChIDs As LibSpacejock.clsCollection(Of Integer)) As String
 
         Try
             Dim msg As New StringBuilder
             Dim msgChs As New StringBuilder
             ' Scene IDs are gathered in each chapter's sort order, chapter after chapter.
             ' PasteChapters rebuilds the chapters in that order.
-            Dim colScIDs As New LibLorbeto.clsCollection(Of Integer)
+            Dim colScIDs As New LibSpacejock.clsCollection(Of Integer)
             msgChs.AppendLine("<CHAPTERS>")
             For Each chID As Integer In colChIDs
                 Dim Ch As clsChapter = P.ChapterByID(chID)
@@ -65,7 +65,7 @@ Public Module modPackage
 
     End Function
 
-    Public Function PackageScenes(P As clsProject, colScIDs As LibLorbeto.clsCollection(Of Integer)) As String
+    Public Function PackageScenes(P As clsProject, colScIDs As LibSpacejock.clsCollection(Of Integer)) As String
 
         Try
 
@@ -74,9 +74,9 @@ Public Module modPackage
             Dim strXML As String = ""
             Dim s As clsScene
             'Get scenes - we will then need to get the metadata for those scenes and save it.
-            Dim colChIDs As New LibLorbeto.clsCollection(Of Integer)
-            Dim colItemIDs As New LibLorbeto.clsCollection(Of Integer)
-            Dim colLocIDs As New LibLorbeto.clsCollection(Of Integer)
+            Dim colChIDs As New LibSpacejock.clsCollection(Of Integer)
+            Dim colItemIDs As New LibSpacejock.clsCollection(Of Integer)
+            Dim colLocIDs As New LibSpacejock.clsCollection(Of Integer)
             Dim lngChar As Integer
             Dim lngLoc As Integer
             Dim lngItem As Integer
@@ -130,7 +130,7 @@ Public Module modPackage
 
     End Function
 
-    Public Function PackageLocations(P As clsProject, colLocIDs As LibLorbeto.clsCollection(Of Integer)) As String
+    Public Function PackageLocations(P As clsProject, colLocIDs As LibSpacejock.clsCollection(Of Integer)) As String
 
         'Get XML definitions for passed location and ID
 
@@ -151,7 +151,7 @@ Public Module modPackage
     End Function
 
 
-    Public Function PackageItems(P As clsProject, colItemIDs As LibLorbeto.clsCollection(Of Integer)) As String
+    Public Function PackageItems(P As clsProject, colItemIDs As LibSpacejock.clsCollection(Of Integer)) As String
 
         'Get XML definitions for passed items and ID
 
@@ -173,7 +173,7 @@ Public Module modPackage
     End Function
 
 
-    Public Function PackageChars(P As clsProject, colCharIDs As LibLorbeto.clsCollection(Of Integer)) As String
+    Public Function PackageChars(P As clsProject, colCharIDs As LibSpacejock.clsCollection(Of Integer)) As String
 
         'Get XML definitions for passed characters and ID
 
@@ -200,7 +200,7 @@ Public Module modPackage
     End Function
 
 
-    Public Function PackageNotes(P As clsProject, colIDs As LibLorbeto.clsCollection(Of Integer)) As String
+    Public Function PackageNotes(P As clsProject, colIDs As LibSpacejock.clsCollection(Of Integer)) As String
 
         'Get XML definitions for passed notes and ID
 

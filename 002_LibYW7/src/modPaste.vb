@@ -1,5 +1,5 @@
-Imports LibLorbeto.Compat
-Imports LibLorbeto.Globals
+Imports LibSpacejock.Compat
+Imports LibSpacejock.Globals
 
 Public Module modPaste
 
@@ -28,21 +28,21 @@ Public Module modPaste
             ' Items, locations and characters are pasted before any scene, so all three ID maps
             ' are complete when UpdateObjectIDs reads them. Each type has its own map because IDs
             ' of different record types can be the same number.
-            Dim colIDChanges As New LibLorbeto.clsCollection(Of clsPair)
+            Dim colIDChanges As New LibSpacejock.clsCollection(Of clsPair)
             'This collection will keep the track of the renumbering
             'of objects that are different in the importing project.
 
             'Paste all the items and locs and chars, update the colID collection and enable remapping
             'of IDs with the project.
             PasteItems(P, strData, colIDChanges, Merge)
-            Dim colLocIDChanges As New LibLorbeto.clsCollection(Of clsPair)
+            Dim colLocIDChanges As New LibSpacejock.clsCollection(Of clsPair)
             PasteLocs(P, strData, colLocIDChanges, Merge)
-            Dim colCharIDChanges As New LibLorbeto.clsCollection(Of clsPair)
+            Dim colCharIDChanges As New LibSpacejock.clsCollection(Of clsPair)
             PasteChars(P, strData, colCharIDChanges, Merge)
 
             'Retrieve the scenes from the file
             Dim Scs As New clsScenes
-            Dim colSceneSerialIDs As New LibLorbeto.clsCollection(Of Integer)
+            Dim colSceneSerialIDs As New LibSpacejock.clsCollection(Of Integer)
 
             If Scs.CreateFromXML(strData, P.LoadedProjectVersion, P.ProjectPath) Then
                 'since paste scenes doesn't accept an array of scenes, do one chapter at time here:-	
@@ -110,7 +110,7 @@ Public Module modPaste
 
         Try
 
-            Dim colIDChanges As New LibLorbeto.clsCollection(Of clsPair)
+            Dim colIDChanges As New LibSpacejock.clsCollection(Of clsPair)
             'This collection will keep the track of the renumbering
             'of objects that are different in the importing project.
             'Eg - we have paste for character with ID = 10. Our project already has
@@ -122,9 +122,9 @@ Public Module modPaste
             'Paste all the items and locs and chars, update the colID collection, and enable remapping
             'of IDs with the project.
             PasteItems(P, strData, colIDChanges, Merge)
-            Dim colLocIDChanges As New LibLorbeto.clsCollection(Of clsPair)
+            Dim colLocIDChanges As New LibSpacejock.clsCollection(Of clsPair)
             PasteLocs(P, strData, colLocIDChanges, Merge)
-            Dim colCharIDChanges As New LibLorbeto.clsCollection(Of clsPair)
+            Dim colCharIDChanges As New LibSpacejock.clsCollection(Of clsPair)
             PasteChars(P, strData, colCharIDChanges, Merge)
 
             'Retrieve the scenes from the file
@@ -162,13 +162,13 @@ Public Module modPaste
     ''' <param name="colNewItemIDs"></param>
     ''' <param name="colNewCharIDs"></param>
     ''' <remarks></remarks>
-    Private Sub UpdateObjectIDs(P As clsProject, Sc As clsScene, colNewLocIDs As LibLorbeto.clsCollection(Of clsPair), colNewItemIDs As LibLorbeto.clsCollection(Of clsPair), colNewCharIDs As LibLorbeto.clsCollection(Of clsPair))
+    Private Sub UpdateObjectIDs(P As clsProject, Sc As clsScene, colNewLocIDs As LibSpacejock.clsCollection(Of clsPair), colNewItemIDs As LibSpacejock.clsCollection(Of clsPair), colNewCharIDs As LibSpacejock.clsCollection(Of clsPair))
 
         Dim i As Integer, k As Integer
 
         Try
             Dim ID As Integer
-            Dim colIDs As New LibLorbeto.clsCollection(Of Integer)
+            Dim colIDs As New LibSpacejock.clsCollection(Of Integer)
 
             Dim m As Integer, j As Integer
             'Do items first :
@@ -247,7 +247,7 @@ Public Module modPaste
 
     Public Function Paste(P As clsProject, Type As eRecord, strData As String) As Boolean
 
-        Dim colIDChanges As New LibLorbeto.clsCollection(Of clsPair)
+        Dim colIDChanges As New LibSpacejock.clsCollection(Of clsPair)
 
         ' Each case first checks for its own tag, so data of another type returns False and pastes
         ' nothing. Merge is always False here, so a title clash adds a copy instead of reusing the
@@ -293,7 +293,7 @@ Public Module modPaste
 
 #Region "Private Paste Functions"
 
-    Private Function PasteItems(P As clsProject, strData As String, colChanges As LibLorbeto.clsCollection(Of clsPair), Merge As Boolean) As Boolean
+    Private Function PasteItems(P As clsProject, strData As String, colChanges As LibSpacejock.clsCollection(Of clsPair), Merge As Boolean) As Boolean
 
         Try
             'Load the Items
@@ -390,7 +390,7 @@ Public Module modPaste
 
     End Function
 
-    Private Function PasteChars(P As clsProject, strData As String, colChanges As LibLorbeto.clsCollection(Of clsPair), Merge As Boolean) As Boolean
+    Private Function PasteChars(P As clsProject, strData As String, colChanges As LibSpacejock.clsCollection(Of clsPair), Merge As Boolean) As Boolean
 
         Try
             'Load the Characters
@@ -446,7 +446,7 @@ Public Module modPaste
 
 
 
-    Private Function PasteLocs(P As clsProject, strData As String, colChanges As LibLorbeto.clsCollection(Of clsPair), Merge As Boolean) As Boolean
+    Private Function PasteLocs(P As clsProject, strData As String, colChanges As LibSpacejock.clsCollection(Of clsPair), Merge As Boolean) As Boolean
 
         Try
             'Load the Locations

@@ -1,4 +1,4 @@
-Imports LibLorbeto.Globals.modGlobals
+Imports LibSpacejock.Globals.modGlobals
 
 Public Module modPrint
 	''' <summary>

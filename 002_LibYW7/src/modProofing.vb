@@ -1,6 +1,6 @@
 Imports System.Text
-Imports LibLorbeto.Globals
-Imports LibLorbeto.Compat
+Imports LibSpacejock.Globals
+Imports LibSpacejock.Compat
 
 Public Module modProofing
 
@@ -36,15 +36,15 @@ Public Module modProofing
                 'step 2 is to strip out the scene ID, ensure that it is valid, then
                 'delete the text
                 Dim j As Integer = strMarkup.IndexOf("]", i)
-                Dim vID As String() = LibLorbeto.Compat.CompatStd.Split(strMarkup.Substring(i, j - i + 1), ":", False)
+                Dim vID As String() = LibSpacejock.Compat.CompatStd.Split(strMarkup.Substring(i, j - i + 1), ":", False)
 
                 If vID.Length >= 2 Then
 
                     Dim strID As String = vID(1)
-                    strID = LibLorbeto.Compat.CompatStd.Replace(strID, ":", "")
-                    strID = LibLorbeto.Compat.CompatStd.Replace(strID, "]", "")
-                    If LibLorbeto.Compat.CompatStd.IsNumeric(strID) Then
-                        Dim sceneID As Integer = CInt(LibLorbeto.Compat.CompatStd.Val(strID))
+                    strID = LibSpacejock.Compat.CompatStd.Replace(strID, ":", "")
+                    strID = LibSpacejock.Compat.CompatStd.Replace(strID, "]", "")
+                    If LibSpacejock.Compat.CompatStd.IsNumeric(strID) Then
+                        Dim sceneID As Integer = CInt(LibSpacejock.Compat.CompatStd.Val(strID))
 
                         If P.SceneByID(sceneID).ID > 0 Then
                             Dim Sc As clsScene = P.SceneByID(sceneID)

@@ -1,8 +1,8 @@
 Imports System
 Imports System.Text
-Imports LibLorbeto
-Imports LibLorbeto.Globals
-Imports LibLorbeto.Compat
+Imports LibSpacejock
+Imports LibSpacejock.Globals
+Imports LibSpacejock.Compat
 
 Public Module modSaveSynopsis
     ''' <summary>

@@ -1,8 +1,8 @@
 Option Strict Off
 Option Explicit On
 
-Imports LibLorbeto
-Imports LibLorbeto.Globals.modGlobals
+Imports LibSpacejock
+Imports LibSpacejock.Globals.modGlobals
 
 Public Module modScenesPerItem
     ''' <summary>

@@ -1,7 +1,7 @@
 Option Explicit Off
 Option Strict On
 
-Imports LibLorbeto
+Imports LibSpacejock
 
 
 Public Module modTags

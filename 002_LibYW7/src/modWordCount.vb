@@ -1,7 +1,7 @@
-Imports LibLorbeto.Compat
-Imports LibLorbeto.Globals.modGlobals
-Imports LibLorbeto.ConstPublic
-Imports LibLorbeto
+Imports LibSpacejock.Compat
+Imports LibSpacejock.Globals.modGlobals
+Imports LibSpacejock.ConstPublic
+Imports LibSpacejock
 
 Public Module modWordcount
 

@@ -1,7 +1,7 @@
-Imports LibLorbeto
-Imports LibLorbeto.Compat
-Imports LibLorbeto.Globals.modGlobals
-Imports LibLorbeto.ConstPublic
+Imports LibSpacejock
+Imports LibSpacejock.Compat
+Imports LibSpacejock.Globals.modGlobals
+Imports LibSpacejock.ConstPublic
 
 Public Module modWordUsageCount
 

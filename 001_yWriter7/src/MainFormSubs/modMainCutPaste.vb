@@ -151,14 +151,14 @@ Module modMainCutPaste
 			If DestChID <= 0 Then
 
 				'resort placing at end
-				cProject.ResortChapters()
+				ResortChapters(cProject)
 				For N As Integer = 1 To colCutIDs.Count
 					' Pushes the cut chapters past every existing one while keeping their cut
 					' order. With three cut chapters they get 50001, 50002 and 50003. The second
 					' resort then renumbers them as the last chapters.
 					cProject.ChapterByID(colCutIDs(N)).SortOrder = 50000 + N
 				Next
-				cProject.ResortChapters()
+				ResortChapters(cProject)
 			Else
 				Dim SrcIndex As Integer = colCutIDs(1)
 				Dim ChID As Integer
@@ -171,13 +171,13 @@ Module modMainCutPaste
 						ChID = colCutIDs(N)
 						cProject.Chapters.ChangeSortOrder(ChID, DestChID)
 					Next
-					cProject.ResortChapters()
+					ResortChapters(cProject)
 				ElseIf cProject.ChapterIndex(SrcIndex) > cProject.ChapterIndex(DestChID) Then
 					For N As Integer = 1 To colCutIDs.Count
 						ChID = colCutIDs(N)
 						cProject.Chapters.ChangeSortOrder(ChID, DestChID)
 					Next
-					cProject.ResortChapters()
+					ResortChapters(cProject)
 				End If
 
 			End If
@@ -219,22 +219,22 @@ Module modMainCutPaste
 				' Same chapter: a scene moved down lands after the target and a scene moved up
 				' lands before it, so it ends up where the target row was.
 				If dc.SceneIndex(DestSceneID) > sc.SceneIndex(SrcSceneID) Then
-					cProject.RemoveSceneFromChapterSKIPTRASH(sc.ID, SrcSceneID)
-					cProject.AppendSceneAfterID(sc, SrcSceneID, DestSceneID)
+					RemoveSceneFromChapterSKIPTRASH(cProject, sc.ID, SrcSceneID)
+					AppendSceneAfterID(cProject, sc, SrcSceneID, DestSceneID)
 				Else
-					cProject.RemoveSceneFromChapterSKIPTRASH(sc.ID, SrcSceneID)
-					cProject.InsertSceneBeforeID(sc, SrcSceneID, DestSceneID)
+					RemoveSceneFromChapterSKIPTRASH(cProject, sc.ID, SrcSceneID)
+					InsertSceneBeforeID(cProject, sc, SrcSceneID, DestSceneID)
 				End If
 			Else
 
 				' Other chapter: the scene goes before the target only when the target is that
 				' chapter's first scene, and after it otherwise.
 				If dc.SceneIndex(DestSceneID) = 1 Then
-					cProject.RemoveSceneFromChapterSKIPTRASH(sc.ID, SrcSceneID)
-					cProject.InsertSceneBeforeID(dc.ID, SrcSceneID, DestSceneID)
+					RemoveSceneFromChapterSKIPTRASH(cProject, sc.ID, SrcSceneID)
+					InsertSceneBeforeID(cProject, dc.ID, SrcSceneID, DestSceneID)
 				Else
-					cProject.RemoveSceneFromChapterSKIPTRASH(sc.ID, SrcSceneID)
-					cProject.AppendSceneAfterID(dc, SrcSceneID, DestSceneID)
+					RemoveSceneFromChapterSKIPTRASH(cProject, sc.ID, SrcSceneID)
+					AppendSceneAfterID(cProject, dc, SrcSceneID, DestSceneID)
 				End If
 			End If
 		Else
@@ -250,8 +250,8 @@ Module modMainCutPaste
 
 			If DestChID > 0 Then
 				dc = cProject.ChapterByID(DestChID)
-				cProject.RemoveSceneFromChapterSKIPTRASH(sc, SrcSceneID)
-				cProject.AddSceneToChapter(dc, SrcSceneID)
+				RemoveSceneFromChapterSKIPTRASH(cProject, sc, SrcSceneID)
+				AddSceneToChapter(cProject, dc, SrcSceneID)
 
 			Else
 				MsgBox("Paste cancelled. Cannot determine which chapter you're pasting the scenes to.")

@@ -1,6 +1,6 @@
-Imports LibLorbeto
-Imports LibLorbeto.Globals.modGlobals
-Imports LibLorbeto.Compat
+Imports LibSpacejock
+Imports LibSpacejock.Globals.modGlobals
+Imports LibSpacejock.Compat
 
 ' Class to hold Actor details for a character loaded from text files
 

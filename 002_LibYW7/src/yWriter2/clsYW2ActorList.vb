@@ -1,7 +1,7 @@
-Imports LibLorbeto
+Imports LibSpacejock
 Imports System.Xml
-Imports LibLorbeto.Compat
-Imports LibLorbeto.Globals.modGlobals
+Imports LibSpacejock.Compat
+Imports LibSpacejock.Globals.modGlobals
 Imports LibYW7.yWriter2
 
 Namespace yWriter2

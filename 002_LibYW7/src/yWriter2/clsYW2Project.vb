@@ -1,8 +1,8 @@
-Imports LibLorbeto
-Imports LibLorbeto.Globals.modGlobals
-Imports LibLorbeto.ConstPublic
-Imports LibLorbeto.Compat.CompatStd
-Imports LibLorbeto.Compat.modCompatGlobals
+Imports LibSpacejock
+Imports LibSpacejock.Globals.modGlobals
+Imports LibSpacejock.ConstPublic
+Imports LibSpacejock.Compat.CompatStd
+Imports LibSpacejock.Compat.modCompatGlobals
 
 Namespace yWriter2
 ''' <summary>

@@ -1,4 +1,4 @@
-Imports LibLorbeto.Globals.modGlobals
+Imports LibSpacejock.Globals.modGlobals
 Namespace yWriter2
 ''' <summary>
 ''' Represents a single yWriter2 scene.

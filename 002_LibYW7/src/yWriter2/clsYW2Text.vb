@@ -1,7 +1,7 @@
-Imports LibLorbeto
-Imports LibLorbeto.Globals.modGlobals
-Imports LibLorbeto.Compat.CompatStd
-Imports LibLorbeto.Compat.modCompatGlobals
+Imports LibSpacejock
+Imports LibSpacejock.Globals.modGlobals
+Imports LibSpacejock.Compat.CompatStd
+Imports LibSpacejock.Compat.modCompatGlobals
 Namespace yWriter2
 ''' <summary>
 ''' A 'chapter'/text within a project.

@@ -579,7 +579,7 @@ Partial Friend Class frmEditor
             ' The back colour is always set. In plain-text mode the selection is also wrapped in
             ' [hN]...[/hN] tags carrying the same index.
             txtMain.SelectionBackColor = HLColour
-            If PlainTextMode = True Then
+            If cProject.PlainTextMode = True Then
                 Dim prefix As String = "[h" & CStr(ColourIndex) & "]"
                 Dim suffix As String = "[/h" & CStr(ColourIndex) & "]"
                 Dim s As String
@@ -602,7 +602,7 @@ Partial Friend Class frmEditor
     End Sub
     Private Sub ClearSelectedHighlight()
         Try
-            If PlainTextMode = False Then
+            If cProject.PlainTextMode = False Then
                 Dim tmp As String
                 ' The space-delimited form has to be removed before the bare form, otherwise the
                 ' bare pattern would match first and leave its delimiting space behind as a stray

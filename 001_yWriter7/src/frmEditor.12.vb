@@ -374,6 +374,10 @@ Partial Friend Class frmEditor
         End Try
     End Sub
 
+    Private Sub UpdateStatus(ByVal Message As String)
+        tssStatus.Text = Message
+    End Sub
+
     Private Sub StartBackupTimer()
         ' The interval is in milliseconds, so 60000 means one backup every 60 seconds.
         TimerBackup.Interval = 60000 'backup every 60 seconds

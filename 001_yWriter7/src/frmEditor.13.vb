@@ -584,30 +584,6 @@ Partial Friend Class frmEditor
 	Private Sub tsmHighlight_Click(sender As Object, e As System.EventArgs) Handles tsmHighlight.Click
 	End Sub
 
-	Private Sub txtMain_Mouseclick( sender As Object,  e As System.Windows.Forms.MouseEventArgs) Handles txtMain.MouseClick
-	End Sub
-
-	Private Sub txtMain_MouseDoubleClick(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles txtMain.MouseDoubleClick
-	End Sub
-
-	Private Sub ListCharUsed_DoubleClick(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles ListCharUsed.MouseDoubleclick
-	End Sub
-
-	Private Sub ListCharAll_DoubleClick(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles ListCharAll.MouseDoubleclick
-	End Sub
-
-	Private Sub ListLocUsed_DoubleClick(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles ListLocUsed.MouseDoubleclick
-	End Sub
-
-	Private Sub ListLocAll_DoubleClick(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles ListLocAll.MouseDoubleclick
-	End Sub
-
-	Private Sub listItemsUsed_DoubleClick(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles ListItemsUsed.MouseDoubleclick
-    End Sub
-
-	Private Sub ListItemsAll_DoubleClick(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles ListItemsAll.MouseDoubleclick
-	End Sub
-
 	Private Sub frmEditor_MouseClick(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseClick
 	End Sub
 

@@ -18,9 +18,6 @@ Partial Friend Class frmEditor
 	
     Private d As Integer
 
-    Public Property CurrentFind As SJFind.FindOptions
-    Private Property cPC As clsPrintScene
-    Private Property cProject As clsProject
 
     Public Sub mnuSelectFont_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuSelectFont.Click
         PickFont.ChangeVariableName("EditorFontName", "EditorFontSize")

@@ -36,7 +36,7 @@ Partial Friend Class frmEditor
 
             ' Only the scenes of the chapter that owns LocalScID are listed, so changing the
             ' current scene to another chapter requires refilling this combo.
-            ChID = cProject.ChapterThatOwns(LocalScID)
+            ChID = cProject.ChapterThatOwns(LocalScID).ID
             Ch = cProject.Chapters.ChapterByID(ChID)
             cmbScene.Items.Clear()
             cmbScene.DisplayMember = "Title"

@@ -236,7 +236,7 @@ Partial Class frmMain
             Try
                 ' If this conversion throws, the Catch swallows it, TotalWords keeps its
                 ' earlier value, and the worksheet still goes ahead. A value of 0 cancels.
-                PickOpts.TotalWords = InputBox("How many words do you want to write today?", DefaultResponse:="3000")
+                PickOpts.TotalWords = InputBox("How many words do you want to write today?", Default:="3000")
                 If PickOpts.TotalWords = 0 Then Return
             Catch ex As Exception
             End Try
@@ -244,7 +244,7 @@ Partial Class frmMain
             Try
                 ' Same rule as the total: a failed conversion is ignored, and 0 cancels before
                 ' the division below.
-                PickOpts.PerHour = InputBox("How many words per hour?", DefaultResponse:="500")
+                PickOpts.PerHour = InputBox("How many words per hour?", Default:="500")
                 If PickOpts.PerHour = 0 Then Return
             Catch ex As Exception
             End Try
@@ -283,7 +283,7 @@ Partial Class frmMain
     Private Sub CreateLanguageTemplateFile()
         Try
 
-            Dim Folder = Path.Combine(App.App.Path, "Languages")
+            Dim Folder = Path.Combine(LibSpacejockWin.App.App.Path, "Languages")
 
             cFile.MkMissingDir(Folder)
 

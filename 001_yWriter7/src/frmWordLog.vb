@@ -71,7 +71,7 @@ Public Class frmWordLog
         ListWords.Font = cUIFont.UIFont
         ListWords.BackColor = Me.BackColor
         ListWords.ForeColor = Me.ForeColor
-        ReadWindowSettings(Me)
+        cSettingsW.ReadWindowSettings("WordLog", Me, True)
         cSettingsW.ReadColumnSettings("WordLog", ListView1)
         cSettingsW.ReadColumnSettings("WordLogNew", ListWords)
 

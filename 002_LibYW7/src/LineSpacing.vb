@@ -9,4 +9,13 @@ Public Enum LineSpacing
     OnePointTwoSpaced
     OnePointFiveSpaced
     DoubleSpaced
+    ' Other names the editor uses for the same spacings.
+    SingleSpace = SingleSpaced
+    OnePointTwoSpacing = OnePointTwoSpaced
+    OnePointFiveSpacing = OnePointFiveSpaced
+    DoubleSpacing = DoubleSpaced
+    [Single] = SingleSpaced
+    OnePointTwo = OnePointTwoSpaced
+    OnePointFive = OnePointFiveSpaced
+    [Double] = DoubleSpaced
 End Enum

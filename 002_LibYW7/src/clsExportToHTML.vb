@@ -13,7 +13,7 @@ Public Class clsExportToHTML
         cPreserve = New clsPreserveHTM
         ' Replaces the shared cRTF that the scene loop below uses for conversion and reads errors
         ' from.
-        modGlobals.cRTF = New clsRTF
+        cRTF = New clsRTF
     End Sub
 
 #Region "Export to HTML"

@@ -3,6 +3,103 @@
 ''' </summary>
 Public Class clsImportYW3
     ''' <summary>
+    ''' Reads the YW3 project Filename and returns it as current-format project XML, the form
+    ''' clsProject.LoadProjectFromXML takes. Records keep their IDs, so the scenes' links to
+    ''' characters, locations and items still hold. Throws if the project cannot be read.
+    ''' </summary>
+    Public Function YW3ToCurrent(ByVal Filename As String) As String
+        Dim YW3 As New clsYW3Project
+        Dim cProject As New clsProject
+        cProject.StopAutoSaveTimer()
+        If Not YW3.ImportYW3(Filename) Then Throw New Exception("Unable to read the yWriter3 project " & Filename)
+
+        cProject.Title = YW3.Title
+        cProject.AuthorName = YW3.AuthorName
+        cProject.DescText = YW3.DescText
+        cProject.AuthorBio = YW3.AuthorBio
+        cProject.WordTarget = YW3.WordTarget
+        cProject.WordCountStart = YW3.WordCountStart
+        cProject.WordTargetStartDate = YW3.WordTargetStartDate
+        cProject.WordTargetEndDate = YW3.WordTargetEndDate
+        For i As Integer = 1 To 5
+            cProject.DeadlineDate(i) = YW3.DeadlineDate(i)
+            cProject.DeadlineStartDate(i) = YW3.DeadlineStartDate(i)
+        Next
+        For i As Integer = 1 To 4
+            cProject.FieldTitle(i) = YW3.FieldTitle(i)
+        Next
+
+        For Each YW3Char As clsYW3Character In YW3.Chars
+            Dim cCh As New clsCharacter
+            TransferChar(YW3Char, cCh)
+            cProject.AddChar(cCh)
+        Next
+        For Each YW3Location As clsYW3Location In YW3.Locations
+            Dim cLocation As New clsLocation
+            TransferLocation(YW3Location, cLocation)
+            cProject.AddLocation(cLocation)
+        Next
+        For Each YW3Item As clsYW3Item In YW3.Items
+            Dim cItem As New clsItem
+            TransferItem(YW3Item, cItem)
+            cProject.AddItem(cItem)
+        Next
+        ' Scenes go in before the chapters, which look them up by ID.
+        For Each YW3Scene As clsYW3Scene In YW3.Scenes
+            Dim cScene As New clsScene
+            TransferScene(YW3Scene, cScene)
+            cProject.Scenes.AddScene(cScene)
+        Next
+        For Each YW3Chapter As clsYW3Chapter In YW3.Chapters
+            Dim cChapter As New clsChapter
+            TransferChapter(cProject, YW3Chapter, cChapter)
+            cProject.AddChapter(cChapter)
+        Next
+        Return cProject.EntireProjectAsXML
+    End Function
+
+    ''' <summary>
+    ''' The RTF text becomes markup. The characters keep their order, so the first stays the
+    ''' viewpoint.
+    ''' </summary>
+    Private Sub TransferScene(ByVal YW3Scene As clsYW3Scene, ByVal cScene As clsScene)
+        cScene.ID = YW3Scene.ID
+        cScene.Title = YW3Scene.Title
+        cScene.DescText = YW3Scene.DescText
+        cScene.Notes = YW3Scene.Notes
+        cScene.Tags = YW3Scene.Tags
+        cScene.Unused = YW3Scene.Unused
+        cScene.ImageFile = YW3Scene.ImageFile
+        cScene.BelongsToChID = YW3Scene.BelongsToChID
+        cScene.Outcome = YW3Scene.Outcome
+        cScene.Conflict = YW3Scene.Conflict
+        cScene.Goal = YW3Scene.Goal
+        For i As Integer = 1 To 4
+            cScene.Field(i) = YW3Scene.Field(i)
+        Next
+        cScene.Status = YW3Scene.Status
+        cScene.ReactionScene = YW3Scene.ReactionScene
+        cScene.SubPlot = YW3Scene.SubPlot
+        cScene.Day_Renamed = YW3Scene.Day
+        cScene.Hour_Renamed = YW3Scene.Hour
+        cScene.Minute_Renamed = YW3Scene.Minute
+        cScene.LastsDays = YW3Scene.LastsDays
+        cScene.LastsHours = YW3Scene.LastsHours
+        cScene.LastsMinutes = YW3Scene.LastsMinutes
+        For i As Integer = 1 To YW3Scene.CharCount
+            cScene.AddCharByID(YW3Scene.CharIDByIndex(i))
+        Next
+        For i As Integer = 1 To YW3Scene.LocationCount
+            cScene.AddLocationByID(YW3Scene.LocationID(i))
+        Next
+        For i As Integer = 1 To YW3Scene.ItemCount
+            cScene.AddItemByID(YW3Scene.ItemID(i))
+        Next
+        cScene.Markup = LibSpacejock.Globals.cRTF.RTFToMarkup(YW3Scene.TextRTF)
+        cScene.MarkUpdated(YW3Scene.Lastupdated)
+    End Sub
+
+    ''' <summary>
     ''' Every field is copied across, including ID, so the character keeps its old ID instead of
     ''' receiving a new one.
     ''' </summary>
@@ -62,7 +159,7 @@ Public Class clsImportYW3
 
     ''' <summary>
     ''' The chapter type is always set to Normal, whatever the source held. Scenes are attached by
-    ''' ID, walking the 1-based scene indexes from the last to the first.
+    ''' ID in their order in the chapter, so the scenes must be in the project already.
     ''' </summary>
     Private Sub TransferChapter(ByVal cProject As clsProject, ByVal YW3Chapter As clsYW3Chapter, ByVal cChapter As clsChapter)
         Try
@@ -76,7 +173,7 @@ Public Class clsImportYW3
             cChapter.Type = ChapterOrSceneType.Normal
             cChapter.Unused = YW3Chapter.Unused
 
-            For i = YW3Chapter.SceneCount To 1 Step -1
+            For i = 1 To YW3Chapter.SceneCount
                 Call AddSceneToChapter(cProject, cChapter, YW3Chapter.SceneIDByIndex(i))
             Next
         Catch ex As Exception

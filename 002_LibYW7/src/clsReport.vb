@@ -227,7 +227,7 @@ Public Class clsReport
 		SB.AppendLine(strHTMLCode)
 	End Sub
 
-	Public Sub AddCell(ByVal CellText As String, Optional ByVal TDOptions As String = "")
+	Public Sub AddCell(Optional ByVal CellText As String = "", Optional ByVal TDOptions As String = "")
 		Call OpenCell(TDOptions)
 		Call AddText(CellText)
 		Call CloseCell()

@@ -8,7 +8,7 @@ Public Class clsYW3Locations
     Inherits clsGenericYW3Base(Of clsYW3Location)
 
     Public Function LocationByID(ID As Integer) As clsYW3Location
-        LocationByID = Item(ID)
+        LocationByID = ByID(ID)
     End Function
 
     ''' <summary>

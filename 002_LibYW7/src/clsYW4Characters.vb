@@ -12,7 +12,7 @@ Public Class clsYW4Characters
     Public Event Saved(ByVal ID As Integer)
 
     Public Function CharByID(ByVal ID As Integer) As clsYW4Character
-        Return Item(ID)
+        Return ByID(ID)
     End Function
 
     Public Function CharByIndex(ByVal Index As Integer) As clsYW4Character

@@ -9,7 +9,7 @@ Public Class clsYW4Items
     Inherits clsGenericYW4Base(Of clsYW4Item)
 
     Public Function ItemByID(ByVal ID As Integer) As clsYW4Item
-        Return Item(ID)
+        Return ByID(ID)
     End Function
 
     Public Function ItemByIndex(ByVal Index As Integer) As clsYW4Item

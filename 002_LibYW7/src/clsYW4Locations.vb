@@ -10,7 +10,7 @@ Public Class clsYW4Locations
     Inherits clsGenericYW4Base(Of clsYW4Location)
 
     Public Function LocationByID(ByVal ID As Integer) As clsYW4Location
-        Return Item(ID)
+        Return ByID(ID)
     End Function
 
     Public Function LocationByIndex(ByVal Index As Integer) As clsYW4Location

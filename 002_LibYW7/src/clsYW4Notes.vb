@@ -12,7 +12,7 @@ Public Class clsYW4Notes
     Public Const CloseTag As String = "</PROJECTNOTES>"
 
     Public Function NoteByID(ByVal ID As Integer) As clsYW4Note
-        Return Item(ID)
+        Return ByID(ID)
     End Function
 
     Public Function NoteByIndex(ByVal Index As Integer) As clsYW4Note

@@ -24,6 +24,63 @@ Public Enum eRecord
     AllItems = 12
     AllChars = 13
     None = 99
+
+    ' Other names the callers use for the same kinds.
+    Project = eProject
+    __not_set__ = eProject
+    Chapter = eChapter
+    Chapters = eChapter
+    erChapter = eChapter
+    ycChapter = eChapter
+    Character = eCharacter
+    Characters = eCharacter
+    [Char] = eCharacter
+    Chars = eCharacter
+    CharacterProject = eCharacter
+    PrefixedCharacter = eCharacter
+    erSceneCharLink = eCharacter
+    ycCharacter = eCharacter
+    Scene = eScene
+    Scenes = eScene
+    erScene = eScene
+    ycScene = eScene
+    Note = eNote
+    Notes = eNote
+    ProjectNote = eNote
+    Location = eLocation
+    Locations = eLocation
+    Loc = eLocation
+    Locs = eLocation
+    WorldBuildingProject = eLocation
+    erSceneLocLink = eLocation
+    Item = eItem
+    Items = eItem
+    ItemProject = eItem
+    PrefixedItem = eItem
+    erSceneItemLink = eItem
+    ChapterScene = ScenesInChapter
+    ' No drag under way: the value the forms reset DraggingWhat to, which a file dropped from
+    ' outside the program also finds.
+    WC = None
+    undefined = None
+    erExternal = None
+
+    ' Kinds of their own. A record dragged from a full list onto a scene's list is linked to the
+    ' scene (Contains); dragged back as a plain kind, it is unlinked.
+    CharacterContains = 20
+    CharacterAssigned = CharacterContains
+    erCharacter = CharacterContains
+    LocationContains = 21
+    LocationAssigned = LocationContains
+    erLocation = LocationContains
+    ItemContains = 22
+    ItemAssigned = ItemContains
+    erItem = ItemContains
+    UnusedChar = 23
+    UnusedLoc = 24
+    UnusedItem = 25
+    ViewpointCharacter = 26
+    Outline = 27
 End Enum
 
 Public Enum ChapterOrSceneType
@@ -34,6 +91,7 @@ Public Enum ChapterOrSceneType
     Normal = 0
     Note = 1
     Todo = 2
+    Notes = Note
 End Enum
 
 Public Enum eDidWhat
@@ -42,6 +100,17 @@ Public Enum eDidWhat
     Removed
     Changed
     Closed
+    ' Other names the callers use for the same notices.
+    Created = Added
+    AddedNew = Added
+    Deleted = Removed
+    DataChanged = Changed
+    Edited = Changed
+    ' Notices of their own.
+    Refreshed = 5
+    titleChanged = 6
+    inserted = 7
+    moved = 8
 End Enum
 
 Public Enum eCopyWhat
@@ -51,11 +120,18 @@ Public Enum eCopyWhat
     Selected = 1
     Chapters
     All
+    Scene = Selected
+    SelectedScenes = Selected
+    Chapter = Chapters
+    SelectedChapters = Chapters
+    Project = All
 End Enum
 
 Public Enum eCopyWhere
     Titles = 1
     Description
+    Title = Titles
+    Summary = Description
 End Enum
 
 ''' <summary>

@@ -52,7 +52,7 @@ Public Module modImportExportCharLocItems
             Dim IDOrig As Integer = P.cChars.Count()
             Dim s As String = cFile.ReadUnicodeForcedF(Filename)
 
-            P.cChars.UpdateFromXML(s, True)
+            P.cChars.UpdateFromXML(s, True, True)
 
             For i As Integer = IDOrig + 1 To P.cChars.Count
                 P.RaiseAdded(eRecord.eCharacter, P.cChars.IDFromIndex(i))
@@ -70,7 +70,7 @@ Public Module modImportExportCharLocItems
             Dim IDOrig As Integer = P.cLocations.Count()
             Dim s As String = cFile.ReadUnicodeForcedF(Filename)
 
-            P.cLocations.UpdateFromXML(s, True)
+            P.cLocations.UpdateFromXML(s, True, True)
 
             ' Uses the same count-based detection as ImportCharacters: only records at indexes
             ' after the old count raise Added.
@@ -89,7 +89,7 @@ Public Module modImportExportCharLocItems
             Dim IDOrig As Integer = P.cItems.Count()
             Dim s As String = cFile.ReadUnicodeForcedF(Filename)
 
-            P.cItems.UpdateFromXML(s, True)
+            P.cItems.UpdateFromXML(s, True, True)
 
             ' Added is raised only for indexes after the pre-import count.
             For i As Integer = IDOrig + 1 To P.cItems.Count

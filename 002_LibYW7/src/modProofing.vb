@@ -24,7 +24,7 @@ Public Module modProofing
         Try
 
             'Step 1 - ensure there is at least one scene
-            Dim i As Integer = strMarkup.IndexOf("[ScID:", modGlobals.IgnoreCase)
+            Dim i As Integer = strMarkup.IndexOf("[ScID:", IgnoreCase)
             If i <= 0 Then
                 cLog.AddAction("Error in RTF - no scene IDs present. You can only import chapters created with 'Export Chapter', and they must be from the current project.")
                 Throw New Exception("Error in RTF - no scene IDs present. You can only import chapters created with 'Export Chapter', and they must be from the current project.")
@@ -51,7 +51,7 @@ Public Module modProofing
 
                             'Step 3 is to find the last closing ScID to know what the markup is
                             i = j
-                            j = strMarkup.IndexOf("[/ScID]", i, modGlobals.IgnoreCase)
+                            j = strMarkup.IndexOf("[/ScID]", i, IgnoreCase)
                             If j <= 0 Then Throw New Exception("Closing scene tag not found in imported chapters file. Cannot import content for " & Sc.Title)
 
                             Dim strScMarkup As String = strMarkup.Substring(i + 1, j - i - 1)
@@ -82,7 +82,7 @@ Public Module modProofing
                 End If
 
                 'Step 4 is to look for the next opening scene ID
-                i = strMarkup.IndexOf("[ScID:", j, modGlobals.IgnoreCase)
+                i = strMarkup.IndexOf("[ScID:", j, IgnoreCase)
 
             Loop	'next proofed scene.
 

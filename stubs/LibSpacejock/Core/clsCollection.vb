@@ -20,8 +20,8 @@ Namespace LibSpacejock
 
         ''' <summary>
         ''' Adds Item with an optional Key, placed before or after the item named by Before or After
-        ''' (a 1-based index or a key); else at the end. False when the key is already used or the
-        ''' position does not exist.
+        ''' (a 1-based index or a key); else at the end. Returns True; like VB's Collection it throws
+        ''' when the key is already used or the position does not exist.
         ''' </summary>
         Public Function Add(ByVal Item As T, Optional ByVal Key As Object = Nothing, Optional ByVal Before As Object = Nothing, Optional ByVal After As Object = Nothing) As Boolean
             Dim sKey As String = Nothing
@@ -29,16 +29,16 @@ Namespace LibSpacejock
                 sKey = CStr(Key)
                 If sKey = "" Then sKey = Nothing
             End If
-            If sKey IsNot Nothing AndAlso mKeyed.ContainsKey(sKey) Then Return False
+            If sKey IsNot Nothing AndAlso mKeyed.ContainsKey(sKey) Then Throw New ArgumentException("Key is already in the collection: " & sKey)
 
             Dim Pos As Integer = mItems.Count
             If Before IsNot Nothing Then
                 Dim i As Integer = PositionOf(Before)
-                If i < 0 Then Return False
+                If i < 0 Then Throw New ArgumentException("No item at the position given by Before")
                 Pos = i
             ElseIf After IsNot Nothing Then
                 Dim i As Integer = PositionOf(After)
-                If i < 0 Then Return False
+                If i < 0 Then Throw New ArgumentException("No item at the position given by After")
                 Pos = i + 1
             End If
 

@@ -1,0 +1,235 @@
+' Replacement for the maker's support library (stubs/LibSpacejock): the global UI service objects of LibSpacejockWin.Globals.
+'
+' Name resolution (checked with the VB compiler): the core globals (cLog, cFile, cLang, cSettings, cXML, cText, cHTML,
+' cRTF) are declared once, in LibSpacejock.Globals.modGlobals. The UI globals live in the module modGlobalsWin, so a file
+' that imports the namespace LibSpacejockWin.Globals (at file or project level) reaches them unqualified. The name
+' LibSpacejockWin.Globals.modGlobals is a class, not a module: its Shared members are not promoted to the namespace, so a
+' file that imports both Globals namespaces sees each core name once, while the qualified calls
+' (LibSpacejockWin.Globals.modGlobals.cLog ...) and files that import the class itself still reach them.
+Namespace LibSpacejockWin.Globals
+
+    Public Module modGlobalsWin
+        Public cSettingsW As New LibSpacejockWin.clsSettingsW
+        Public cUIFont As New LibSpacejockWin.clsUIFont
+        Public cFormFont As New LibSpacejockWin.clsFormFont
+        Public cSpell As New LibSpacejockWin.clsSpell
+        Public cTextDirection As New LibSpacejockWin.clsTextDirection
+        Public cCol As New LibSpacejockWin.clsCollectionSubs
+        Public cCombo As New LibSpacejockWin.clsComboSubs
+        Public cFileSel As New LibSpacejockWin.clsFileSel
+        Public cMenuSubs As New LibSpacejockWin.clsMenuSubs
+        Public cSpecialFolders As New LibSpacejockWin.clsSpecialFolders
+        Public cHelp As New LibSpacejockWin.clsHelp
+        Public cGetDate As New LibSpacejockWin.clsGetDate
+        Public cGetTime As New LibSpacejockWin.clsGetTime
+        Public cSounds As New LibSpacejockWin.clsSounds
+        Public cFonts As New LibSpacejockWin.clsFonts
+        Public cOSInfo As New LibSpacejockWin.clsOSInfo
+        Public cWWW As New LibSpacejockWin.clsWWW
+        Public cDecrypt As New LibSpacejockWin.clsDecrypt
+        Public cSMTPServers As New LibSpacejockWin.clsSMTPServers
+
+        ''' <summary>
+        ''' The editor's highlight colours: the settings HighlightColour1, HighlightColour2 ... (as the highlight colour
+        ''' dialog stores them), read afresh on each call; a standard set while none is stored.
+        ''' </summary>
+        Public ReadOnly Property HighlightColors As Color()
+            Get
+                Dim Result As New List(Of Color)
+                Dim i As Integer = 1
+                Do
+                    Dim c As Color = LibSpacejock.Globals.modGlobals.cSettings.sGet("HighlightColour" & i, Color.Empty)
+                    If c.IsEmpty Then Exit Do
+                    Result.Add(c)
+                    i += 1
+                Loop
+                If Result.Count = 0 Then
+                    Return New Color() {Color.Yellow, Color.LightGreen, Color.Cyan, Color.Pink, Color.Orange}
+                End If
+                Return Result.ToArray
+            End Get
+        End Property
+    End Module
+
+    ''' <summary>
+    ''' Qualified access to the globals (LibSpacejockWin.Globals.modGlobals.cLog ...) and, for files that import this
+    ''' class, unqualified access. Each member is the same object as the global of the same name.
+    ''' </summary>
+    ''' <summary>
+    ''' Qualified access to the globals (LibSpacejockWin.Globals.modGlobals.cLog ...) and, for files that import this
+    ''' class, unqualified access. Each member is the global of the same name.
+    ''' </summary>
+    Public NotInheritable Class modGlobals
+        Private Sub New()
+        End Sub
+
+        Public Shared ReadOnly Property cLog As LibSpacejock.clsLog
+            Get
+                Return LibSpacejock.Globals.modGlobals.cLog
+            End Get
+        End Property
+
+        Public Shared ReadOnly Property cFile As LibSpacejock.clsFile
+            Get
+                Return LibSpacejock.Globals.modGlobals.cFile
+            End Get
+        End Property
+
+        Public Shared ReadOnly Property cLang As LibSpacejock.clsLang
+            Get
+                Return LibSpacejock.Globals.modGlobals.cLang
+            End Get
+        End Property
+
+        Public Shared ReadOnly Property cSettings As LibSpacejock.clsSettings
+            Get
+                Return LibSpacejock.Globals.modGlobals.cSettings
+            End Get
+        End Property
+
+        Public Shared ReadOnly Property cXML As LibSpacejock.clsXML
+            Get
+                Return LibSpacejock.Globals.modGlobals.cXML
+            End Get
+        End Property
+
+        Public Shared ReadOnly Property cText As LibSpacejock.clsText
+            Get
+                Return LibSpacejock.Globals.modGlobals.cText
+            End Get
+        End Property
+
+        Public Shared ReadOnly Property cHTML As LibSpacejock.clsHTML
+            Get
+                Return LibSpacejock.Globals.modGlobals.cHTML
+            End Get
+        End Property
+
+        Public Shared ReadOnly Property cRTF As LibSpacejock.clsRTF
+            Get
+                Return LibSpacejock.Globals.modGlobals.cRTF
+            End Get
+        End Property
+
+        Public Shared ReadOnly Property cSettingsW As LibSpacejockWin.clsSettingsW
+            Get
+                Return modGlobalsWin.cSettingsW
+            End Get
+        End Property
+
+        Public Shared ReadOnly Property cUIFont As LibSpacejockWin.clsUIFont
+            Get
+                Return modGlobalsWin.cUIFont
+            End Get
+        End Property
+
+        Public Shared ReadOnly Property cFormFont As LibSpacejockWin.clsFormFont
+            Get
+                Return modGlobalsWin.cFormFont
+            End Get
+        End Property
+
+        Public Shared ReadOnly Property cSpell As LibSpacejockWin.clsSpell
+            Get
+                Return modGlobalsWin.cSpell
+            End Get
+        End Property
+
+        Public Shared ReadOnly Property cTextDirection As LibSpacejockWin.clsTextDirection
+            Get
+                Return modGlobalsWin.cTextDirection
+            End Get
+        End Property
+
+        Public Shared ReadOnly Property cCol As LibSpacejockWin.clsCollectionSubs
+            Get
+                Return modGlobalsWin.cCol
+            End Get
+        End Property
+
+        Public Shared ReadOnly Property cCombo As LibSpacejockWin.clsComboSubs
+            Get
+                Return modGlobalsWin.cCombo
+            End Get
+        End Property
+
+        Public Shared ReadOnly Property cFileSel As LibSpacejockWin.clsFileSel
+            Get
+                Return modGlobalsWin.cFileSel
+            End Get
+        End Property
+
+        Public Shared ReadOnly Property cMenuSubs As LibSpacejockWin.clsMenuSubs
+            Get
+                Return modGlobalsWin.cMenuSubs
+            End Get
+        End Property
+
+        Public Shared ReadOnly Property cSpecialFolders As LibSpacejockWin.clsSpecialFolders
+            Get
+                Return modGlobalsWin.cSpecialFolders
+            End Get
+        End Property
+
+        Public Shared ReadOnly Property cHelp As LibSpacejockWin.clsHelp
+            Get
+                Return modGlobalsWin.cHelp
+            End Get
+        End Property
+
+        Public Shared ReadOnly Property cGetDate As LibSpacejockWin.clsGetDate
+            Get
+                Return modGlobalsWin.cGetDate
+            End Get
+        End Property
+
+        Public Shared ReadOnly Property cGetTime As LibSpacejockWin.clsGetTime
+            Get
+                Return modGlobalsWin.cGetTime
+            End Get
+        End Property
+
+        Public Shared ReadOnly Property cSounds As LibSpacejockWin.clsSounds
+            Get
+                Return modGlobalsWin.cSounds
+            End Get
+        End Property
+
+        Public Shared ReadOnly Property cFonts As LibSpacejockWin.clsFonts
+            Get
+                Return modGlobalsWin.cFonts
+            End Get
+        End Property
+
+        Public Shared ReadOnly Property cOSInfo As LibSpacejockWin.clsOSInfo
+            Get
+                Return modGlobalsWin.cOSInfo
+            End Get
+        End Property
+
+        Public Shared ReadOnly Property cWWW As LibSpacejockWin.clsWWW
+            Get
+                Return modGlobalsWin.cWWW
+            End Get
+        End Property
+
+        Public Shared ReadOnly Property cDecrypt As LibSpacejockWin.clsDecrypt
+            Get
+                Return modGlobalsWin.cDecrypt
+            End Get
+        End Property
+
+        Public Shared ReadOnly Property cSMTPServers As LibSpacejockWin.clsSMTPServers
+            Get
+                Return modGlobalsWin.cSMTPServers
+            End Get
+        End Property
+
+        Public Shared ReadOnly Property HighlightColors As Color()
+            Get
+                Return modGlobalsWin.HighlightColors
+            End Get
+        End Property
+    End Class
+
+End Namespace

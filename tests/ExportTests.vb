@@ -3,9 +3,10 @@ Imports LibSpacejock.Globals
 
 ''' <summary>
 ''' A small project, built once through clsProject, that every export test reads from. The files
-''' the exports open afterwards go to a stand-in xdg-open that only records its argument.
+''' and folders the exports open afterwards go to a stand-in xdg-open that only records its argument.
 ''' </summary>
 Public Class ExportProject
+    Implements IDisposable
     Public P As New clsProject
     Public Folder As String
     Public Ch1, Ch2, Sc1, Sc2, Sc3, CharID, LocID, ItemID As Integer
@@ -30,8 +31,7 @@ Public Class ExportProject
         LocID = P.AddNewLocation(False) : P.LocationByID(LocID).Title = "Quay Street"
         P.LocationByID(LocID).DescText = "A wet cobbled lane."
         ItemID = P.AddNewItem(False) : P.ItemByID(ItemID).Title = "Brass Lantern"
-        Dim N As New clsNote With {.Title = "Research", .DescText = "Tide tables for March."}
-        P.AddNote(N)
+        P.AddNote(New clsNote With {.Title = "Research", .DescText = "Tide tables for March."})
 
         Ch1 = P.AddNewChapter() : P.ChapterByID(Ch1).Title = "Chapter One"
         Ch2 = P.AddNewChapter() : P.ChapterByID(Ch2).Title = "Chapter Two"
@@ -53,7 +53,7 @@ Public Class ExportProject
         Return Sc.ID
     End Function
 
-    ''' <summary>Options for the whole project, as frmPickChapters hands them on.</summary>
+    ''' <summary>Both chapters picked, as frmPickChapters hands them on.</summary>
     Public Function AllChapters() As clsPickOpts
         Dim O As New clsPickOpts
         O.colPickedChIDs.Add(Ch1, CStr(Ch1))
@@ -61,10 +61,22 @@ Public Class ExportProject
         Return O
     End Function
 
-    Public Function Opened() As String
+    ''' <summary>True once the stand-in opener has been asked to open Target (it runs on its own).</summary>
+    Public Function Opened(Target As String) As Boolean
         Dim F As String = Path.Combine(Folder, "opened.txt")
-        Return If(File.Exists(F), File.ReadAllText(F), "")
+        For I As Integer = 1 To 50
+            If File.Exists(F) AndAlso File.ReadAllLines(F).Contains(Target) Then Return True
+            Threading.Thread.Sleep(100)
+        Next
+        Return False
     End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Try
+            Directory.Delete(Folder, True)
+        Catch
+        End Try
+    End Sub
 End Class
 
 Public Class ExportTests
@@ -77,11 +89,13 @@ Public Class ExportTests
         P = Fixture.P
     End Sub
 
+    Private Shared ReadOnly NL As String = Environment.NewLine
+
     Private Function Exported(Name As String) As String
         Return Path.Combine(P.ExportFolder, Name)
     End Function
 
-    ''' <summary>The text and the bold/italic words of an RTF file, as a RichTextBox reads it.</summary>
+    ''' <summary>The text and the bold and italic characters of an RTF file, as a RichTextBox reads it.</summary>
     Private Function ReadRtf(FileName As String, ByRef Bold As String, ByRef Italic As String) As String
         Using R As New Windows.Forms.RichTextBox
             R.Rtf = File.ReadAllText(FileName, Text.Encoding.GetEncoding(1252))
@@ -93,6 +107,25 @@ Public Class ExportTests
             Next
             Return R.Text
         End Using
+    End Function
+
+    ''' <summary>word/document.xml of a .docx, after checking the package parts a word processor needs.</summary>
+    Private Function DocxBody(FileName As String) As String
+        Using Z As ZipArchive = ZipFile.OpenRead(FileName)
+            Assert.NotNull(Z.GetEntry("[Content_Types].xml"))
+            Assert.NotNull(Z.GetEntry("_rels/.rels"))
+            Using R As New StreamReader(Z.GetEntry("word/document.xml").Open)
+                Return R.ReadToEnd
+            End Using
+        End Using
+    End Function
+
+    ''' <summary>The text of the runs of a WordprocessingML body whose run properties hold Prop (b, i).</summary>
+    Private Function RunsWith(Body As String, Prop As String) As String
+        Dim W As Xml.Linq.XNamespace = "http://schemas.openxmlformats.org/wordprocessingml/2006/main"
+        Return String.Concat(From R In Xml.Linq.XDocument.Parse(Body).Descendants(W + "r")
+                             Where R.Element(W + "rPr") IsNot Nothing AndAlso R.Element(W + "rPr").Element(W + Prop) IsNot Nothing
+                             Select String.Concat(R.Elements(W + "t").Select(Function(T) T.Value)))
     End Function
 
     <Fact>
@@ -113,6 +146,238 @@ Public Class ExportTests
         T = ReadRtf(Exported("Chapter One.rtf"), B, I)
         Assert.Contains("The boat came in at dusk.", T) : Assert.DoesNotContain("She left", T)
         Assert.Contains("She left early", ReadRtf(Exported("Chapter Two.rtf"), B, I))
-        Assert.Contains(P.ExportFolder, X.Opened())
+        Assert.True(X.Opened(P.ExportFolder))
+    End Sub
+
+    <Fact>
+    Public Sub J18_Docx()
+        Dim O = X.AllChapters()
+        O.ExportFilename = Exported("Exported Project.docx")
+        Call New clsExportToDocX().ExportToDocX(P, O)
+        Dim Body As String = DocxBody(O.ExportFilename)
+        For Each S In {"Chapter One", "Chapter Two", "came in at", "Rain fell on Quay Street all night.", "with the lantern."}
+            Assert.Contains(S, Body)
+        Next
+        Assert.Contains("boat", RunsWith(Body, "b")) : Assert.Contains("early", RunsWith(Body, "b"))
+        Assert.Equal("dusk", RunsWith(Body, "i"))
+    End Sub
+
+    <Fact>
+    Public Sub J19_SelectedChapters()
+        ' To DocX: the selected chapter only, into ExportedChapters.docx.
+        Dim O As New clsPickOpts With {.SceneTextOnly = True, .ExportFilename = Exported("ExportedChapters.docx")}
+        O.colPickedChIDs.Add(X.Ch2)
+        Call New clsExportToDocX().ExportToDocX(P, O)
+        Dim Body As String = DocxBody(O.ExportFilename)
+        Assert.Contains("Chapter Two", Body) : Assert.Contains("with the lantern.", Body)
+        Assert.DoesNotContain("Chapter One", Body) : Assert.DoesNotContain("boat", Body)
+        ' To RTF, as frmMain builds it: clsParseScene's markup through cRTF into a RichTextBox.
+        Dim Markup As String = New clsParseScene(P).MarkupWithParsedVars(P.SceneByID(X.Sc3), New clsCollection(Of String), eFinalExportType.Rtf, "")
+        Assert.Equal("She left [b]early[/b] with the lantern.", Markup)
+        File.WriteAllText(Exported("Chapter Two.rtf"), ReformatRTFParaF(cRTF, cRTF.MarkupToRTF(Markup)), Text.Encoding.GetEncoding(1252))
+        Dim B As String = "", I As String = ""
+        Assert.Equal("She left early with the lantern.", ReadRtf(Exported("Chapter Two.rtf"), B, I).Trim)
+        Assert.Equal("early", B)
+    End Sub
+
+    <Fact>
+    Public Sub J20_Html()
+        Dim O = X.AllChapters()
+        O.ExportFilename = Exported("Exported Project.html")
+        Call New clsExportToHTML().ExportToHTML(P, O)
+        Dim H As String = File.ReadAllText(O.ExportFilename)
+        Assert.StartsWith("<html><head>", H) : Assert.Contains("<style", H) : Assert.Contains("</body></html>", H)
+        Assert.Contains("<b>Chapter One</b>", H) : Assert.Contains("<b>Chapter Two</b>", H)
+        Assert.Contains("The <b>boat</b> came in at <i>dusk</i>.", H)
+        Assert.Contains("Rain fell on Quay Street all night.", H)
+        Assert.Contains("<center>* * *</center>", H)
+        Assert.True(H.IndexOf("Chapter One") < H.IndexOf("boat") And H.IndexOf("boat") < H.IndexOf("Chapter Two"))
+        Assert.True(X.Opened(O.ExportFilename))
+    End Sub
+
+    <Fact>
+    Public Sub J21_PlainText()
+        Dim O = X.AllChapters()
+        O.ExportFilename = Exported("Exported Project.txt")
+        Call New clsExportToText().ExportToText(P, O)
+        Dim T As String = File.ReadAllText(O.ExportFilename)
+        Assert.Contains("[center]*Chapter One*", T) : Assert.Contains("[center]*Chapter Two*", T)
+        Assert.Contains("The boat came in at dusk.", T) : Assert.Contains("She left early with the lantern.", T)
+        Assert.DoesNotContain("[b]", T)
+
+        Call New clsExportIndividualScenesToText().ExportToText(P)
+        Assert.Equal("The boat came in at dusk.", File.ReadAllText(Exported("Exp_Ch" & X.Ch1 & "_Sc" & X.Sc1 & ".txt")).Trim)
+        Assert.Equal("Rain fell on Quay Street all night.", File.ReadAllText(Exported("Exp_Ch" & X.Ch1 & "_Sc" & X.Sc2 & ".txt")).Trim)
+        Assert.Equal("She left early with the lantern.", File.ReadAllText(Exported("Exp_Ch" & X.Ch2 & "_Sc" & X.Sc3 & ".txt")).Trim)
+    End Sub
+
+    <Fact>
+    Public Sub J22_Latex()
+        File.WriteAllText(Path.Combine(P.ProjectPath, "Classic.tex"), "\documentclass{book}" & vbCrLf & "\usepackage[normalem]{ulem}" & vbCrLf)
+        ' The profile as frmLatexProfile.FormToData writes it.
+        SaveLatexExporter(P, "<Title>Classic</Title>" & vbCrLf & "<ISBNVar></ISBNVar>" & vbCrLf & "<PubVar></PubVar>" & vbCrLf & "<LatexFile>Classic.tex</LatexFile>" & vbCrLf & "<Tags></Tags>" & vbCrLf)
+        Assert.Contains("<LatexFile>Classic.tex</LatexFile>", ReadLatexExporter(P, "Classic"))
+        Dim O = X.AllChapters()
+        O.SelectedLatexProfile = "Classic"
+        Dim FName As String = New clsExportToLaTeX().Export(P, O)
+        Assert.Equal(Path.Combine(P.LatexFolder, "Harbour (Classic).tex"), FName)
+        Dim T As String = File.ReadAllText(FName)
+        Assert.StartsWith("\documentclass{book}", T.TrimStart(ChrW(&HFEFF)))
+        For Each S In {"\title{Harbour Lights}", "\author{Ann Author}", "\begin{document}", "\chapter{Chapter One}", "\chapter{Chapter Two}",
+                       "The \textbf{boat} came in at {\itshape dusk}.\par", "\begin{center}\#\end{center}", "She left \textbf{early} with the lantern.\par", "\end{document}"}
+            Assert.Contains(S, T)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub J23_Ebook()
+        ' The exporter profile as frmMobiEpub saves it.
+        Dim Exporter As New clsSettings
+        Exporter.sSet("Title", "Harbour Lights") : Exporter.sSet("Author", "Ann Author")
+        Exporter.sSet("ExportToEpub", True) : Exporter.sSet("ExportToMobi", False)
+        Exporter.sSet("Language", "en") : Exporter.sSet("PubDate", New Date(2024, 3, 1))
+        Exporter.SaveSettings(clsEpub.CreateFilenameFromExportName(P.EBKFolder, "Tablet"))
+        ' Calibre's folder, as frmMobiEpub stores it; an empty stand-in where Calibre is not installed.
+        Dim Calibre As String = "/usr/bin"
+        If Not File.Exists("/usr/bin/ebook-convert") Then
+            Calibre = Path.Combine(X.Folder, "bin")
+            File.WriteAllText(Path.Combine(Calibre, "ebook-convert"), "")
+        End If
+        cSettings.sSet("CalibrePath", Calibre)
+
+        Dim Settings As New clsEbookExportSettings
+        Dim O As New clsPickOpts With {.EnableAllPresets = True}
+        O.ApplySettings(P, Settings, "Tablet")
+        Dim Scripts As New List(Of String)
+        Dim E As New clsExportToEbook
+        AddHandler E.RunBat, Sub(Bat) Scripts.Add(Bat)
+        Assert.True(E.ExportToEbook(P, Settings, O, "Tablet", X.Folder))
+
+        Dim H As String = File.ReadAllText(Exported("Harbour.html"))
+        Assert.Contains("<TITLE>Harbour Lights by Ann Author</TITLE>", H)
+        Assert.Contains("<p class='chapter'>Chapter One</p>", H) : Assert.Contains("<p class='chapter'>Chapter Two</p>", H)
+        Assert.Contains("The <b>boat</b> came in at <i>dusk</i>.", H)
+        Assert.Contains("She left <b>early</b> with the lantern.", H)
+        Assert.Contains("She left", File.ReadAllText(Exported("Harbour_epub.html")))
+
+        Assert.Equal({Path.Combine(P.TempFolder, "ConvertToEpub.sh")}, Scripts.ToArray)
+        Dim Script As String = File.ReadAllText(Scripts(0))
+        Dim Epub As String = Exported("Harbour [" & Format(Now, "yyyy-MM-dd") & "].epub")
+        Assert.StartsWith(Path.Combine(Calibre, "ebook-convert") & " " & cFile.EscapeUnixFile(Exported("Harbour_epub.html")) & " " & cFile.EscapeUnixFile(Epub), Script)
+        Assert.Contains("--title='Harbour Lights'", Script) : Assert.Contains("--authors='Ann Author'", Script)
+        If Calibre = "/usr/bin" Then
+            ' Run as frmMain's EbookBatchRunner runs it.
+            cFile.RunFileWithWait(Scripts(0), "")
+            Using Z As ZipArchive = ZipFile.OpenRead(Epub)
+                Dim All As String = String.Concat(From F In Z.Entries Where F.Name.EndsWith("html") Select New StreamReader(F.Open).ReadToEnd)
+                Assert.Contains("came in at", All) : Assert.Contains("with the lantern.", All)
+            End Using
+        End If
+    End Sub
+
+    <Fact>
+    Public Sub J24_Presets()
+        Dim Preset As New clsExport With {.Title = "Part Two", .ExporterFilename = "PartTwo"}
+        Preset.AddChID(X.Ch2)
+        AddExport(P, Preset)
+        Assert.Equal({X.Ch2}, ReadCustomExport(P, "Part Two").Cast(Of Integer).ToArray)
+        Assert.Equal("PartTwo", ReadCustomExportFilename(P, "Part Two"))
+        Try
+            Call New clsExportToRTFNew().ExportToRTF(P, New clsPickOpts With {.UseAllPresets = True})
+            Dim B As String = "", I As String = ""
+            Dim T As String = ReadRtf(Exported("PartTwo.rtf"), B, I)
+            Assert.Contains("She left early", T) : Assert.DoesNotContain("boat", T)
+            Call New clsExportToDocX().ExportToDocX(P, New clsPickOpts With {.UseAllPresets = True})
+            Assert.Contains("with the lantern.", DocxBody(Exported("PartTwo.docx")))
+        Finally
+            Assert.True(DeleteCustomExport(P, "Part Two"))
+        End Try
+        Assert.Equal(0, P.cExports.Count)
+    End Sub
+
+    <Fact>
+    Public Sub J25_Nano()
+        Dim Ex = Assert.ThrowsAny(Of Exception)(Sub() ExportNano(P, X.AllChapters()))
+        Dim FName As String = Path.Combine(P.ProjectPath, "Exported Nano Text.txt")
+        Assert.Contains(FName, Ex.Message)
+        Dim T As String = File.ReadAllText(FName)
+        Assert.Contains("Nnn nnnn nnnn nn nn nnnn.", T)
+        Assert.Contains("Nnnn nnnn nn Nnnn Nnnnnn nnn nnnnn.", T)
+        Assert.Contains("Nnn nnnn nnnnn nnnn nnn nnnnnnn.", T)
+    End Sub
+
+    <Fact>
+    Public Sub J26_Outline_Synopsis_Descriptions_Timeline()
+        ExportOutline(P)
+        Dim T As String = File.ReadAllText(Path.Combine(P.ProjectPath, "auto_outline.txt"))
+        Assert.Contains("[chapter] Chapter One." & NL & "[scene] Arrival." & NL & "Mara lands.", T)
+        Assert.Contains("[chapter] Chapter Two." & NL & "[scene] Departure." & NL & "Mara leaves.", T)
+
+        Dim FName As String = SaveSynopsis(P, X.AllChapters())
+        T = File.ReadAllText(FName)
+        Assert.StartsWith("Harbour Lights synopsis", T.TrimStart(ChrW(&HFEFF)))
+        Assert.Contains("  1.1 Mara lands.", T) : Assert.Contains("  1.2 The storm breaks.", T) : Assert.Contains("  2.1 Mara leaves.", T)
+
+        FName = ExportDescriptionsByChapter(P, X.AllChapters())
+        Assert.Equal(Exported("Auto_Descriptions.txt"), FName)
+        T = File.ReadAllText(FName)
+        Assert.Contains("Chapter One" & vbCrLf & NL & "Arrival" & vbCrLf & NL & "Storm", T)
+        Assert.Contains("Chapter Two" & vbCrLf & NL & "Departure", T)
+
+        Dim Chars As New clsCollection(Of Integer)
+        Chars.Add(X.CharID)
+        ExportTimeline(P, Chars)
+        T = File.ReadAllText(Path.Combine(P.ProjectPath, "Timeline.html"))
+        Assert.Contains("<B>Mara Quill</b>", T)
+        Assert.Contains("<td>Mara lands.</td>", T) : Assert.Contains("<td>Mara leaves.</td>", T)
+        Assert.DoesNotContain("The storm breaks.", T)
+    End Sub
+
+    <Fact>
+    Public Sub J27_CharsLocationsItems_Xml_And_Notes()
+        Dim Other As New clsProject
+        Dim FChar As String = Exported("ExportedCharacters.xml"), FLoc As String = Exported("ExportedLocations.xml"), FItem As String = Exported("ExportedItems.xml")
+        Assert.True(ExportCharacters(P, FChar)) : Assert.True(ExportLocations(P, FLoc)) : Assert.True(ExportItems(P, FItem))
+        ImportCharacters(Other, FChar) : ImportLocations(Other, FLoc) : ImportItems(Other, FItem)
+        Assert.Equal({"Mara Quill"}, Other.CharsAsList.Select(Function(C) C.Title).ToArray)
+        Assert.Equal({"Quay Street"}, Other.LocationsAsList.Select(Function(C) C.Title).ToArray)
+        Assert.Equal("A wet cobbled lane.", Other.LocationsAsList(0).DescText)
+        Assert.Equal({"Brass Lantern"}, Other.ItemsAsList.Select(Function(C) C.Title).ToArray)
+
+        Dim Ex = Assert.ThrowsAny(Of Exception)(Sub() Call New clsExportNotes().Export(P))
+        Dim FName As String = Exported("auto_project_notes.txt")
+        Assert.Equal("Notes saved to " & FName, Ex.Message)
+        Assert.Equal("Research" & NL & "Tide tables for March." & NL, File.ReadAllText(FName))
+    End Sub
+
+    <Fact>
+    Public Sub J28_SelectedScenes_AsProject()
+        ' The steps of frmMain's "Export selected scenes", with the third scene selected.
+        Dim FName As String = Exported("ExportedScenes_007.yw7")
+        Dim Exp As New clsProject
+        Exp.FileWithPath = FName
+        Exp.LoadProjectFromXML(Exp.ProjectPath(), P.EntireProjectAsXML())
+        Assert.True(Exp.CriticalSave)
+        For I As Integer = Exp.ChapterCount To 1 Step -1
+            Exp.RemoveChapterOnlyByID(Exp.Chapters.ByIndex(I).ID)
+        Next
+        For I As Integer = Exp.SceneCount To 1 Step -1
+            If Exp.Scenes.SceneByIndex(I).ID <> X.Sc3 Then Exp.DeleteSceneByID(Exp.Scenes.SceneByIndex(I).ID)
+        Next
+        For I As Integer = Exp.LocationCount To 1 Step -1
+            Exp.DeleteLocationByID(Exp.Locations.ByIndex(I).ID)
+        Next
+        For I As Integer = Exp.ItemCount To 1 Step -1
+            Exp.DeleteItemByID(Exp.Items.ByIndex(I).ID)
+        Next
+        Exp.ClearWordLogs()
+        Assert.True(Exp.CriticalSave)
+
+        ' Read back as Append (J14) loads the second project.
+        Dim Back As New clsProject
+        Assert.True(Back.LoadProjV7(FName))
+        Assert.Equal("She left [b]early[/b] with the lantern.", Back.SceneByID(X.Sc3).Markup)
+        Assert.Equal("Mara Quill", Back.CharByID(Back.SceneByID(X.Sc3).ViewPointID).Title)
+        Assert.Equal(0, Back.LocationCount) : Assert.Equal(0, Back.ItemCount)
     End Sub
 End Class

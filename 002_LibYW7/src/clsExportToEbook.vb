@@ -664,7 +664,8 @@ Public Class clsExportToEbook
             If cFile.FileOnly(strCoverFile) = strCoverFile Then
                 strCoverFile = Path.Combine(cProject.ProjectPath, strCoverFile)
             End If
-            SB.Append("--cover=" & QuoteArg(strCoverFile) & " ")
+            ' With no cover set, the line above gives the project folder, which the converter cannot read as a cover.
+            If cExporter.sGet("CoverFile", "") <> "" Then SB.Append("--cover=" & QuoteArg(strCoverFile) & " ")
 
             SB.Append("--language=" & QuoteArg(cExporter.sGet("Language", "English")) & " ")
             SB.Append("--series=" & QuoteArg(cExporter.sGet("SeriesName", "")) & " ")
@@ -729,7 +730,7 @@ Public Class clsExportToEbook
 
                 If DoEpubCheck Then
                     ' from https://github.com/IDPF/epubcheck/releases/tag/v3.0
-                    strEpubBat = strEpubBat & "java.exe -jar " & QuoteArg(EpubCheckFile) & " " & QuoteArg(OutputEpubFile) & vbCrLf
+                    strEpubBat = strEpubBat & If(App.IsWindows, "java.exe", "java") & " -jar " & QuoteArg(EpubCheckFile) & " " & QuoteArg(OutputEpubFile) & Environment.NewLine
                     strEpubBat = strEpubBat & "pause" & vbCrLf
                 End If
 

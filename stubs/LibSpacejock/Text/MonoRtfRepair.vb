@@ -50,6 +50,77 @@ Namespace LibSpacejock
             Return sb.ToString()
         End Function
 
+        ''' <summary>
+        ''' The RTF of a RichTextBox as Mono's writer should have written it: its escapes repaired (RepairMonoRtf) and the
+        ''' paragraph alignment, which Mono's writer leaves out although the box holds it, put back as \qc / \qr / \ql
+        ''' where it changes. RTF from any other writer is returned as the box gives it.
+        ''' </summary>
+        Public Function MonoRtfWithAlignment(ByVal Box As RichTextBox) As String
+            Dim Rtf As String = Box.Rtf
+            Const Generator As String = "{\*\generator Mono RichTextBox;}"
+            Dim BodyStart As Integer = Rtf.IndexOf(Generator, StringComparison.Ordinal)
+            If BodyStart < 0 Then Return Rtf
+            BodyStart += Generator.Length
+
+            ' The alignment of each paragraph of the box's text.
+            Dim Aligns As New List(Of HorizontalAlignment)
+            Dim AnyAligned As Boolean = False
+            Dim SelStart As Integer = Box.SelectionStart, SelLength As Integer = Box.SelectionLength
+            Dim Start As Integer = 0
+            For Each p As String In Box.Text.Split(ControlChars.Lf)
+                Box.Select(Start, 0)
+                Aligns.Add(Box.SelectionAlignment)
+                If Box.SelectionAlignment <> HorizontalAlignment.Left Then AnyAligned = True
+                Start += p.Length + 1
+            Next
+            Box.Select(SelStart, SelLength)
+            If Not AnyAligned Then Return RepairMonoRtf(Rtf)
+
+            Dim sb As New StringBuilder(Rtf.Length + Aligns.Count * 4)
+            sb.Append(Rtf, 0, BodyStart)
+            Dim Para As Integer = 0
+            Dim Current As HorizontalAlignment = HorizontalAlignment.Left
+            Dim Depth As Integer = 1
+            Dim i As Integer = BodyStart
+            While i < Rtf.Length
+                Dim c As Char = Rtf(i)
+                If c = "{"c Then
+                    Depth += 1
+                ElseIf c = "}"c Then
+                    Depth -= 1
+                ElseIf c = "\"c AndAlso i + 1 < Rtf.Length Then
+                    Dim j As Integer = i + 1
+                    While j < Rtf.Length AndAlso Char.IsLetter(Rtf(j))
+                        j += 1
+                    End While
+                    If j = i + 1 Then j += 1
+                    Dim Word As String = Rtf.Substring(i + 1, j - i - 1)
+                    sb.Append(Rtf, i, j - i)
+                    i = j
+                    If Depth = 1 AndAlso (Word = "par" OrElse Word = "pard") AndAlso (i >= Rtf.Length OrElse Not Char.IsDigit(Rtf(i))) Then
+                        If Word = "par" Then
+                            Para += 1
+                        Else
+                            ' \pard puts the alignment back to left.
+                            Current = HorizontalAlignment.Left
+                        End If
+                        If Para < Aligns.Count AndAlso Aligns(Para) <> Current Then
+                            Current = Aligns(Para)
+                            Select Case Current
+                                Case HorizontalAlignment.Center : sb.Append("\qc")
+                                Case HorizontalAlignment.Right : sb.Append("\qr")
+                                Case Else : sb.Append("\ql")
+                            End Select
+                        End If
+                    End If
+                    Continue While
+                End If
+                sb.Append(c)
+                i += 1
+            End While
+            Return RepairMonoRtf(sb.ToString())
+        End Function
+
         ''' <summary>How many hex digits (at most Max) follow at Pos.</summary>
         Private Function HexRun(ByVal s As String, ByVal Pos As Integer, ByVal Max As Integer) As Integer
             Dim k As Integer = 0

@@ -164,7 +164,7 @@ Namespace LibSpacejock
         Public Function PassThroughRichTextBox(ByVal RTF As String) As String
             Using Box As New RichTextBox
                 Box.Rtf = RTF
-                Return RepairMonoRtf(Box.Rtf)
+                Return MonoRtfWithAlignment(Box)
             End Using
         End Function
 
@@ -194,7 +194,7 @@ Namespace LibSpacejock
 
 #Region "HTML"
         ''' <summary>
-        ''' The markup as HTML for an export: text escaped, tags as &lt;b&gt; &lt;i&gt; &lt;u&gt; &lt;s&gt; and highlight
+        ''' The markup as HTML for an export: text escaped (characters past ASCII as entities), tags as &lt;b&gt; &lt;i&gt; &lt;u&gt; &lt;s&gt; and highlight
         ''' spans, each line a paragraph (UseParagraphs; centred / right aligned by style) or, without, lines ended
         ''' by &lt;br /&gt;. A line holding only [pb] is left as [pb] for the caller. Problems go to cErrors.
         ''' </summary>
@@ -214,7 +214,7 @@ Namespace LibSpacejock
                 Next
                 For Each p As MarkupPiece In L.Pieces
                     If Not p.IsTag Then
-                        Body.Append(Net.WebUtility.HtmlEncode(p.Text))
+                        Body.Append(HtmlText(p.Text))
                         Continue For
                     End If
                     Select Case p.Kind
@@ -292,6 +292,35 @@ Namespace LibSpacejock
                     Dim c As Color = HighlightColour(Palette, HighlightIndex(p.Arg))
                     Return "<span style=""background-color:#" & c.R.ToString("X2") & c.G.ToString("X2") & c.B.ToString("X2") & """>"
             End Select
+        End Function
+
+        ''' <summary>
+        ''' Text for HTML: &amp; &lt; &gt; &quot; escaped and every character past ASCII as a numeric entity, so the HTML
+        ''' survives being written in any encoding.
+        ''' </summary>
+        Private Shared Function HtmlText(ByVal s As String) As String
+            Dim sb As New StringBuilder(s.Length + 16)
+            Dim i As Integer = 0
+            While i < s.Length
+                Dim c As Char = s(i)
+                Select Case c
+                    Case "&"c : sb.Append("&amp;")
+                    Case "<"c : sb.Append("&lt;")
+                    Case ">"c : sb.Append("&gt;")
+                    Case """"c : sb.Append("&quot;")
+                    Case Else
+                        If AscW(c) < 128 Then
+                            sb.Append(c)
+                        ElseIf Char.IsHighSurrogate(c) AndAlso i + 1 < s.Length AndAlso Char.IsLowSurrogate(s(i + 1)) Then
+                            sb.Append("&#").Append(Char.ConvertToUtf32(c, s(i + 1))).Append(";")
+                            i += 1
+                        Else
+                            sb.Append("&#").Append(AscW(c)).Append(";")
+                        End If
+                End Select
+                i += 1
+            End While
+            Return sb.ToString()
         End Function
 
         Private Shared Function StripHtmlTags(ByVal s As String) As String

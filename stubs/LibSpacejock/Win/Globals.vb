@@ -53,10 +53,6 @@ Namespace LibSpacejockWin.Globals
 
     ''' <summary>
     ''' Qualified access to the globals (LibSpacejockWin.Globals.modGlobals.cLog ...) and, for files that import this
-    ''' class, unqualified access. Each member is the same object as the global of the same name.
-    ''' </summary>
-    ''' <summary>
-    ''' Qualified access to the globals (LibSpacejockWin.Globals.modGlobals.cLog ...) and, for files that import this
     ''' class, unqualified access. Each member is the global of the same name.
     ''' </summary>
     Public NotInheritable Class modGlobals

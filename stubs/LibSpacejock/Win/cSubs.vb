@@ -33,7 +33,7 @@ Namespace LibSpacejockWin.cSubs
             s.AppendLine("OS: " & Environment.OSVersion.ToString & If(Environment.Is64BitOperatingSystem, " (64 bit)", ""))
             s.AppendLine("Runtime: " & If(LibSpacejockWin.App.App.IsMono, "Mono ", ".NET ") & Environment.Version.ToString)
             s.AppendLine("Computer: " & Environment.MachineName)
-            s.AppendLine("Culture: " & Globalization.CultureInfo.CurrentCulture.Name)
+            s.AppendLine("Culture: " & If(Globalization.CultureInfo.CurrentCulture.Name = "", "invariant", Globalization.CultureInfo.CurrentCulture.Name))
             Dim Scr As Screen = Screen.PrimaryScreen
             If Scr IsNot Nothing Then s.Append("Screen: " & Scr.Bounds.Width & "x" & Scr.Bounds.Height)
             Return s.ToString

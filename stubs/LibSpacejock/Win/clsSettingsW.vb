@@ -53,10 +53,9 @@ Namespace LibSpacejockWin
             StoreWidths(Name, Widths)
         End Sub
 
-        ''' <summary>Stores the column widths of a list control that offers them as ColumnWidths (an Integer array).</summary>
-        Public Sub StoreColumnSettings(ByVal Name As String, ByVal List As Control)
-            Dim o As Object = List
-            StoreWidths(Name, CType(o.ColumnWidths, Integer()))
+        ''' <summary>Stores the widths of the list's columns.</summary>
+        Public Sub StoreColumnSettings(ByVal Name As String, ByVal List As LibSpacejockControls.CustomControls.SJList)
+            StoreWidths(Name, List.ColumnWidths)
         End Sub
 
         ''' <summary>Gives the list view's columns their stored widths (columns without a stored width keep theirs).</summary>
@@ -67,12 +66,11 @@ Namespace LibSpacejockWin
             Next
         End Sub
 
-        ''' <summary>Gives a list control that offers ColumnWidths its stored widths (nothing changes while none are stored).</summary>
-        Public Sub ReadColumnSettings(ByVal Name As String, ByVal List As Control)
+        ''' <summary>Gives the list's columns their stored widths (nothing changes while none are stored).</summary>
+        Public Sub ReadColumnSettings(ByVal Name As String, ByVal List As LibSpacejockControls.CustomControls.SJList)
             Dim Widths As Integer() = ReadWidths(Name)
             If Widths.Length = 0 Then Exit Sub
-            Dim o As Object = List
-            o.ColumnWidths = Widths
+            List.ColumnWidths = Widths
         End Sub
 
         Private Sub StoreWidths(ByVal Name As String, ByVal Widths As Integer())

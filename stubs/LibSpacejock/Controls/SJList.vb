@@ -49,6 +49,12 @@ Namespace LibSpacejockControls.CustomControls
         Private mResizeStartX As Integer
         Private mResizeStartWidth As Integer
 
+        ' Drag state (see OnDragOver): this list's drag is running; the button was released during it
+        ' without ending it; the drop has been made.
+        Private mDragging As Boolean
+        Private Shared sReleased As Boolean
+        Private Shared sDropDone As Boolean
+
         Public Sub New()
             mItems = New clsRows(Me, False)
             mColumns = New clsColumns(Me)
@@ -845,18 +851,58 @@ Namespace LibSpacejockControls.CustomControls
             Dim Allowed As DragDropEffects = DragDropEffects.Copy Or DragDropEffects.Move
             Dim Screen As Point = PointToScreen(At)
             RaiseEvent ItemDrag(Me, New DragEventArgs(Data, 0, Screen.X, Screen.Y, Allowed, DragDropEffects.None))
-            DoDragDrop(Data, Allowed)
+            sDropDone = False
+            sReleased = False
+            mDragging = True
+            Try
+                DoDragDrop(Data, Allowed)
+            Finally
+                mDragging = False
+                sDropDone = False
+                sReleased = False
+            End Try
         End Sub
 
         ' A drop is offered wherever the data allows it unless a handler of DragEnter/DragOver refuses it.
         Protected Overrides Sub OnDragEnter(ByVal e As DragEventArgs)
+            If sDropDone Then
+                e.Effect = DragDropEffects.None
+                Exit Sub
+            End If
             If e.Effect = DragDropEffects.None Then e.Effect = e.AllowedEffect
             MyBase.OnDragEnter(e)
         End Sub
 
+        ' Under Mono a DragOver handler that pumps messages (DoEvents) can take the button release that
+        ' ends the drag: the release then reaches the list the drag started from as a plain message. The
+        ' drop is then made here, after the handler, and the drag is ended from QueryContinueDrag.
         Protected Overrides Sub OnDragOver(ByVal e As DragEventArgs)
+            If sDropDone Then
+                e.Effect = DragDropEffects.None
+                Exit Sub
+            End If
             If e.Effect = DragDropEffects.None Then e.Effect = e.AllowedEffect
             MyBase.OnDragOver(e)
+            If sReleased Then
+                sDropDone = True
+                If e.Effect <> DragDropEffects.None Then MyBase.OnDragDrop(e)
+            End If
+        End Sub
+
+        Protected Overrides Sub OnDragDrop(ByVal e As DragEventArgs)
+            If sDropDone Then Exit Sub
+            MyBase.OnDragDrop(e)
+        End Sub
+
+        Protected Overrides Sub OnQueryContinueDrag(ByVal e As QueryContinueDragEventArgs)
+            MyBase.OnQueryContinueDrag(e)
+            If sDropDone Then e.Action = DragAction.Cancel
+        End Sub
+
+        Protected Overrides Sub WndProc(ByRef m As Message)
+            Const WM_LBUTTONUP As Integer = &H202
+            If m.Msg = WM_LBUTTONUP AndAlso mDragging Then sReleased = True
+            MyBase.WndProc(m)
         End Sub
 
 #End Region

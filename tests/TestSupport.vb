@@ -1,0 +1,117 @@
+Imports System.Collections.ObjectModel
+Imports System.Windows.Forms
+Imports Microsoft.VisualBasic.ApplicationServices
+
+''' <summary>
+''' Shared by the tests: a sample project written by LibYW7's own code, and the program's main window started the way
+''' the program starts it (frmMain_Load with the project file as its command-line argument).
+''' </summary>
+Friend Module TestSupport
+
+    ''' <summary>A new empty folder under the temp folder.</summary>
+    Public Function NewFolder() As String
+        Dim Folder As String = Path.Combine(Path.GetTempPath(), "yw7test_" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(Folder)
+        Return Folder
+    End Function
+
+    ''' <summary>
+    ''' Writes Sample.yw7 into Folder: chapters "Chapter One" (scenes "Arrival", "Storm") and "Chapter Two" (scene
+    ''' "Departure"), the character Anna (viewpoint of Arrival), the location Harbour, the item Lantern, the note Research.
+    ''' </summary>
+    Public Function WriteSampleProject(ByVal Folder As String) As String
+        Dim P As New clsProject
+        P.StopAutoSaveTimer()
+        P.Title = "Sample"
+        P.AuthorName = "A. Writer"
+        Dim Ch1 As Integer = P.AddNewChapter()
+        P.ChapterByID(Ch1).Title = "Chapter One"
+        Dim Ch2 As Integer = P.AddNewChapter()
+        P.ChapterByID(Ch2).Title = "Chapter Two"
+        Dim CharID As Integer = P.AddNewChar()
+        P.CharByID(CharID).Title = "Anna"
+        Dim LocID As Integer = P.AddNewLocation(False)
+        P.LocationByID(LocID).Title = "Harbour"
+        Dim ItemID As Integer = P.AddNewItem(False)
+        P.ItemByID(ItemID).Title = "Lantern"
+        Dim Note As New clsNote
+        Note.Title = "Research"
+        Note.DescText = "Tides at night."
+        P.AddNote(Note)
+        Dim Sc1 As Integer = P.AddNewScene(Ch1)
+        With P.SceneByID(Sc1)
+            .Title = "Arrival"
+            .Markup = "Anna came to the [b]harbour[/b] with the [i]lantern[/i]."
+            .AddCharByID(CharID)
+            .AddLocationByID(LocID)
+            .AddItemByID(ItemID)
+        End With
+        Dim Sc2 As Integer = P.AddNewScene(Ch1)
+        P.SceneByID(Sc2).Title = "Storm"
+        P.SceneByID(Sc2).Markup = "The storm broke at night."
+        Dim Sc3 As Integer = P.AddNewScene(Ch2)
+        P.SceneByID(Sc3).Title = "Departure"
+        P.SceneByID(Sc3).Markup = "She left at dawn."
+        P.FileWithPath = Path.Combine(Folder, "Sample.yw7")
+        If Not P.CriticalSave() Then Throw New IOException("Sample project not saved")
+        Return P.FileWithPath
+    End Function
+
+    Private Class TestCommandLine
+        Inherits ConsoleApplicationBase
+        Public Sub New(ByVal Args As String())
+            InternalCommandLine = New ReadOnlyCollection(Of String)(Args)
+        End Sub
+    End Class
+
+    ''' <summary>
+    ''' Starts the main window as the program does, with Args as its command line and a fresh settings folder,
+    ''' and waits until its Load has run.
+    ''' </summary>
+    Public Function StartMainWindow(ByVal ParamArray Args As String()) As yWriter7.frmMain
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", NewFolder())
+        LibSpacejockWin.modMy.MyApplication = New TestCommandLine(Args)
+        Dim F As New yWriter7.frmMain
+        F.Show()
+        Pump()
+        Return F
+    End Function
+
+    ''' <summary>Lets the message loop run for a while.</summary>
+    Public Sub Pump(Optional ByVal Milliseconds As Integer = 300)
+        Dim Until As Date = Now.AddMilliseconds(Milliseconds)
+        Do
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop While Now < Until
+    End Sub
+
+    ''' <summary>
+    ''' Runs Open, which shows a modal window (a form of the program, a file dialog or a message box), and hands the
+    ''' first shown modal window of type T to Answer, which fills it in and closes it.
+    ''' </summary>
+    Public Sub WithDialog(Of T As Form)(ByVal Open As Action, ByVal Answer As Action(Of T))
+        Dim Answered As Boolean = False
+        Dim Watch As New Timer With {.Interval = 50}
+        AddHandler Watch.Tick, Sub()
+                                   If Answered Then Exit Sub
+                                   For Each F As Form In Application.OpenForms
+                                       If TypeOf F Is T AndAlso F.Visible AndAlso F.Modal Then
+                                           Answered = True
+                                           Watch.Stop()
+                                           Answer(CType(F, T))
+                                           Exit For
+                                       End If
+                                   Next
+                               End Sub
+        Watch.Start()
+        Try
+            Open()
+        Finally
+            Watch.Stop()
+            Watch.Dispose()
+        End Try
+        If Not Answered Then Throw New InvalidOperationException("No " & GetType(T).Name & " was shown")
+    End Sub
+
+End Module

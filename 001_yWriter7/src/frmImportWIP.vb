@@ -45,7 +45,7 @@ Friend Class frmImportWIP
                     ImportFormat = eImportType.Docx
                     Dim importer As New clsReadDocX
                     strContentMarkup = importer.ReadFileToMarkup(strImportFile)
-                    RichTextBox1.Text = cRTF.MarkupToRTF(strContentMarkup)
+                    RichTextBox1.Rtf = cRTF.MarkupToRTF(strContentMarkup)
 
                 Case "rtf"
                     ImportFormat = eImportType.rtf

@@ -415,7 +415,7 @@ Partial Friend Class frmMain
                             ' The new project starts as a copy of the sample project, read as
                             ' format version 7. Author, title and path are then overwritten with
                             ' the wizard's values.
-                            cProject.UpdateFromXML(SampleProject.EntireProjectAsXML(), 7)
+                            cProject.LoadProjectFromXML("", SampleProject.EntireProjectAsXML())
                             cProject.AuthorName = f.txtAuthor.Text
                             cProject.Title = f.txtProjTitle.Text
                             ' The path must be set before SaveProject, so the sample content is
@@ -423,6 +423,7 @@ Partial Friend Class frmMain
                             cProject.FileWithPath = s
                             If SaveProject(True) Then
                                 cLog.AddAction("Saved new project " & s)
+                                DisplayProject()
                                 cLang.TransMsgBox("Hint: start by adding one or more chapters, then add one or more scenes.")
 
                             Else

@@ -271,9 +271,8 @@ Namespace LibSpacejockControls.CustomControls
             Return mItems(i)
         End Function
 
-        ''' <summary>The row drawn at a point in client coordinates; Nothing where there is none.</summary>
+        ''' <summary>The row drawn at a point in client coordinates (rows span the list's width, so Y decides); Nothing where there is none.</summary>
         Public Function GetItemAt(ByVal X As Integer, ByVal Y As Integer) As clsRow
-            If X < 0 OrElse X >= BodyRight() Then Return Nothing
             Return GetItemAt(Y)
         End Function
 

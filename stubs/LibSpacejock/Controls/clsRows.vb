@@ -19,7 +19,7 @@ Namespace LibSpacejockControls.CustomControls
         End Sub
 
         ''' <summary>A row by 0-based index (a number) or by key (a String).</summary>
-        Default Public Shadows ReadOnly Property Item(ByVal Index As Object) As clsRow
+        Default Public Overrides ReadOnly Property Item(ByVal Index As Object) As clsRow
             Get
                 If TypeOf Index Is String Then Return MyBase.Item(Index)
                 Return MyBase.Item(CInt(Index) + 1)

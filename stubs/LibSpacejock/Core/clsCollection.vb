@@ -64,7 +64,7 @@ Namespace LibSpacejock
             Return Index - 1
         End Function
 
-        Default Public ReadOnly Property Item(ByVal Index As Object) As T
+        Default Public Overridable ReadOnly Property Item(ByVal Index As Object) As T
             Get
                 If TypeOf Index Is String Then
                     Dim Found As T = Nothing

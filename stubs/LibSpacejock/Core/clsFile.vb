@@ -118,6 +118,8 @@ Namespace LibSpacejock
 
         Public Function FileExists(ByVal FileWithPath As String) As Boolean
             If String.IsNullOrEmpty(FileWithPath) Then Return False
+            ' A name with * or ? asks whether any file in its folder matches it.
+            If FileOnly(FileWithPath).IndexOfAny({"*"c, "?"c}) >= 0 Then Return FolderExists(PathOnly(FileWithPath)) AndAlso Directory.GetFiles(PathOnly(FileWithPath), FileOnly(FileWithPath)).Length > 0
             Return File.Exists(FileWithPath)
         End Function
 

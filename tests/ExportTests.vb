@@ -9,7 +9,8 @@ Public Class ExportProject
     Implements IDisposable
     Public P As New clsProject
     Public Folder As String
-    Public Ch1, Ch2, Sc1, Sc2, Sc3, CharID, LocID, ItemID As Integer
+    Private ReadOnly OldPath As String = Environment.GetEnvironmentVariable("PATH")
+    Public Ch1, Ch2, Sc1, Sc2, Sc3, Sc4, CharID, LocID, ItemID As Integer
 
     Public Sub New()
         Folder = Path.Combine(Path.GetTempPath(), "exporttests_" & Guid.NewGuid.ToString("N"))
@@ -18,7 +19,7 @@ Public Class ExportProject
         Dim Opener As String = Path.Combine(BinDir, "xdg-open")
         File.WriteAllText(Opener, "#!/bin/sh" & vbLf & "echo ""$1"" >> '" & Path.Combine(Folder, "opened.txt") & "'" & vbLf)
         Process.Start("chmod", "+x """ & Opener & """").WaitForExit()
-        Environment.SetEnvironmentVariable("PATH", BinDir & ":" & Environment.GetEnvironmentVariable("PATH"))
+        Environment.SetEnvironmentVariable("PATH", BinDir & ":" & OldPath)
 
         Assert.True(P.CreateEmptyProject(Path.Combine(Folder, "Harbour.yw7")))
         P.Title = "Harbour Lights"
@@ -38,6 +39,9 @@ Public Class ExportProject
         Sc1 = AddScene(Ch1, "Arrival", "The [b]boat[/b] came in at [i]dusk[/i].", "Mara lands.")
         Sc2 = AddScene(Ch1, "Storm", "Rain fell on Quay Street all night.", "The storm breaks.")
         Sc3 = AddScene(Ch2, "Departure", "She left [b]early[/b] with the lantern.", "Mara leaves.")
+        ' An unused scene at the end of chapter one: no export shows it, nor a divider before it.
+        Sc4 = AddScene(Ch1, "Cut", "This was cut.", "A cut scene.")
+        P.SceneByID(Sc4).Unused = True
         With P.SceneByID(Sc1)
             .SetViewpointByID(CharID)
             .AddLocationByID(LocID)
@@ -53,11 +57,11 @@ Public Class ExportProject
         Return Sc.ID
     End Function
 
-    ''' <summary>Both chapters picked, as frmPickChapters hands them on.</summary>
+    ''' <summary>Both chapters picked, as frmPickChapters.FillSelectedIDs hands them on (IDs as text, no keys).</summary>
     Public Function AllChapters() As clsPickOpts
         Dim O As New clsPickOpts
-        O.colPickedChIDs.Add(Ch1, CStr(Ch1))
-        O.colPickedChIDs.Add(Ch2, CStr(Ch2))
+        O.colPickedChIDs.Add(CStr(Ch1))
+        O.colPickedChIDs.Add(CStr(Ch2))
         Return O
     End Function
 
@@ -72,6 +76,7 @@ Public Class ExportProject
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        Environment.SetEnvironmentVariable("PATH", OldPath)
         Try
             Directory.Delete(Folder, True)
         Catch
@@ -79,6 +84,12 @@ Public Class ExportProject
     End Sub
 End Class
 
+''' <summary>Alone, because the fixture puts its stand-in opener on the process's PATH.</summary>
+<CollectionDefinition("Exports", DisableParallelization:=True)>
+Public Class ExportsCollection
+End Class
+
+<Collection("Exports")>
 Public Class ExportTests
     Implements IClassFixture(Of ExportProject)
     Private ReadOnly X As ExportProject
@@ -138,7 +149,7 @@ Public Class ExportTests
         Assert.Contains("The boat came in at dusk.", T)
         Assert.Contains("Rain fell on Quay Street", T)
         Assert.Contains("She left early", T)
-        Assert.Contains("* * *", T)
+        Assert.Single(Text.RegularExpressions.Regex.Matches(T, "\* \* \*")) : Assert.DoesNotContain("cut", T)
         Assert.Contains("boat", B) : Assert.Contains("Chapter Two", B) : Assert.Equal("dusk", I)
 
         O = X.AllChapters() : O.ByChapter = True
@@ -158,6 +169,7 @@ Public Class ExportTests
         For Each S In {"Chapter One", "Chapter Two", "came in at", "Rain fell on Quay Street all night.", "with the lantern."}
             Assert.Contains(S, Body)
         Next
+        Assert.Single(Text.RegularExpressions.Regex.Matches(Body, "\* \* \*")) : Assert.DoesNotContain("cut", Body)
         Assert.Contains("boat", RunsWith(Body, "b")) : Assert.Contains("early", RunsWith(Body, "b"))
         Assert.Equal("dusk", RunsWith(Body, "i"))
     End Sub
@@ -190,7 +202,7 @@ Public Class ExportTests
         Assert.Contains("<b>Chapter One</b>", H) : Assert.Contains("<b>Chapter Two</b>", H)
         Assert.Contains("The <b>boat</b> came in at <i>dusk</i>.", H)
         Assert.Contains("Rain fell on Quay Street all night.", H)
-        Assert.Contains("<center>* * *</center>", H)
+        Assert.Single(Text.RegularExpressions.Regex.Matches(H, "<center>\* \* \*</center>")) : Assert.DoesNotContain("cut", H)
         Assert.True(H.IndexOf("Chapter One") < H.IndexOf("boat") And H.IndexOf("boat") < H.IndexOf("Chapter Two"))
         Assert.True(X.Opened(O.ExportFilename))
     End Sub
@@ -203,12 +215,13 @@ Public Class ExportTests
         Dim T As String = File.ReadAllText(O.ExportFilename)
         Assert.Contains("[center]*Chapter One*", T) : Assert.Contains("[center]*Chapter Two*", T)
         Assert.Contains("The boat came in at dusk.", T) : Assert.Contains("She left early with the lantern.", T)
-        Assert.DoesNotContain("[b]", T)
+        Assert.DoesNotContain("[b]", T) : Assert.DoesNotContain("This was cut.", T)
 
         Call New clsExportIndividualScenesToText().ExportToText(P)
         Assert.Equal("The boat came in at dusk.", File.ReadAllText(Exported("Exp_Ch" & X.Ch1 & "_Sc" & X.Sc1 & ".txt")).Trim)
         Assert.Equal("Rain fell on Quay Street all night.", File.ReadAllText(Exported("Exp_Ch" & X.Ch1 & "_Sc" & X.Sc2 & ".txt")).Trim)
         Assert.Equal("She left early with the lantern.", File.ReadAllText(Exported("Exp_Ch" & X.Ch2 & "_Sc" & X.Sc3 & ".txt")).Trim)
+        Assert.False(File.Exists(Exported("Exp_Ch" & X.Ch1 & "_Sc" & X.Sc4 & ".txt")))
     End Sub
 
     <Fact>
@@ -227,6 +240,7 @@ Public Class ExportTests
                        "The \textbf{boat} came in at {\itshape dusk}.\par", "\begin{center}\#\end{center}", "She left \textbf{early} with the lantern.\par", "\end{document}"}
             Assert.Contains(S, T)
         Next
+        Assert.DoesNotContain("This was cut.", T)
     End Sub
 
     <Fact>
@@ -257,7 +271,7 @@ Public Class ExportTests
         Assert.Contains("<TITLE>Harbour Lights by Ann Author</TITLE>", H)
         Assert.Contains("<p class='chapter'>Chapter One</p>", H) : Assert.Contains("<p class='chapter'>Chapter Two</p>", H)
         Assert.Contains("The <b>boat</b> came in at <i>dusk</i>.", H)
-        Assert.Contains("She left <b>early</b> with the lantern.", H)
+        Assert.Contains("She left <b>early</b> with the lantern.", H) : Assert.DoesNotContain("This was cut.", H)
         Assert.Contains("She left", File.ReadAllText(Exported("Harbour_epub.html")))
 
         Assert.Equal({Path.Combine(P.TempFolder, "ConvertToEpub.sh")}, Scripts.ToArray)

@@ -429,6 +429,14 @@ Partial Friend Class frmEditor
         TypewriterSoundsToolStripMenuItem.Checked = TypewriterSounds
     End Sub
 
+    Private Sub CapitaliseFirstLetterOfSentenceToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CapitaliseFirstLetterOfSentenceToolStripMenuItem.Click
+        ' Stored as the "CapitaliseFirst" setting that RefreshSettings reads back for every editor.
+        CapitaliseFirst = Not CapitaliseFirstLetterOfSentenceToolStripMenuItem.Checked
+        cSettings.sSet("CapitaliseFirst", CapitaliseFirst)
+        CapitaliseFirstLetterOfSentenceToolStripMenuItem.Checked = CapitaliseFirst
+        RaiseEvent EditorDidSomething(New EditorChangedSettingsEvent(LocalScID))
+    End Sub
+
     Private Sub optReaction_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optReaction.CheckedChanged
         SetGoalsLabels()
     End Sub
@@ -600,9 +608,9 @@ Partial Friend Class frmEditor
     End Sub
 
     Private Sub tsmAddListItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsmAddListItem.Click
-        Dim l As ListView
+        Dim l As LibSpacejockControls.CustomControls.SJList
 
-        l = YWSubs.modSubs.WhichListClicked(sender)
+        l = YWSubs.modSubs.WhichSJListClicked(sender)
 
         If l.Equals(ListCharAll) Or l.Equals(ListCharUsed) Then
             AddNewChar(cProject)

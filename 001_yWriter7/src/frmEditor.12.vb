@@ -91,6 +91,9 @@ Partial Friend Class frmEditor
                     ' back through SelectedRtf.
                     sRTF = txtMain.SelectedRtf
                 Else
+                    ' The whole text is selected so the result written back through SelectedRtf
+                    ' replaces it rather than being inserted at the caret.
+                    txtMain.SelectAll()
                     sRTF = txtMain.Rtf
                 End If
                 ' The conversion works on markup, so formatting survives the round trip through
@@ -549,12 +552,12 @@ Partial Friend Class frmEditor
         '----------------------------------------
         'Copy selected items to the Windows Clipboard
         '----------------------------------------
-        Dim lv As ListView
+        Dim lv As LibSpacejockControls.CustomControls.SJList
         Dim IDs As New clsCollection(Of Integer)
-        Dim itm As ListViewItem
+        Dim itm As LibSpacejockControls.CustomControls.clsRow
 
         ' Each list item's Name holds the record ID. A non-numeric Name makes CInt throw.
-        lv = WhichListClicked(sender)
+        lv = WhichSJListClicked(sender)
         For Each itm In lv.SelectedItems
             IDs.Add(CInt(itm.Name.ToString()), "", Nothing, Nothing)
         Next
@@ -575,12 +578,12 @@ Partial Friend Class frmEditor
         'Paste clipboard items into this project
         '----------------------------------------
 
-        Dim lv As ListView
+        Dim lv As LibSpacejockControls.CustomControls.SJList
         Dim sText As String
         Dim sType As String
         Dim err As Boolean
 
-        lv = WhichListClicked(sender)
+        lv = WhichSJListClicked(sender)
 
         If Clipboard.ContainsText Then
             sText = Clipboard.GetText()

@@ -767,6 +767,8 @@ Partial Friend Class frmEditor
 
     Public Sub mnuReplace_Click(eventSender As System.Object, eventArgs As System.EventArgs) Handles mnuReplace.Click
         Try
+            ' As Ctrl+H: the dialog opens with its replace controls.
+            CurrentFind.FindType = SJFind.FindType.Replace
             ShowFind()
         Catch
         End Try

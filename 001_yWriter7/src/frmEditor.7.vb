@@ -635,6 +635,9 @@ Partial Friend Class frmEditor
                 ' Writing the selection back as plain text drops its character formatting and
                 ' keeps the text.
                 Dim SelStr As String = txtMain.SelectedText
+                ' Mono's box gives the written-back text the format of the selection's last character, so the
+                ' selection is put in the editor font first.
+                txtMain.SelectionFont = CurrentEditorWindowsFont()
                 txtMain.SelectedText = SelStr
             Else
                 txtMain.SelectedText = cRTF.StripMarkupFormatting(txtMain.SelectedText)

@@ -772,7 +772,7 @@ Partial Friend Class frmEditor
         Try
 
             'Get source list view and use it to set the tags of the context menu
-            Dim SelectedList As ListView = CType(CType(sender, ContextMenuStrip).SourceControl, ListView)
+            Dim SelectedList As LibSpacejockControls.CustomControls.SJList = CType(CType(sender, ContextMenuStrip).SourceControl, LibSpacejockControls.CustomControls.SJList)
             'Chars:0; loc and items 1
 
             'Tag the menu item with the forms index

@@ -1148,9 +1148,9 @@ Partial Class frmEditor
         '
         'tabImage: the scene image (Picture1 only measures it), the file and its buttons below
         '
+        Me.tabImage.Controls.Add(Me.Panel1)
         Me.tabImage.Controls.Add(Me.Image2)
         Me.tabImage.Controls.Add(Me.Picture1)
-        Me.tabImage.Controls.Add(Me.Panel1)
         Me.tabImage.Name = "tabImage"
         Me.tabImage.Text = "Image"
         Me.Image2.Location = New Point(5, 8)

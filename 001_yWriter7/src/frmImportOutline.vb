@@ -17,6 +17,7 @@ Public Class frmImportOutline
     Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
 
         Cancelled = True
+        Me.DialogResult = DialogResult.Cancel
         Me.Hide()
 
     End Sub
@@ -33,6 +34,7 @@ Public Class frmImportOutline
         If Not DidPreview Then MsgBox("You must preview your outline before applying it to the project") : Exit Sub
 
         Cancelled = False
+        Me.DialogResult = DialogResult.OK
         Me.Hide()
 
     End Sub
@@ -135,8 +137,9 @@ Public Class frmImportOutline
     Private Sub frmImportOutline_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
         ' Only a user close counts as cancel; Hide leaves the form alive so the caller can read
-        ' Cancelled and the tree.
-        If e.CloseReason = CloseReason.UserClosing Then Cancelled = True
+        ' Cancelled and the tree. OK and Cancel set a DialogResult, which Mono also reports as a
+        ' user close (and needs, to enable the main window again).
+        If e.CloseReason = CloseReason.UserClosing And Me.DialogResult = DialogResult.None Then Cancelled = True
 
     End Sub
 

@@ -405,9 +405,9 @@ Partial Class frmMain
 
             ' The first selected chapter is the target and is kept. From here on MainChID holds
             ' each source chapter's ID, while MainCh stays the target.
-            MainChID = SelChIs(0)
+            MainChID = SelChIs(1)
             MainCh = cProject.ChapterByID(MainChID)
-            For Ch = 1 To SelChIs.Count - 1
+            For Ch = 2 To SelChIs.Count
                 MainChID = SelChIs(Ch)
                 ' Scene indexes are 1-based.
                 For S = 1 To cProject.ChapterByID(MainChID).SceneCount

@@ -328,6 +328,8 @@ Partial Friend Class frmMain
 									ChapterListNeedsRefreshing = True
 									' because %complete might have changed
 									SceneListNeedsRefill = True
+									' An added chapter has no row yet, so the list is rebuilt.
+									If Update.DidWhat = eDidWhat.Added Then ChapterListNeedsRefill = True
 								Case eDidWhat.Refreshed
 									ChapterListNeedsRefill = True
 								Case eDidWhat.Deleted

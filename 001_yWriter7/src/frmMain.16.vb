@@ -66,6 +66,8 @@ Partial Friend Class frmMain
                     Dim ExistingChar As New clsCharacter
                     ExistingChar.ID = NewChar.ID
                     ExistingChar.Title = NewChar.Title
+                    ' An ID taken here by another character is cleared, so the add gives a new one.
+                    If cProject.Chars.IDUsed(NewChar.ID) Then NewChar.ID = 0
                     cProject.AddChar(NewChar)
                     OldChapterID = NewChar.ID
                     ExistingChar.Tags = CStr(OldChapterID)
@@ -85,6 +87,7 @@ Partial Friend Class frmMain
                     Dim ExistingItem As New clsItem
                     ExistingItem.ID = NewItem.ID
                     ExistingItem.Title = NewItem.Title
+                    If cProject.Items.IDUsed(NewItem.ID) Then NewItem.ID = 0
                     cProject.AddItem(NewItem)
                     OldChapterID = NewItem.ID
                     ExistingItem.Tags = CStr(OldChapterID)
@@ -102,6 +105,7 @@ Partial Friend Class frmMain
                     Dim ExistingLocation As New clsLocation
                     ExistingLocation.ID = NewLocation.ID
                     ExistingLocation.Title = NewLocation.Title
+                    If cProject.Locations.IDUsed(NewLocation.ID) Then NewLocation.ID = 0
                     cProject.AddLocation(NewLocation)
                     OldChapterID = NewLocation.ID
                     ExistingLocation.Tags = CStr(OldChapterID)
@@ -123,7 +127,9 @@ Partial Friend Class frmMain
             Next
 
             For Each NewScene As clsScene In Proj2.Scenes
-                For Each ExistingChar As clsCharacter In NewChars
+                ' The maps run newest first: a new ID can equal the source ID of an earlier entry,
+                ' and taking that entry first would move the link on a second time.
+                For Each ExistingChar As clsCharacter In NewChars.Cast(Of clsCharacter).Reverse()
                     Dim i As Integer = NewScene.CharCount
                     ' The loop walks backwards so that removing an ID does not shift entries at
                     ' indices not yet visited.
@@ -135,7 +141,7 @@ Partial Friend Class frmMain
                         i -= 1
                     Loop
                 Next
-                For Each ExistingItem As clsItem In NewItems
+                For Each ExistingItem As clsItem In NewItems.Cast(Of clsItem).Reverse()
                     Dim i As Integer = NewScene.ItemCount
                     Do While i >= 1
                         If NewScene.ItemIDByIndex(i) = ExistingItem.ID Then
@@ -145,7 +151,7 @@ Partial Friend Class frmMain
                         i -= 1
                     Loop
                 Next
-                For Each ExistingLocation As clsLocation In NewLocations
+                For Each ExistingLocation As clsLocation In NewLocations.Cast(Of clsLocation).Reverse()
                     Dim i As Integer = NewScene.LocationCount
                     Do While i >= 1
                         If NewScene.LocationIDByIndex(i) = ExistingLocation.ID Then

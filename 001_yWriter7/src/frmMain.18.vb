@@ -176,7 +176,7 @@ Partial Friend Class frmMain
                     IgnoreFocusChange = False
                     cLog.AddIfTrue(EXTRALOGGING, "Dofind filling scene list")
                     ' Passing SearchSceneID lets the refilled scene list select the matched scene.
-                    FillSceneListNew(Me.ShowingChID, Me.SearchSceneID)
+                    DisplayChapterAndFillScenes(intChapterID, True, Me.SearchSceneID)
                 Else
                     SelectSceneAndShowByID(Me.SearchSceneID)
                 End If

@@ -123,7 +123,7 @@ Partial Class frmMain
                 Next i
 
                 ' The used lists are refilled only when the scene row reports a change.
-                If UpdateListItemFromSceneNew(SJLScenes.FocusedItem, sid, True) Then
+                If UpdateListItemFromSceneNew(SJLScenes.Items(sid.ToString), sid, True) Then
                     cFill.FillPresent(cProject, eRecord.items, sid, SJLItemsUsed, False, True, True)
                     cFill.FillPresent(cProject, eRecord.characters, sid, SJLCharUsed, False, False, True)
                     cFill.FillPresent(cProject, eRecord.locations, sid, SJLLocUsed, False, False, True)
@@ -135,7 +135,7 @@ Partial Class frmMain
         End Try
     End Sub
 
-    Private Sub ctxCopySJ_Click_1(ByVal sender As Object, ByVal e As EventArgs) Handles ctxCopySJ.Click
+    Private Sub ctxCopySJ_Click_1(ByVal sender As Object, ByVal e As EventArgs) Handles ctxCopySJ.Click, ctxCopyProjectChar.Click, ctxCopyProjectLoc.Click, ctxCopyProjectNote.Click
         Dim sj As SJList = WhichSJListClicked(sender)
         Dim ids As New clsCollection(Of Integer)
         Dim keys() As String = sj.SelectedKeys()
@@ -158,7 +158,7 @@ Partial Class frmMain
         End If
     End Sub
 
-    Private Sub ctxPasteSJ_Click_1(ByVal sender As Object, ByVal e As EventArgs) Handles ctxPasteSJ.Click
+    Private Sub ctxPasteSJ_Click_1(ByVal sender As Object, ByVal e As EventArgs) Handles ctxPasteSJ.Click, ctxPasteProjectChar.Click, ctxPasteProjectLoc.Click, ctxPasteProjectNote.Click
         Dim sj As SJList = WhichSJListClicked(sender)
         ' ContainsText is false both for an empty clipboard and for non-text content.
         If Clipboard.ContainsText Then
@@ -216,8 +216,10 @@ Partial Class frmMain
                         ctxRemoveSJ.Enabled = True
                         ctxSetVPSJ.Enabled = True
                         ctxCopySJ.Enabled = True
+                        ctxAddToAllSelectedScenes.Enabled = True
                     End If
                 End If
+                ctxAddNewSJ.Enabled = True
 
                 If Clipboard.ContainsText() Then
                     ctxPasteSJ.Enabled = True
@@ -506,7 +508,7 @@ Partial Class frmMain
                 ChapterListNeedsRefill = True
             End If
 
-        ElseIf DraggingWhat = eRecord.characters Or DraggingWhat = eRecord.items Or DraggingWhat = eRecord.locations Then        'a character is being dragged as a proxy for allcharacters
+        ElseIf DraggingWhat = eRecord.characters Or DraggingWhat = eRecord.items Or DraggingWhat = eRecord.locations Or DraggingWhat = eRecord.erCharacter Or DraggingWhat = eRecord.erItem Or DraggingWhat = eRecord.erLocation Then        'a character is being dragged as a proxy for allcharacters
             Dim sceneIDs As New clsCollection(Of Integer)
             Dim ch As clsChapter
             ' Selecting the drop row adds it to any chapters already selected, so the dropped

@@ -171,7 +171,8 @@ Partial Friend Class frmMain
 
         targetPoint = SJLChapters.PointToClient(New Point(e.X, e.Y))
         targetItem = SJLChapters.GetItemAt(targetPoint.X, targetPoint.Y)
-        SelectedChID = targetItem.Key
+        ' Nothing where no chapter row lies level with the drop point.
+        If targetItem IsNot Nothing Then SelectedChID = targetItem.Key
 
         Try
             targetPoint = SJLScenes.PointToClient(New Point(e.X, e.Y))
@@ -225,7 +226,7 @@ Partial Friend Class frmMain
                 Next
                 ResetDraggingWhat()
 
-            ElseIf DraggingWhat = eRecord.erSceneCharLink Or DraggingWhat = eRecord.erSceneItemLink Or DraggingWhat = eRecord.erSceneLocLink Then
+            ElseIf DraggingWhat = eRecord.erSceneCharLink Or DraggingWhat = eRecord.erSceneItemLink Or DraggingWhat = eRecord.erSceneLocLink Or DraggingWhat = eRecord.erCharacter Or DraggingWhat = eRecord.erItem Or DraggingWhat = eRecord.erLocation Then
 
                 ' Could be multiple linked things to multiple scenes
                 SceneIDs = MainFormSubs.GetSelectedSceneIDs(Me)

@@ -1134,6 +1134,7 @@ Partial Class frmMain
         'SJLCharAll
         '
         Me.SJLCharAll.AllowDrop = True
+        Me.SJLCharAll.ContextMenuStrip = Me.ctxSJLRC
         Me.SJLCharAll.Dock = DockStyle.Fill
         Me.SJLCharAll.FocusedItem = Nothing
         Me.SJLCharAll.FocusedRow = Nothing
@@ -1151,6 +1152,7 @@ Partial Class frmMain
         'SJLCharUsed
         '
         Me.SJLCharUsed.AllowDrop = True
+        Me.SJLCharUsed.ContextMenuStrip = Me.ctxSJLRC
         Me.SJLCharUsed.Dock = DockStyle.Fill
         Me.SJLCharUsed.FocusedItem = Nothing
         Me.SJLCharUsed.FocusedRow = Nothing

@@ -21,6 +21,7 @@ Partial Friend Class frmMain
             Dim colIDs = modMainCutPaste.GetSelectedNoteIDs(Me)
             For Each NoteID As Integer In colIDs
                 cProject.Notes.RemoveByID(NoteID)
+                SJLProjectNotes.Items.RemoveByKey(NoteID.ToString())
             Next NoteID
 
             FillProjectNotesSJList()
@@ -128,17 +129,17 @@ Partial Friend Class frmMain
     Private Sub ApplyDropToScenes(colScIDs As clsCollection(Of Integer), PastedIDs() As String)
         Dim cScene As clsScene
 
-        If DraggingWhat = eRecord.Char Or DraggingWhat = eRecord.Item Or DraggingWhat = eRecord.Loc Then
+        If DraggingWhat = eRecord.Char Or DraggingWhat = eRecord.Item Or DraggingWhat = eRecord.Loc Or DraggingWhat = eRecord.erCharacter Or DraggingWhat = eRecord.erItem Or DraggingWhat = eRecord.erLocation Then
 
             For Each ScID As Integer In colScIDs
                 cScene = cProject.SceneByID(ScID)
                 For idx As Integer = 0 To PastedIDs.Length - 1
                     Dim RecID As Integer = CInt(PastedIDs(idx))
-                    If DraggingWhat = eRecord.Char Then
+                    If DraggingWhat = eRecord.Char Or DraggingWhat = eRecord.erCharacter Then
                         cScene.AddCharByID(RecID)
-                    ElseIf DraggingWhat = eRecord.Item Then
+                    ElseIf DraggingWhat = eRecord.Item Or DraggingWhat = eRecord.erItem Then
                         cScene.AddItemByID(RecID)
-                    ElseIf DraggingWhat = eRecord.Loc Then
+                    ElseIf DraggingWhat = eRecord.Loc Or DraggingWhat = eRecord.erLocation Then
                         cScene.AddLocationByID(RecID)
                     End If
                 Next idx
@@ -158,7 +159,7 @@ Partial Friend Class frmMain
 
         Dim cScene As clsScene
 
-        If DraggingWhat = eRecord.Char Or DraggingWhat = eRecord.Item Or DraggingWhat = eRecord.Loc Then
+        If DraggingWhat = eRecord.Char Or DraggingWhat = eRecord.Item Or DraggingWhat = eRecord.Loc Or DraggingWhat = eRecord.erCharacter Or DraggingWhat = eRecord.erItem Or DraggingWhat = eRecord.erLocation Then
 
             For Each ScID As Integer In colScIDs
                 cScene = cProject.SceneByID(ScID)
@@ -166,11 +167,11 @@ Partial Friend Class frmMain
                     ' Key holds the record ID as text.
                     Dim RecID As Integer = CInt(Data(idx).Key)
 
-                    If DraggingWhat = eRecord.Char Then
+                    If DraggingWhat = eRecord.Char Or DraggingWhat = eRecord.erCharacter Then
                         cScene.AddCharByID(RecID)
-                    ElseIf DraggingWhat = eRecord.Item Then
+                    ElseIf DraggingWhat = eRecord.Item Or DraggingWhat = eRecord.erItem Then
                         cScene.AddItemByID(RecID)
-                    ElseIf DraggingWhat = eRecord.Loc Then
+                    ElseIf DraggingWhat = eRecord.Loc Or DraggingWhat = eRecord.erLocation Then
                         cScene.AddLocationByID(RecID)
                     End If
                 Next idx

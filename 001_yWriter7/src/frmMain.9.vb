@@ -286,7 +286,7 @@ Partial Friend Class frmMain
             If SaveAndContinue("") Then
                 ' The current project is emptied first, so the XML written to the new file
                 ' describes a blank project.
-                cProject.Clear(True, True)
+                If Not CloseProject() Then Exit Sub
                 Dim s As String = GetNewProjectFile("")
                 Dim u As String = cProject.EntireProjectAsXML()
 
@@ -305,7 +305,7 @@ Partial Friend Class frmMain
 #Region "Print"
     Sub mnuPrintChar_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuPrintChar.Click
         Try
-            PrintList(cProject, eRecord.chapter)
+            PrintList(cProject, eRecord.Character)
         Catch ex As Exception
             LogAndShow(ex, MethodInfo.GetCurrentMethod)
         End Try

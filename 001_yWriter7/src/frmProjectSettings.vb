@@ -170,8 +170,8 @@ Friend Class frmProjectSettings
                 ' block from today. Stage index 0 covers days 0–29, index 1 covers days 30–59, and
                 ' so on, so index 4 ends on day 149. These defaults already pass the checks in
                 ' BadValues.
-                If cProject.DeadlineStartDate(lc + 1) = Date.FromOADate(0) Then cProject.DeadlineStartDate(lc + 1) = Now.Date.AddDays(lc * 30)
-                If cProject.DeadlineDate(lc + 1) = Date.FromOADate(0) Then cProject.DeadlineDate(lc + 1) = Now.Date.AddDays(((lc + 1) * 30) - 1)
+                If cProject.DeadlineStartDate(lc + 1).ToOADate = 0 Then cProject.DeadlineStartDate(lc + 1) = Now.Date.AddDays(lc * 30)
+                If cProject.DeadlineDate(lc + 1).ToOADate = 0 Then cProject.DeadlineDate(lc + 1) = Now.Date.AddDays(((lc + 1) * 30) - 1)
                 ' Only the first four finish labels get status names. The fifth keeps its designer
                 ' text, "Final Edit:".
                 If lc < lblDeadlineEnd.Length - 1 Then lblFinish(lc).Text = cLang.GetTranslation(StatusNames(lc + 1)) & ":"

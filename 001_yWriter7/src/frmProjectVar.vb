@@ -17,6 +17,7 @@ Public Class frmProjectVar
         For Each t As String In cProject.AllExporterTags
             Dim tsm As New ToolStripMenuItem(t)
             AddHandler tsm.Click, AddressOf CM_Click
+            Me.ctxExportTags.Items.Add(tsm)
         Next
     End Sub
 
@@ -154,10 +155,12 @@ Public Class frmProjectVar
     ''' </summary>
     Private Sub cmdOkay_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOkay.Click
         Call AddUpdate()
+        Me.DialogResult = DialogResult.OK
         Me.Hide()
     End Sub
 
     Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
+        Me.DialogResult = DialogResult.Cancel
         Me.Hide()
     End Sub
 

@@ -18,8 +18,9 @@ Public Class frmRestoreAutobackup
     End Sub
 
     Private Sub frmRestoreAutobackup_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-        ' The close box counts as cancel. Other close reasons keep the last button's choice.
-        If e.CloseReason = CloseReason.UserClosing Then Cancelled = True
+        ' The close box counts as cancel. Other close reasons keep the last button's choice. Mono raises this
+        ' event also when a button's Hide ends the dialog; the form is already hidden then.
+        If e.CloseReason = CloseReason.UserClosing AndAlso Visible Then Cancelled = True
         cSettingsW.StoreWindowSettings("RestoreAutobackup", Me)
     End Sub
 

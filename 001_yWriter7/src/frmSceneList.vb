@@ -692,9 +692,11 @@ Friend Class frmSceneList
     End Sub
 
     Private Sub ListScenes_ItemDrag(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemDragEventArgs) Handles ListScenes.ItemDrag
-        ' Only warns. Moving scenes requires every editor window to be closed.
+        ' Moving scenes requires every editor window to be closed; otherwise this only warns.
         If AnyScenesLocked(Me.cProject) Then
             MsgBox("You can't move scenes around unless all editor windows are closed (including external)")
+        Else
+            DragStart()
         End If
 
     End Sub
@@ -711,11 +713,11 @@ Friend Class frmSceneList
                 i += 1
             Next
 
+            'Start draggin scenes (before the drag: DoDragDrop returns only after the drop)
+            DraggingScenes = True
+
             'Start a DragDrop event
             Me.DoDragDrop(New DataObject(DataFormats.StringFormat, ns), Effect)
-
-            'Start draggin scenes
-            DraggingScenes = True
 
 
         Catch ex As Exception

@@ -52,6 +52,8 @@ Public Class frmSpellingMistakes
 
 
         EndFrontMatter = cProject.EndFrontMatterChID
+        ' With no end-of-front-matter ID (zero) there is no front matter, so counting starts at once.
+        CountYet = (EndFrontMatter = 0)
         StartBackmatter = cProject.StartBackmatterChID
         For Each chapter As clsChapter In cProject.Chapters
             Dim SkipChapter As Boolean = False

@@ -31,6 +31,7 @@ Friend Class frmWordTarget
     End Sub
     Private Sub cmdExit_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdExit.Click
         ' dont save
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.Hide()
         LibSpacejockWin.cDelay.DoEvents()
     End Sub
@@ -38,6 +39,7 @@ Friend Class frmWordTarget
 
         SaveValues()
         ' Hide rather than Close keeps the form instance alive for the caller.
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Hide()
         LibSpacejockWin.cDelay.DoEvents()
     End Sub

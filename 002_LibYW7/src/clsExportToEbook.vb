@@ -272,7 +272,7 @@ Public Class clsExportToEbook
                         Else
                             outfilename = outfilename & ".html"
                         End If
-                        outfilename = cFile.StripBadFileChar(outfilename)
+                        outfilename = Path.Combine(cFile.PathOnly(outfilename), cFile.StripBadFileChar(cFile.FileOnly(outfilename)))
 
                         ' since theoretically we'll react to changing scenes with no content, let's write a special chapter heading
                         ' if we're suppressing chapter title  AND  page/chapter break, then suppress the entire heading (as

@@ -144,7 +144,7 @@ Public Class clsExportToHTML
                                     ' the same export test. A skipped next scene therefore leaves
                                     ' no divider, even before a later exported scene.
                                     If i < myCh.SceneCount Then
-                                        myNextScene = cProject.SceneByID(myCh(i))
+                                        myNextScene = cProject.SceneByID(myCh(i + 1))
                                         If (myNextScene.Unused = False Or cOpt.WithUnused = True) AndAlso (myNextScene.ExportCondSpecific = False Or myNextScene.ExportWhenHTML = True) Then
                                             s.AppendLine(strSceneDivider)
                                             s.AppendLine("")

@@ -51,7 +51,7 @@ Public Class clsPrintBriefSynopsis
             If cOpts.VPID > 0 Then
                 R.AddCentered("Only includes scenes with '" & cProject.CharByID(cOpts.VPID).Title & "' as viewpoint character")
             End If
-            If cOpts.colTags.Count > 0 Then
+            If cOpts.Tags <> "" Then
                 R.AddCentered("Only includes scenes tagged with '" & cOpts.Tags & "'")
             End If
             R.AddBR(2)

@@ -79,12 +79,12 @@ Public Property ReportName As String = "yWriter Report" Implements IReport.Repor
                                 ' The label is chapter title, dot, the scene's place in that
                                 ' chapter, e.g. title "Ch 3" and index 2 give "Ch 3.2) ".
                                 sText.Append(cChapter.Title & "." & cChapter.SceneIndex(cScene.ID) & ") ")
-                                sText.Append(App.Title.Trim & " ")
+                                sText.Append(cScene.Title.Trim & " ")
                                 sText.Append("(" & cScene.Wordcount & " words)<br>---<br>")
                                 sText.Append(cScene.DescText.Trim)
                                 ' Each card is a bordered table filling half the row width and 150
                                 ' pixels of height.
-                                cReport.AddRawHTML("<td width='50%' height='150' valign='top'><table border='1' width='100%' cellpadding='5' height='100%'><tr height='100%'><td height='100%' valign='top'>" & sText.ToString() & "</td></tr></table></td>")
+                                cReport.AddRawHTML("<td width='50%' height='150' valign='top'><table border='1' width='100%' cellpadding='5' height='100%'><tr height='100%'><td height='100%' valign='top'>" & cHTML.TextToHtmlConst(sText.ToString()) & "</td></tr></table></td>")
 
                                 If J = 1 Then
                                     cReport.CloseRow()

@@ -364,6 +364,8 @@ Public Class clsPrintNotes
         For Each cNote In cProject.Notes
             colNIDs.Add(cNote.ID)
         Next
+        ' Notes the caller picked (the selected-notes print passes them in colPickedScIDs) print alone.
+        If cOpts.colPickedScIDs.Count > 0 Then colNIDs = cOpts.colPickedScIDs
 
         PrintNotes(colNIDs, cOpts.ReportFile)
 

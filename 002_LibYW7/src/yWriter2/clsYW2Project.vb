@@ -224,8 +224,8 @@ Public Class clsYW2Project
                             Creator = New clsYW2Actor
                             Creator.ActorName = ChapText.Scene(J).Actor
                             Creator.LoadActorDetails(cFile.PathOnly(Filename))
-                            ' One actor per scene is added, before any Charlist entries.
-                            Actors.Add(Creator, Creator.ActorName, Nothing, Nothing)
+                            ' Each actor name is added once, scenes' actors before any Charlist entries.
+                            If Not Actors.Contains(Creator.ActorName) Then Actors.Add(Creator, Creator.ActorName, Nothing, Nothing)
                         Next J
 
                 End Select
@@ -248,7 +248,7 @@ Public Class clsYW2Project
                         Creator = New clsYW2Actor
                         Creator.ActorName = aActors(P).Trim
                         Creator.LoadActorDetails(cFile.PathOnly(Filename))
-                        Actors.Add(Creator, Creator.ActorName, Nothing, Nothing)
+                        If Not Actors.Contains(Creator.ActorName) Then Actors.Add(Creator, Creator.ActorName, Nothing, Nothing)
                     End If
 
                 Next P

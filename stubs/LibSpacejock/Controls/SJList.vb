@@ -60,6 +60,7 @@ Namespace LibSpacejockControls.CustomControls
             mColumns = New clsColumns(Me)
             SetStyle(ControlStyles.AllPaintingInWmPaint Or ControlStyles.OptimizedDoubleBuffer Or ControlStyles.ResizeRedraw Or ControlStyles.UserPaint Or ControlStyles.Selectable, True)
             BackColor = SystemColors.Window
+            ForeColor = SystemColors.WindowText
             vsb.TabStop = False
             hsb.TabStop = False
             vsb.Visible = False
@@ -589,6 +590,18 @@ Namespace LibSpacejockControls.CustomControls
             RaiseEvent SelectedIndexChanged(Me, EventArgs.Empty)
         End Sub
 
+        ''' <summary>
+        ''' A row's Selected changed by code: repaints and, outside the list's own changes (BeginUpdate), raises
+        ''' SelectedIndexChanged, as the callers that select a row in code expect (they set a flag around it where they
+        ''' want it ignored); a row selected while no row has the focus becomes the focused row, as a click makes it.
+        ''' </summary>
+        Friend Sub RowSelectionSet(ByVal Row As clsRow)
+            RedrawBody()
+            If mUpdating > 0 Then Exit Sub
+            If Row.Selected AndAlso mFocused Is Nothing Then SetFocus(Row, True)
+            RaiseSelectionChanged()
+        End Sub
+
         ''' <summary>Index of the column whose right edge is near X in the header; -1 if none.</summary>
         Private Function HeaderEdgeAt(ByVal X As Integer) As Integer
             Dim Edge As Integer = If(mHScroll, -hsb.Value, 0)
@@ -638,7 +651,9 @@ Namespace LibSpacejockControls.CustomControls
                     Changed = SelectRange(mAnchor, Row)
                     Changed = SetFocus(Row, False) Or Changed
                 ElseIf Multi AndAlso (Control.ModifierKeys And Keys.Control) = Keys.Control Then
+                    BeginUpdate()
                     If AllowSelectableRows Then Row.Selected = Not Row.Selected
+                    mUpdating -= 1
                     Changed = True
                     SetFocus(Row, True)
                 ElseIf Row.Selected Then
@@ -734,9 +749,11 @@ Namespace LibSpacejockControls.CustomControls
                 Case Keys.End : Target = mItems.Count - 1
                 Case Keys.A
                     If e.Control AndAlso AllowMultiSelect AndAlso AllowSelectableRows Then
+                        BeginUpdate()
                         For Each Row As clsRow In mItems
                             Row.Selected = True
                         Next
+                        mUpdating -= 1
                         RedrawBody()
                         RaiseSelectionChanged()
                         e.Handled = True

@@ -123,7 +123,7 @@ Namespace LibSpacejockControls.CustomControls
             Set(ByVal value As Boolean)
                 If mSelected = value Then Exit Property
                 mSelected = value
-                If Owner IsNot Nothing Then Owner.RedrawBody()
+                If Owner IsNot Nothing Then Owner.RowSelectionSet(Me)
             End Set
         End Property
 

@@ -89,14 +89,22 @@ Namespace LibSpacejock
             Return Item(ID.ToString)
         End Function
 
-        ''' <summary>True when an item carries this key (a number is taken as its text form).</summary>
+        ''' <summary>
+        ''' True when an item carries this key (a number is taken as its text form), or when an item
+        ''' added without a key is that number or text (the picked chapter IDs are added so).
+        ''' </summary>
         Public Function Contains(ByVal Key As Object) As Boolean
             If Key Is Nothing Then Return False
-            Return mKeyed.ContainsKey(CStr(Key))
+            If mKeyed.ContainsKey(CStr(Key)) Then Return True
+            For i As Integer = 0 To mItems.Count - 1
+                Dim V As Object = mItems(i)
+                If mKeys(i) Is Nothing AndAlso V IsNot Nothing AndAlso (TypeOf V Is String OrElse V.GetType.IsPrimitive) AndAlso String.Equals(CStr(V), CStr(Key), StringComparison.OrdinalIgnoreCase) Then Return True
+            Next
+            Return False
         End Function
 
         Public Function ContainsKey(ByVal Key As String) As Boolean
-            Return Contains(Key)
+            Return Key IsNot Nothing AndAlso mKeyed.ContainsKey(Key)
         End Function
 
         ''' <summary>Removes by key (a String) or by 1-based index.</summary>

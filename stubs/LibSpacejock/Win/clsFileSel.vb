@@ -131,7 +131,8 @@ Namespace LibSpacejockWin
         Private Function FilterFromExtensions(ByVal Extensions As String) As String
             Dim Patterns As String = String.Join(";", Extensions.Split(New Char() {";"c, "|"c}, StringSplitOptions.RemoveEmptyEntries))
             If Patterns = "" Then Patterns = "*.*"
-            Return "Files (" & Patterns & ")|" & Patterns & "|All files (*.*)|*.*"
+            ' Mono's dialog matches patterns with case, so "*.TXT" also gets "*.txt" to find files as Windows does.
+            Return "Files (" & Patterns & ")|" & String.Join(";", Patterns.Split(";"c).Concat(Patterns.ToLowerInvariant.Split(";"c)).Distinct()) & "|All files (*.*)|*.*"
         End Function
 
         Private Function FirstExtension(ByVal Extensions As String) As String

@@ -16,10 +16,10 @@ Namespace LibSpacejockWin
         Private Const AuthorSiteCom As String = "http://www.author-com.example/"
         Private Const PenNameSiteComAu As String = "http://www.penname.example/"
 
-        ''' <summary>Opens the address in the default browser (Process.Start of the URL); a failure is logged and shown.</summary>
+        ''' <summary>Opens the address in the default browser (cFile.RunFile of the URL); a failure is logged and shown.</summary>
         Public Sub WebSiteVisit(ByVal URL As String)
             Try
-                Process.Start(New ProcessStartInfo(URL) With {.UseShellExecute = True})
+                CoreGlobals.cFile.RunFile(URL)
             Catch ex As Exception
                 CoreGlobals.cLog.AddAction(ex, Reflection.MethodBase.GetCurrentMethod)
                 MsgBox("Unable to open " & URL & vbCrLf & ex.Message, MsgBoxStyle.Exclamation)

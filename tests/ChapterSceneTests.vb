@@ -1,0 +1,332 @@
+Imports System.Drawing
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports LibSpacejockControls.CustomControls
+
+''' <summary>
+''' [chapters]: chapters, scenes and project notes in the main window (J34-J43, J50), driven through the menus, lists and
+''' scene tabs of a main window opened on the sample project (chapters 1 "Chapter One" [scenes 1 Arrival, 2 Storm] and
+''' 2 "Chapter Two" [scene 3 Departure]).
+''' </summary>
+Public Class ChapterSceneTests
+
+    Private Const Instance As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
+
+    Private Shared Function Open() As yWriter7.frmMain
+        Return StartMainWindow(WriteSampleProject(NewFolder()))
+    End Function
+
+    ''' <summary>A left click on the row named Key, as the list gets it from the mouse.</summary>
+    Private Shared Sub ClickRow(ByVal List As SJList, ByVal Key As Integer)
+        Dim B As Rectangle = List.Items(Key.ToString()).Bounds
+        Dim E As New MouseEventArgs(MouseButtons.Left, 1, B.X + 5, B.Y + B.Height \ 2, 0)
+        For Each Name As String In {"OnMouseDown", "OnMouseUp", "OnClick", "OnMouseClick"}
+            GetType(Control).GetMethod(Name, Instance).Invoke(List, New Object() {E})
+        Next
+        Pump(200)
+    End Sub
+
+    ''' <summary>Clicks the first key's row, then adds the other rows to the selection.</summary>
+    Private Shared Sub SelectRows(ByVal List As SJList, ByVal ParamArray Keys As Integer())
+        ClickRow(List, Keys(0))
+        For Each Key As Integer In Keys.Skip(1)
+            List.Items(Key.ToString()).Selected = True
+        Next
+        Pump(100)
+    End Sub
+
+    Private Shared Sub Yes(ByVal Box As Form)
+        Box.DialogResult = DialogResult.Yes
+    End Sub
+
+    ''' <summary>
+    ''' Runs Open and gives the modal windows it shows, one after the other, these answers; any further window is
+    ''' cancelled and fails the test.
+    ''' </summary>
+    Private Shared Sub WithAnswers(ByVal Open As Action, ByVal ParamArray Answers As DialogResult())
+        Dim Done As New List(Of Form)
+        Dim Watch As New Timer With {.Interval = 50}
+        AddHandler Watch.Tick, Sub()
+                                   For Each Box As Form In Application.OpenForms
+                                       If Box.Visible AndAlso Box.Modal AndAlso Not Done.Contains(Box) Then
+                                           Done.Add(Box)
+                                           Box.DialogResult = If(Done.Count <= Answers.Length, Answers(Done.Count - 1), DialogResult.Cancel)
+                                           Exit For
+                                       End If
+                                   Next
+                               End Sub
+        Watch.Start()
+        Try
+            Open()
+        Finally
+            Watch.Dispose()
+        End Try
+        Assert.True(Answers.Length = Done.Count, "Windows shown: " & String.Join(", ", Done.Select(Function(W) W.GetType().Name & " '" & W.Text & "'")))
+    End Sub
+
+    ''' <summary>A stand-in xdg-open first on the PATH; returns the file it writes each opened address to.</summary>
+    Private Shared Function RecordOpener() As String
+        Dim Folder As String = NewFolder()
+        Dim Opener As String = Path.Combine(Folder, "xdg-open")
+        File.WriteAllText(Opener, "#!/bin/sh" & vbLf & "echo ""$1"" >> '" & Path.Combine(Folder, "opened.txt") & "'" & vbLf)
+        Process.Start("chmod", "+x """ & Opener & """").WaitForExit()
+        Environment.SetEnvironmentVariable("PATH", Folder & ":" & Environment.GetEnvironmentVariable("PATH"))
+        Return Path.Combine(Folder, "opened.txt")
+    End Function
+
+    Private Shared Function Opened(ByVal Record As String) As String
+        For I As Integer = 1 To 50
+            If File.Exists(Record) Then Return File.ReadAllText(Record).Trim()
+            Threading.Thread.Sleep(100)
+        Next
+        Return ""
+    End Function
+
+    <Fact>
+    Public Sub J34_NewChapterIsNamedInItsDialogAndCombiningMovesTheScenesIntoTheFirst()
+        Dim F = Open()
+        Try
+            WithDialog(Of yWriter7.frmEditChapter)(Sub() F.mnuChapterNew.PerformClick(),
+                                                  Sub(D)
+                                                      D.txtTitle.Text = "Chapter Three"
+                                                      D.cmdOK.PerformClick()
+                                                  End Sub)
+            Assert.Equal({"Chapter One", "Chapter Two", "Chapter Three"}, F.cProject.Chapters.Cast(Of clsChapter).Select(Function(C) C.Title))
+
+            SelectRows(F.SJLChapters, 1, 2)
+            F.CombineSelectedChaptersToolStripMenuItem.PerformClick()
+            Assert.Equal({1, 2, 3}, F.cProject.ChapterByID(1).SceneIDs.Cast(Of Integer))
+            Assert.False(F.cProject.Chapters.IDUsed(2))
+        Finally
+            F.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J34_RemovingAChapterBacksUpTheProjectAndMovesItsScenesToTrash()
+        Dim F = Open()
+        Try
+            Dim Backups As String = Path.Combine(F.cProject.ProjectPath, "Autobackups")
+            If Directory.Exists(Backups) Then Directory.Delete(Backups, True)
+            ClickRow(F.SJLChapters, 1)
+            WithDialog(Of Form)(Sub() F.mnuRemoveChapter.PerformClick(), AddressOf Yes)
+            Assert.False(F.cProject.Chapters.IDUsed(1))
+            Assert.Equal({"Arrival", "Storm"}, F.cProject.TrashChapter.SceneIDs.Cast(Of Integer).Select(Function(ID) F.cProject.SceneByID(ID).Title).OrderBy(Function(T) T))
+            Assert.NotEmpty(Directory.GetFiles(Backups, "*.zip", SearchOption.AllDirectories))
+        Finally
+            F.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J35_StructureMarksAreStoredAndColourTheProgressiveCounts()
+        Dim F = Open()
+        Try
+            ClickRow(F.SJLChapters, 1)
+            F.ctxEndFrontmatter.PerformClick()
+            ClickRow(F.SJLChapters, 2)
+            F.ctxChapMarkStart.PerformClick()
+            F.tsbEnableRefresh.PerformButtonClick()
+            Assert.Equal(1, F.cProject.EndFrontMatterChID)
+            Assert.Equal(2, F.cProject.StartNovelChID)
+            Dim Front As clsCell = F.SJLChapters.Items("1").Cells(3)
+            Dim Novel As clsCell = F.SJLChapters.Items("2").Cells(3)
+            Assert.NotEqual(Front.FG, Novel.FG)
+            Assert.Equal({"13", "17"}, {Front.Text, Novel.Text})
+        Finally
+            F.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J36_NewSceneOpensTheEditorAndClonedOrDeletedScenesLandInTheirChapterOrTrash()
+        Dim F = Open()
+        Try
+            ClickRow(F.SJLChapters, 1)
+            F.mnuAddScene.PerformClick()
+            Pump()
+            Dim Editor = Application.OpenForms.OfType(Of yWriter7.frmEditor).Single(Function(E) E.Visible)
+            Dim NewID As Integer = F.cProject.ChapterByID(1).SceneIDs.Cast(Of Integer).Last()
+            Assert.Contains("SCID: " & NewID, Editor.Text)
+            Editor.Close()
+            Pump()
+
+            SelectRows(F.SJLScenes, 2)
+            F.DuplicateThisSceneToolStripMenuItem.PerformClick()
+            Assert.Equal({"Arrival", "Storm", "New Scene", "Storm"}, F.cProject.ChapterByID(1).SceneIDs.Cast(Of Integer).Select(Function(ID) F.cProject.SceneByID(ID).Title))
+
+            ClickRow(F.SJLScenes, NewID)
+            WithDialog(Of Form)(Sub() F.mnuRemoveScene.PerformClick(), AddressOf Yes)
+            Assert.Contains(NewID, F.cProject.TrashChapter.SceneIDs.Cast(Of Integer))
+            Assert.DoesNotContain(NewID, F.cProject.ChapterByID(1).SceneIDs.Cast(Of Integer))
+        Finally
+            F.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J37_StatusMenuItemsAndSceneTypeChangeTheSelectedScenes()
+        Dim F = Open()
+        Try
+            SelectRows(F.SJLScenes, 1, 2)
+            Dim FirstEdit As ToolStripItem = F.ctxSetStatus.DropDownItems.Cast(Of ToolStripItem).Single(Function(I) I.Text = "1st Edit")
+            FirstEdit.PerformClick()
+            Assert.Equal({3, 3}, {F.cProject.SceneByID(1).Status, F.cProject.SceneByID(2).Status})
+            Assert.Equal("1st Edit", F.SJLScenes.Items("2").Cells(3).Text)
+
+            SelectRows(F.SJLScenes, 1, 2)
+            F.ctxSetSceneTypeTodo.PerformClick()
+            Assert.Equal(ChapterOrSceneType.Todo, F.cProject.SceneByID(2).Type)
+            Assert.Equal(ChapterOrSceneType.Todo, F.cProject.ChapterByID(1).Type)
+        Finally
+            F.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J38_CutScenesPasteIntoAnotherChapterAndARecordDroppedOnAChapterJoinsItsScenes()
+        Dim F = Open()
+        Try
+            ClickRow(F.SJLChapters, 1)
+            SelectRows(F.SJLScenes, 2)
+            F.ctxCutScenes.PerformClick()
+            ClickRow(F.SJLChapters, 2)
+            ClickRow(F.SJLScenes, 3)
+            F.ctxPasteScenes.PerformClick()
+            Assert.Equal({2, 3}, F.cProject.ChapterByID(2).SceneIDs.Cast(Of Integer))
+            Assert.Equal({1}, F.cProject.ChapterByID(1).SceneIDs.Cast(Of Integer))
+
+            ' Anna dragged from the full character list onto Chapter Two.
+            F.SJLCharAll.Items(0).Selected = True
+            F.GetType().GetMethod("SJLCharAll_ItemDrag", Instance).Invoke(F, New Object() {F.SJLCharAll, Nothing})
+            Dim B As Rectangle = F.SJLChapters.Items("2").Bounds
+            Dim At As Point = F.SJLChapters.PointToScreen(New Point(B.X + 5, B.Y + B.Height \ 2))
+            Dim Data As New DataObject(DataFormats.StringFormat, F.SJLCharAll.SelectedKeys())
+            GetType(Control).GetMethod("OnDragDrop", Instance).Invoke(F.SJLChapters, New Object() {New DragEventArgs(Data, 0, At.X, At.Y, DragDropEffects.All, DragDropEffects.Copy)})
+            Dim Anna As Integer = CInt(F.SJLCharAll.Items(0).Key)
+            Assert.True(F.cProject.SceneByID(2).CharIDs.Contains(Anna))
+            Assert.True(F.cProject.SceneByID(3).CharIDs.Contains(Anna))
+        Finally
+            F.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J39_ScenesCopiedFromOneProjectArePastedIntoAnother()
+        Dim Source = Open()
+        Try
+            SelectRows(Source.SJLScenes, 2)
+            Source.ctxScenesToClipboard.PerformClick()
+        Finally
+            Source.Dispose()
+        End Try
+        Dim Target = Open()
+        Try
+            ClickRow(Target.SJLChapters, 2)
+            WithDialog(Of Form)(Sub() Target.ctxPasteScenesFromClipboard.PerformClick(), AddressOf Yes)
+            Dim Pasted = Target.cProject.ChapterByID(2).SceneIDs.Cast(Of Integer).Select(Function(ID) Target.cProject.SceneByID(ID))
+            Assert.Equal({"Departure", "Storm"}, Pasted.Select(Function(S) S.Title))
+            Assert.Equal("The storm broke at night.", Pasted.Last.Markup)
+        Finally
+            Target.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J40_SceneTabFieldsAreSavedWhenTheyLoseFocusAndTheirLinksOpen()
+        Dim Record As String = RecordOpener()
+        Dim F = Open()
+        Try
+            ClickRow(F.SJLScenes, 2)
+            F.txtSceneTitle.Text = "Storm at sea"
+            GetType(Control).GetMethod("OnLostFocus", Instance).Invoke(F.txtSceneTitle, New Object() {EventArgs.Empty})
+            F.TabControlScene.SelectedTab = F.tabSceneDescription
+            F.txtDesc.Text = "See http://example.com/tides"
+            GetType(Control).GetMethod("OnLostFocus", Instance).Invoke(F.txtDesc, New Object() {EventArgs.Empty})
+            Assert.Equal("Storm at sea", F.cProject.SceneByID(2).Title)
+            Assert.Equal("Storm at sea", F.SJLScenes.Items("2").Cells(2).Text)
+            Assert.Equal("See http://example.com/tides", F.cProject.SceneByID(2).DescText)
+
+            WithAnswers(Sub() GetType(RichTextBox).GetMethod("OnLinkClicked", Instance).Invoke(F.txtDesc, New Object() {New LinkClickedEventArgs("http://example.com/tides")}))
+            Assert.Equal("http://example.com/tides", Opened(Record))
+        Finally
+            F.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J41_FirstSentenceBecomesTheTitleOfEachSelectedScene()
+        Dim F = Open()
+        Try
+            F.cProject.SceneByID(2).Markup = "Thunder rolled. The storm broke."
+            SelectRows(F.SJLScenes, 1, 2)
+            WithDialog(Of Form)(Sub() F.mnuToSelectedScenesTitle.PerformClick(), AddressOf Yes)
+            Assert.Equal("Anna came to the harbour with the lantern.", F.cProject.SceneByID(1).Title)
+            Assert.Equal("Thunder rolled.", F.cProject.SceneByID(2).Title)
+            Assert.Equal("Departure", F.cProject.SceneByID(3).Title)
+        Finally
+            F.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J42_BlankLinesGoFromOneSceneAndFormattingFromAll()
+        Dim F = Open()
+        Try
+            F.cProject.SceneByID(2).Markup = "One." & vbCrLf & vbCrLf & "Two."
+            F.cProject.SceneByID(3).Markup = "A." & vbCrLf & vbCrLf & "B."
+            ClickRow(F.SJLScenes, 2)
+            WithDialog(Of Form)(Sub() F.tsmRemoveBlankLines.PerformClick(), AddressOf Yes)
+            Assert.Equal("One." & vbCrLf & "Two.", F.cProject.SceneByID(2).Markup)
+            Assert.Equal("A." & vbCrLf & vbCrLf & "B.", F.cProject.SceneByID(3).Markup)
+
+            ' Confirmed, then the backup taken first is reported.
+            WithAnswers(Sub() F.RemoveFormattingFromAllScenesToolStripMenuItem.PerformClick(), DialogResult.Yes, DialogResult.OK)
+            Assert.Equal("Anna came to the harbour with the lantern.", F.cProject.SceneByID(1).Markup)
+        Finally
+            F.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J43_SceneEditedInAnExternalEditorIsTakenBack()
+        Dim Record As String = RecordOpener()
+        Dim F = Open()
+        Try
+            ClickRow(F.SJLScenes, 2)
+            WithDialog(Of Form)(Sub() F.OpenRTFWithDefaultEditorToolStripMenuItem.PerformClick(), Sub(Warning) Warning.Close())
+            Dim Scene As clsScene = F.cProject.SceneByID(2)
+            Assert.True(Scene.EditingExternal)
+            Assert.Equal(Scene.TempRTFFile, Opened(Record))
+
+            File.WriteAllText(Scene.TempRTFFile, File.ReadAllText(Scene.TempRTFFile).Replace("The storm broke", "The gale broke"))
+            F.FinishedWithExternalEditorToolStripMenuItem.PerformClick()
+            Assert.False(Scene.EditingExternal)
+            Assert.Equal("The gale broke at night.", Scene.Markup.Trim())
+        Finally
+            F.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J50_NewNoteIsSavedAndDeletedNotesLeaveTheList()
+        Dim F = Open()
+        Try
+            F.TabControlMain.SelectedTab = F.tabProjectNotes
+            F.cmdNewProjectNote.PerformClick()
+            F.txtNoteTitle.Text = "Boats"
+            F.txtNoteEditor.Text = "Fishing boats at dawn."
+            F.cmdSaveProjectNote.PerformClick()
+            Dim Boats As clsNote = F.cProject.Notes.Cast(Of clsNote).Single(Function(N) N.Title = "Boats")
+            Assert.Equal("Fishing boats at dawn.", Boats.DescText)
+
+            ClickRow(F.SJLProjectNotes, Boats.ID)
+            WithDialog(Of Form)(Sub() F.DeleteNoteToolStripMenuItem.PerformClick(), AddressOf Yes)
+            Assert.Equal({"Research"}, F.cProject.Notes.Cast(Of clsNote).Select(Function(N) N.Title))
+            Assert.Equal({"Research"}, F.SJLProjectNotes.Items.Select(Function(R) R.Text))
+        Finally
+            F.Dispose()
+        End Try
+    End Sub
+
+End Class

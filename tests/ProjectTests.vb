@@ -1,0 +1,325 @@
+Imports System.Windows.Forms
+Imports LibSpacejock.Globals
+
+''' <summary>
+''' [project]: new, wizard, open, save, close, settings and variables, each driven through the main window's own
+''' menu items and answered through the dialogs the program shows. (Exit ends with End, so it is tried by hand only;
+''' the command line is StartTests.)
+''' </summary>
+Public Class ProjectTests
+
+    ''' <summary>
+    ''' Runs Open and hands each new modal window it shows (a form of the program, a message box, a file dialog),
+    ''' in the order shown, to the next of Answers. Each answer runs from the message loop, so it may itself open
+    ''' a window that the next answer handles. An answer that throws closes its window; the exception is rethrown
+    ''' once Open returns. Fails unless every answer was used.
+    ''' </summary>
+    Private Shared Sub Answer(ByVal Open As Action, ByVal ParamArray Answers As Action(Of Form)())
+        Dim Seen As New List(Of Form)(Application.OpenForms.Cast(Of Form)())
+        Dim Used As Integer = 0
+        Dim Failure As Exception = Nothing
+        Dim Watch As New Timer With {.Interval = 50}
+        AddHandler Watch.Tick, Sub()
+                                   If Used = Answers.Length Then Exit Sub
+                                   For Each D As Form In Application.OpenForms
+                                       If D.Visible AndAlso D.Modal AndAlso Not Seen.Contains(D) Then
+                                           Seen.Add(D)
+                                           Dim A As Action(Of Form) = Answers(Used)
+                                           Used += 1
+                                           D.BeginInvoke(Sub()
+                                                             Try
+                                                                 A(D)
+                                                             Catch ex As Exception
+                                                                 Failure = ex
+                                                                 D.Close()
+                                                             End Try
+                                                         End Sub)
+                                           Exit For
+                                       End If
+                                   Next
+                               End Sub
+        Watch.Start()
+        Try
+            Open()
+        Finally
+            Watch.Stop()
+            Watch.Dispose()
+        End Try
+        If Failure IsNot Nothing Then Throw New Exception("An answer failed", Failure)
+        Assert.Equal(Answers.Length, Used)
+    End Sub
+
+    ''' <summary>Types FileName into a file dialog's name box and presses its Open/Save button.</summary>
+    Private Shared Sub ChooseFile(ByVal D As Form, ByVal FileName As String)
+        D.Controls.OfType(Of ComboBox)().First(Function(C) C.DropDownStyle = ComboBoxStyle.DropDown).Text = FileName
+        CType(D.AcceptButton, Button).PerformClick()
+    End Sub
+
+    ''' <summary>A project read back from its file by LibYW7.</summary>
+    Private Shared Function ReadBack(ByVal ProjectFile As String) As clsProject
+        Dim P As New clsProject
+        P.StopAutoSaveTimer()
+        Assert.True(P.LoadProjectFromXML(Path.GetDirectoryName(ProjectFile), File.ReadAllText(ProjectFile)))
+        Return P
+    End Function
+
+    ''' <summary>Whether the window takes input (Mono keeps this in its X11 layer, not in Form.Enabled).</summary>
+    Private Shared Function TakesInput(ByVal F As Form) As Boolean
+        Dim XplatUI As Type = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUI")
+        Return CBool(XplatUI.GetMethod("IsEnabled", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).Invoke(Nothing, {F.Handle}))
+    End Function
+
+    Private Class NoArguments
+        Inherits Microsoft.VisualBasic.ApplicationServices.ConsoleApplicationBase
+        Public Sub New()
+            InternalCommandLine = New ObjectModel.ReadOnlyCollection(Of String)(New String() {})
+        End Sub
+    End Class
+
+    <Fact>
+    Public Sub J01_CreateEmptyProject_SavesTheOpenOneFirst()
+        Dim OldFile As String = WriteSampleProject(NewFolder())
+        Dim NewFile As String = Path.Combine(NewFolder(), "Empty.yw7")
+        Dim F As yWriter7.frmMain = StartMainWindow(OldFile)
+        Try
+            F.cProject.Title = "Pending edit"
+            F.cProject.QuickSave()
+            Answer(Sub() F.mnuNewProj.PerformClick(), Sub(D) ChooseFile(D, NewFile))
+            Assert.Equal(NewFile, F.cProject.FileWithPath)
+            Assert.True(File.Exists(NewFile & ".lock"))
+            Assert.True(Directory.Exists(Path.Combine(Path.GetDirectoryName(NewFile), "Export")))
+            Assert.Equal(0, F.SJLChapters.Items.Count)
+            Assert.False(File.Exists(OldFile & ".lock"))
+            Assert.Equal("Pending edit", ReadBack(OldFile).Title)
+        Finally
+            F.Dispose()
+        End Try
+    End Sub
+
+    Private Shared Sub RunWizard(ByVal D As Form, ByVal Folder As String)
+        Dim W As yWriter7.frmProjectWizard = CType(D, yWriter7.frmProjectWizard)
+        W.cmdNext.PerformClick()
+        W.txtProjTitle.Text = "Night Harbour"
+        W.cmdNext.PerformClick()
+        W.txtAuthor.Text = "B. Author"
+        W.cmdNext.PerformClick()
+        W.txtProjectpath.Text = Folder
+        W.cmdNext.PerformClick()
+        W.cmdNext.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub J02_ProjectWizard_MakesTheSampleProjectWithTitleAndAuthor()
+        Dim Folder As String = NewFolder()
+        Dim F As yWriter7.frmMain = StartMainWindow(WriteSampleProject(NewFolder()))
+        Try
+            Answer(Sub() F.mnuProjectWizard.PerformClick(), Sub(D) RunWizard(D, Folder), Sub(Hint) Hint.Close())
+            Dim NewFile As String = Path.Combine(Folder, "Night Harbour.yw7")
+            Dim P As clsProject = ReadBack(NewFile)
+            Assert.Equal({"Night Harbour", "B. Author"}, {P.Title, P.AuthorName})
+            Assert.Equal({1, 2, 2, 1, 1}, {P.ChapterCount, P.Scenes.Count, P.Chars.Count, P.Locations.Count, P.Items.Count})
+            Assert.Equal(NewFile, F.cProject.FileWithPath)
+            Assert.Equal(1, F.SJLChapters.Items.Count)
+        Finally
+            F.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J02_ProjectWizard_RefusesAFolderThatHoldsAProject()
+        Dim Folder As String = NewFolder()
+        File.WriteAllText(Path.Combine(Folder, "Other.yw7"), "")
+        Dim F As yWriter7.frmMain = StartMainWindow(WriteSampleProject(NewFolder()))
+        Try
+            Answer(Sub() F.mnuProjectWizard.PerformClick(), Sub(D) RunWizard(D, Folder), Sub(Refusal) Refusal.Close())
+            Assert.False(File.Exists(Path.Combine(Folder, "Night Harbour.yw7")))
+        Finally
+            F.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J03_OpenDialog_RecentList_AndReopenAtStart()
+        Dim A As String = WriteSampleProject(NewFolder())
+        Dim B As String = WriteSampleProject(NewFolder())
+        Dim F As yWriter7.frmMain = StartMainWindow(A)
+        Try
+            Answer(Sub() F.mnuLoadProj.PerformClick(), Sub(D) ChooseFile(D, B))
+            Assert.Equal(B, F.cProject.FileWithPath)
+            Assert.True(File.Exists(B & ".lock"))
+            Assert.False(File.Exists(A & ".lock"))
+            Assert.Equal({B, A}, {cSettings.sGet("Recent0", ""), cSettings.sGet("Recent1", "")})
+            Dim Recent = F.mnuOpenRecent.DropDownItems.OfType(Of ToolStripMenuItem)()
+            Assert.Equal({B, A}, Recent.Take(2).Select(Function(M) CStr(M.Tag)))
+            Recent.First(Function(M) CStr(M.Tag) = A).PerformClick()
+            Assert.Equal(A, F.cProject.FileWithPath)
+        Finally
+            F.Dispose()
+        End Try
+
+        ' At the next start, with no project on the command line, the ini's last project is opened again.
+        Dim Settings As String = Path.Combine(NewFolder(), LibSpacejockWin.App.App.ExeRoot())
+        Directory.CreateDirectory(Settings)
+        File.WriteAllText(Path.Combine(Settings, LibSpacejockWin.App.App.ExeRoot() & ".ini"), "LoadPreviousProjectOnStartup=True" & vbCrLf & "LastProjectFileV7=" & B & vbCrLf)
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Path.GetDirectoryName(Settings))
+        LibSpacejockWin.modMy.MyApplication = New NoArguments
+        Dim F2 As New yWriter7.frmMain
+        Try
+            F2.Show()
+            Pump()
+            Assert.Equal(B, F2.cProject.FileWithPath)
+            Assert.Equal(2, F2.SJLChapters.Items.Count)
+        Finally
+            F2.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J04_Save_Menu_Keys_AndAutosave()
+        Dim ProjectFile As String = WriteSampleProject(NewFolder())
+        Dim F As yWriter7.frmMain = StartMainWindow(ProjectFile)
+        Try
+            F.cProject.Title = "By menu"
+            F.mnuSaveProj.PerformClick()
+            Assert.Equal("By menu", ReadBack(ProjectFile).Title)
+            Assert.Equal("Sample", ReadBack(Path.ChangeExtension(ProjectFile, ".V7.bak")).Title)
+            Assert.Equal(ProjectFile, cSettings.sGet("LastProjectFileV7", ""))
+
+            F.cProject.Title = "By keys"
+            GetType(Control).GetMethod("OnKeyUp", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(F, {New KeyEventArgs(Keys.S Or Keys.Control Or Keys.Shift)})
+            Assert.Equal("By keys", ReadBack(ProjectFile).Title)
+
+            ' A quick save only leaves a token; the project's save timer writes it (its 30 s made short here).
+            F.cProject.Title = "By timer"
+            F.cProject.QuickSave()
+            Assert.Equal("By keys", ReadBack(ProjectFile).Title)
+            CType(GetType(clsProject).GetProperty("SaveTimer", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(F.cProject), Timers.Timer).Interval = 100
+            Dim Until As Date = Now.AddSeconds(5)
+            Do While Not File.ReadAllText(ProjectFile).Contains("By timer") AndAlso Now < Until
+                Pump(100)
+            Loop
+            Pump()
+            Assert.Equal("By timer", ReadBack(ProjectFile).Title)
+        Finally
+            F.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J05_Close_SavesBacksUpAndUnlocks()
+        Dim ProjectFile As String = WriteSampleProject(NewFolder())
+        Dim F As yWriter7.frmMain = StartMainWindow(ProjectFile)
+        Try
+            Assert.True(File.Exists(ProjectFile & ".lock"))
+            F.cProject.Title = "Closed"
+            F.mnuCloseProject.PerformClick()
+            Assert.Equal("Closed", ReadBack(ProjectFile).Title)
+            Assert.False(File.Exists(ProjectFile & ".lock"))
+            Assert.NotEmpty(Directory.GetFiles(Path.Combine(Path.GetDirectoryName(ProjectFile), "Autobackups"), "*.zip", SearchOption.AllDirectories))
+            Assert.True(F.cProject.IsEmpty)
+            Assert.Equal(0, F.SJLChapters.Items.Count)
+        Finally
+            F.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J07_ProjectSettings_AreSavedAndReadBack()
+        Dim ProjectFile As String = WriteSampleProject(NewFolder())
+        Dim Folder As String = Path.GetDirectoryName(ProjectFile)
+        Dim F As yWriter7.frmMain = StartMainWindow(ProjectFile)
+        Dim PasswordShown As Boolean = True
+        Try
+            Answer(Sub() F.mnuSettings.PerformClick(),
+                   Sub(D)
+                       Dim S As yWriter7.frmProjectSettings = CType(D, yWriter7.frmProjectSettings)
+                       PasswordShown = S.pnlPassword.Visible
+                       S.TabControl1.SelectedTab = S.TabPage6
+                       S.cmdWriteCSS.PerformClick()
+                       S.txtTitle.Text = "Night Harbour" : S.txtDesc.Text = "A tale." : S.txtAuthor.Text = "B. Author" : S.txtBio.Text = "Sailor."
+                       S.txtField0.Text = "Tension" : S.txtField3.Text = "Mood"
+                       S.chkOverWrite.Checked = True
+                       S.chkLatexSingleQuotes.Checked = True : S.chkLatexSuppressTitles.Checked = True
+                       S.chkSuppressLatexPageNumbers.Checked = True : S.chkNoLatexAuthor.Checked = True
+                       S.cmbLatexSceneDivider.Text = "\bigskip" : S.cmbHtmlSceneDivider.Text = "<hr />"
+                       S.cmbRTFDivider.Text = "~" : S.cmbDocXDivider.Text = "#"
+                       S.cmbHTMLEncoding.Text = "iso-8859-1" : S.chkHTMLUnicode.Checked = False
+                       S.txtAppendToEbookExportPath.Text = "Kindle" : S.chkPlainTextMode.Checked = True
+                       S.optYW6.Checked = True
+                       S.cmdSave.PerformClick()
+                   End Sub,
+                   Sub(CssWritten) CssWritten.Close())
+            Assert.False(PasswordShown)
+            Assert.True(File.Exists(Path.Combine(Folder, "Project.css")))
+            Assert.True(cSettings.sGet("OverwriteExport", False))
+            Assert.Contains("Night Harbour", F.Text)
+        Finally
+            F.Dispose()
+        End Try
+
+        ' The file format change wrote the project as .yw6; the dialog shows every field again from it.
+        Dim F2 As yWriter7.frmMain = StartMainWindow(Path.ChangeExtension(ProjectFile, ".yw6"))
+        Dim Shown As yWriter7.frmProjectSettings = Nothing
+        Try
+            Answer(Sub() F2.mnuSettings.PerformClick(),
+                   Sub(D)
+                       Shown = CType(D, yWriter7.frmProjectSettings)
+                       Shown.cmdCancel.PerformClick()
+                   End Sub)
+            With Shown
+                Assert.Equal({"Night Harbour", "A tale.", "B. Author", "Sailor.", "Tension", "Mood", "\bigskip", "<hr />", "~", "#", "iso-8859-1", "Kindle"},
+                             {.txtTitle.Text, .txtDesc.Text, .txtAuthor.Text, .txtBio.Text, .txtField0.Text, .txtField3.Text, .cmbLatexSceneDivider.Text,
+                              .cmbHtmlSceneDivider.Text, .cmbRTFDivider.Text, .cmbDocXDivider.Text, .cmbHTMLEncoding.Text, .txtAppendToEbookExportPath.Text})
+                Assert.True(.chkLatexSingleQuotes.Checked AndAlso .chkLatexSuppressTitles.Checked AndAlso .chkSuppressLatexPageNumbers.Checked AndAlso
+                            .chkNoLatexAuthor.Checked AndAlso .chkPlainTextMode.Checked AndAlso .optYW6.Checked AndAlso Not .chkHTMLUnicode.Checked)
+                Assert.Equal(Now.Date.AddDays(29), CDate(.lblDeadlineEnd0.Text))
+            End With
+        Finally
+            F2.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J08_ProjectAndGlobalVariables()
+        Dim ProjectFile As String = WriteSampleProject(NewFolder())
+        Dim F As yWriter7.frmMain = StartMainWindow(ProjectFile)
+        Try
+            F.cProject.AddToAllExporters("Kindle")
+            Answer(Sub() F.ProjectVariablesToolStripMenuItem.PerformClick(),
+                   Sub(D)
+                       Dim V As yWriter7.frmProjectVar = CType(D, yWriter7.frmProjectVar)
+                       For Each Name As String In {"Hero", "Villain"}
+                           V.txtVariable.Text = Name
+                           V.txtValue.Text = "Anna"
+                           V.cmdAddUpdate.PerformClick()
+                       Next
+                       V.ListVar.SelectedItem = V.ListVar.Items.Cast(Of clsVar)().First(Function(X) X.Title = "Villain")
+                       V.cmdDelete.PerformClick()
+                       V.txtVariable.Text = "Hero"
+                       V.ctxExportTags.Items(0).PerformClick()
+                       V.cmdAddUpdate.PerformClick()
+                       V.ListVar.SelectedIndex = 0
+                       V.CopyToolStripMenuItem.PerformClick()
+                       V.cmdOkay.PerformClick()
+                   End Sub)
+            Assert.True(TakesInput(F))
+            F.mnuSaveProj.PerformClick()
+            Dim Vars As clsVars = ReadBack(ProjectFile).cVars
+            Assert.Equal({"Hero"}, Vars.Cast(Of clsVar)().Select(Function(X) X.Title))
+            Assert.Equal("Kindle", Vars.Cast(Of clsVar)().First().ImageFile)
+
+            Answer(Sub() F.GlobalVariablesToolStripMenuItem.PerformClick(),
+                   Sub(D)
+                       Dim V As yWriter7.frmProjectVar = CType(D, yWriter7.frmProjectVar)
+                       V.PasteToolStripMenuItem.PerformClick()
+                       V.cmdOkay.PerformClick()
+                   End Sub)
+            Dim GlobalVars As New clsVars
+            GlobalVars.CreateFromXML(File.ReadAllText(LibYW7.modGlobals.GLOBALS_FILE))
+            Assert.Equal({"Hero"}, GlobalVars.Cast(Of clsVar)().Select(Function(X) X.Title))
+        Finally
+            F.Dispose()
+        End Try
+    End Sub
+
+End Class

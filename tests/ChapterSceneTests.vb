@@ -143,9 +143,10 @@ Public Class ChapterSceneTests
         Dim F = Open()
         Try
             ClickRow(F.SJLChapters, 1)
+            Dim Before = Application.OpenForms.OfType(Of yWriter7.frmEditor).Where(Function(E) E.Visible).ToList()
             F.mnuAddScene.PerformClick()
             Pump()
-            Dim Editor = Application.OpenForms.OfType(Of yWriter7.frmEditor).Single(Function(E) E.Visible)
+            Dim Editor = Application.OpenForms.OfType(Of yWriter7.frmEditor).Single(Function(E) E.Visible AndAlso Not Before.Contains(E))
             Dim NewID As Integer = F.cProject.ChapterByID(1).SceneIDs.Cast(Of Integer).Last()
             Assert.Contains("SCID: " & NewID, Editor.Text)
             Editor.Close()

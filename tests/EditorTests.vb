@@ -110,6 +110,24 @@ Public Class EditorTests
             E.tsbAlignCentre.PerformClick()
             E.mnuSave.PerformClick()
             Assert.Equal("[c]Anna [b]came[/b] [u]to[/u] the /* [b]harbour[/b] */ [s]with[/s] the lantern.[/c]", F.cProject.SceneByID(1).Markup)
+
+            ' A highlight colour removed in its dialog leaves the Highlight menu; a font picked is used for the next scene.
+            Dim Items As Integer = E.tsmHighlight.DropDownItems.Count
+            WithDialog(Of yWriter7.frmHighlightColours)(Sub() E.SetupHighlightColoursToolStripMenuItem.PerformClick(),
+                                                         Sub(D)
+                                                             D.ListView1.Items(0).Focused = True
+                                                             D.cmdDelete.PerformClick()
+                                                             D.cmdOk.PerformClick()
+                                                         End Sub)
+            Assert.Equal(Items - 1, E.tsmHighlight.DropDownItems.Count)
+            WithDialog(Of LibSpacejockWin.frmPickFont)(Sub() E.mnuSelectFont.PerformClick(),
+                                                        Sub(D)
+                                                            D.Controls.OfType(Of NumericUpDown).First.Value = 14
+                                                            CType(D.AcceptButton, Button).PerformClick()
+                                                        End Sub)
+            E.cmdNext.PerformClick()
+            Pump(600)
+            Assert.Equal(14.0F, F.colEditors.Item("2").txtMain.Font.Size)
         Finally
             F.Dispose()
         End Try

@@ -254,6 +254,7 @@ Public Class ProjectTests
             Assert.True(cSettings.sGet("OverwriteExport", False))
             Assert.Contains("Night Harbour", F.Text)
         Finally
+            cSettings.sSet("OverwriteExport", False)
             F.Dispose()
         End Try
 
@@ -318,6 +319,7 @@ Public Class ProjectTests
             GlobalVars.CreateFromXML(File.ReadAllText(LibYW7.modGlobals.GLOBALS_FILE))
             Assert.Equal({"Hero"}, GlobalVars.Cast(Of clsVar)().Select(Function(X) X.Title))
         Finally
+            LibYW7.modGlobals.cVarsGlobal.Clear()
             F.Dispose()
         End Try
     End Sub

@@ -78,9 +78,10 @@ Public Class RecordTests
             Assert.True(File.Exists(Path.Combine(Folder, "Images", "face.png")))
 
             ' The list window (View/Edit) shows both; Edit opens the focused one.
+            Dim Listed As String() = Nothing
             WithDialog(Of yWriter7.frmListRecords)(Sub() F.mnuEditChar.PerformClick(),
                                                   Sub(L)
-                                                      Assert.Equal({"Anna", "Bob"}, L.SJL.Items.Select(Function(R) R.Text))
+                                                      Listed = L.SJL.Items.Select(Function(R) R.Text).ToArray
                                                       L.SJL.FocusedItem = L.SJL.Items(1)
                                                       WithDialog(Of yWriter7.frmEditCharacter)(Sub() L.cmdEdit.PerformClick(),
                                                                                               Sub(E)
@@ -89,6 +90,7 @@ Public Class RecordTests
                                                                                               End Sub)
                                                       L.cmdOK.PerformClick()
                                                   End Sub)
+            Assert.Equal({"Anna", "Bob"}, Listed)
             F.mnuSaveProj.PerformClick()
             Dim Saved As String = File.ReadAllText(F.cProject.FileWithPath)
             Assert.Contains("<Title><![CDATA[Bob]]></Title>", Saved)
@@ -112,6 +114,7 @@ Public Class RecordTests
         Dim F As yWriter7.frmMain = StartMainWindow(WriteSampleProject(Folder))
         Try
             Dim Picture As String = NewImage("castle.png")
+            Dim Listed As String() = Nothing
             WithDialog(Of yWriter7.frmListRecords)(Sub() F.mnuAddLocation.PerformClick(),
                                                   Sub(L)
                                                       WithDialog(Of yWriter7.frmEditLocation)(Sub() L.cmdAdd.PerformClick(),
@@ -122,9 +125,10 @@ Public Class RecordTests
                                                                                                  E.cmdOK.PerformClick()
                                                                                              End Sub)
                                                       WithDialog(Of yWriter7.frmEditLocation)(Sub() L.cmdAdd.PerformClick(), Sub(E) E.cmdCancel.PerformClick())
-                                                      Assert.Equal({"Harbour", "Castle"}, L.SJL.Items.Select(Function(R) R.Text))
+                                                      Listed = L.SJL.Items.Select(Function(R) R.Text).ToArray
                                                       L.cmdOK.PerformClick()
                                                   End Sub)
+            Assert.Equal({"Harbour", "Castle"}, Listed)
             Assert.Equal(2, F.cProject.LocationCount)
             Dim Castle As LibYW7.clsLocation = F.cProject.Locations.First(Function(L) L.Title = "Castle")
             Assert.Equal("castle.png", Castle.ImageFile)
@@ -151,12 +155,14 @@ Public Class RecordTests
             Pump()
             ' Enter on the item's row opens it again.
             Click(F.SJLProjectItems, F.SJLProjectItems.Items(1))
+            Dim Shown As String = Nothing
             WithDialog(Of yWriter7.frmEditItem)(Sub() Send(F.SJLProjectItems, &H102, 13, IntPtr.Zero),
                                                Sub(E)
-                                                   Assert.Equal("Sword", E.txtTitle.Text)
+                                                   Shown = E.txtTitle.Text
                                                    E.txtAKA.Text = "Blade"
                                                    E.cmdOK.PerformClick()
                                                End Sub)
+            Assert.Equal("Sword", Shown)
             Dim Sword As LibYW7.clsItem = F.cProject.Items.First(Function(I) I.Title = "Sword")
             Assert.Equal({"Blade", "sword.png"}, {Sword.AKA, Sword.ImageFile})
             Assert.True(File.Exists(Path.Combine(Folder, "Images", "sword.png")))

@@ -353,20 +353,25 @@ Partial Class frmMain
         If Not exportProject.CriticalSave Then Exit Sub
 
         Dim ChapterID As Integer
-        ' Every removal loop runs from the highest index down to 1. Removing by index shifts
-        ' the later entries, so a forward loop would skip records.
-        For SelChapIndex = exportProject.ChapterCount To 1 Step -1
-            ChapterID = exportProject.Chapters.ByIndex(SelChapIndex).ID
-            exportProject.RemoveChapterOnlyByID(ChapterID)
-        Next
-
         'Delete the scenes not selected
         Dim SceneID As Integer
         ' sceneIDs comes from the main window's selection, so only scenes selected there
         ' survive in the copy.
+        ' Every removal loop runs from the highest index down to 1. Removing by index shifts
+        ' the later entries, so a forward loop would skip records.
         For ExpSceneIndex = exportProject.SceneCount To 1 Step -1
             SceneID = exportProject.Scenes.SceneByIndex(ExpSceneIndex).ID
-            If Not sceneIDs.Contains(SceneID) Then exportProject.DeleteSceneByID(SceneID)
+            ' The first delete moves a scene to the Trash, the second removes it from there.
+            If Not sceneIDs.Contains(SceneID) Then
+                exportProject.DeleteSceneByID(SceneID)
+                If exportProject.Scenes.IDUsed(SceneID) Then exportProject.DeleteSceneByID(SceneID)
+            End If
+        Next
+
+        ' Only chapters left without scenes (the Trash among them) are removed.
+        For SelChapIndex = exportProject.ChapterCount To 1 Step -1
+            ChapterID = exportProject.Chapters.ByIndex(SelChapIndex).ID
+            If exportProject.Chapters.ByIndex(SelChapIndex).SceneCount = 0 Then exportProject.RemoveChapterOnlyByID(ChapterID)
         Next
 
         'Collect the characters, locations and items used by the remaining scenes

@@ -414,7 +414,10 @@ Partial Class frmMain
                         dropIndex = selectedIndex + 1
                     End If
                 End If
+                ' Marking the row under the pointer must not show that chapter (which ends the drag).
+                IgnoreFocusChange = True
                 dropItem.Selected = True
+                IgnoreFocusChange = False
                 'Restore the dropIndex to same place after scrolling down.
                 Try
                     ' The pauses and forced event pumping slow the scroll to about one row per

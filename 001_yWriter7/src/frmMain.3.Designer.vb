@@ -3801,7 +3801,6 @@ Partial Class frmMain
         'StatusStrip1
         '
         Me.StatusStrip1.AutoSize = False
-        Me.StatusStrip1.BackColor = Color.Transparent
         Me.StatusStrip1.ImageScalingSize = New Size(20, 20)
         Me.StatusStrip1.Items.AddRange(New ToolStripItem() {Me.tssVersion, Me.tssWordcount, Me.tssBackupButton, Me.tssPrintProgress, Me.tssStatus, Me.tssProgress, Me.tssUpdateCount, Me.tsbEnableRefresh})
         Me.StatusStrip1.Location = New Point(0, 570)

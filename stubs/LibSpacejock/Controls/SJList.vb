@@ -591,14 +591,14 @@ Namespace LibSpacejockControls.CustomControls
         End Sub
 
         ''' <summary>
-        ''' A row's Selected changed by code: repaints and, outside the list's own changes (BeginUpdate), raises
-        ''' SelectedIndexChanged, as the callers that select a row in code expect (they set a flag around it where they
-        ''' want it ignored); a row selected while no row has the focus becomes the focused row, as a click makes it.
+        ''' A row's Selected changed by code: repaints; outside the list's own changes (BeginUpdate), a row selected while no
+        ''' row has the focus becomes the focused (current) row, as a click makes it, and SelectedIndexChanged is raised, as
+        ''' the callers that select the first row of a refilled list expect; selecting more rows only adds to the selection.
         ''' </summary>
         Friend Sub RowSelectionSet(ByVal Row As clsRow)
             RedrawBody()
-            If mUpdating > 0 Then Exit Sub
-            If Row.Selected AndAlso mFocused Is Nothing Then SetFocus(Row, True)
+            If mUpdating > 0 OrElse Not Row.Selected OrElse mFocused IsNot Nothing Then Exit Sub
+            SetFocus(Row, True)
             RaiseSelectionChanged()
         End Sub
 

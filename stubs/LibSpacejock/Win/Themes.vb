@@ -122,7 +122,7 @@ Namespace LibSpacejockWin
 
         Private Sub ApplyTo(ByVal Controls As Control.ControlCollection, ByVal BG As Color, ByVal FG As Color)
             For Each c As Control In Controls
-                If TypeOf c Is TextBoxBase OrElse TypeOf c Is ComboBox OrElse TypeOf c Is ListBox OrElse TypeOf c Is ListView OrElse TypeOf c Is TreeView OrElse TypeOf c Is NumericUpDown Then
+                If TypeOf c Is TextBoxBase OrElse TypeOf c Is ComboBox OrElse TypeOf c Is ListBox OrElse TypeOf c Is ListView OrElse TypeOf c Is TreeView OrElse TypeOf c Is NumericUpDown OrElse TypeOf c Is LibSpacejockControls.CustomControls.SJList Then
                     c.BackColor = BG
                     c.ForeColor = FG
                 End If

@@ -18,6 +18,7 @@ Namespace LibSpacejockWin
         Public Sub New(ByVal NameKey As String, ByVal SizeKey As String)
             mNameKey = NameKey
             mSizeKey = SizeKey
+            Name = "frmPickFont"
             Text = "Select Font"
             FormBorderStyle = FormBorderStyle.FixedDialog
             MaximizeBox = False
@@ -31,7 +32,7 @@ Namespace LibSpacejockWin
             lstFonts.Items.AddRange((From ff In FontFamily.Families Select ff.Name Distinct Order By Name).Cast(Of Object).ToArray)
             AddHandler lstFonts.SelectedIndexChanged, AddressOf ShowSample
 
-            Dim lblSize As New Label With {.Text = "Size", .Location = New Point(270, 10), .AutoSize = True}
+            Dim lblSize As New Label With {.Name = "lblSize", .Text = "Size", .Location = New Point(270, 10), .AutoSize = True}
             numSize.SetBounds(270, 30, 80, 22)
             numSize.DecimalPlaces = 1
             numSize.Minimum = 6
@@ -44,8 +45,10 @@ Namespace LibSpacejockWin
             lblSample.BorderStyle = BorderStyle.FixedSingle
             lblSample.TextAlign = ContentAlignment.MiddleCenter
 
+            cmdOK.Name = "cmdOK"
             cmdOK.Text = "OK"
             cmdOK.SetBounds(256, 300, 75, 24)
+            cmdCancel.Name = "cmdCancel"
             cmdCancel.Text = "Cancel"
             cmdCancel.SetBounds(337, 300, 75, 24)
 

@@ -103,6 +103,20 @@ Public Class ChapterSceneTests
     End Sub
 
     <Fact>
+    Public Sub J34_RenumberedChapterTitlesShowInTheChapterList()
+        Dim F = Open()
+        Try
+            F.cProject.ChapterByID(1).Title = "Chapter 5"
+            F.cProject.ChapterByID(2).Title = "Chapter 9"
+            WithDialog(Of Form)(Sub() F.mnuRenumber.PerformClick(), AddressOf Yes)
+            Pump(600)
+            Assert.Equal({"Chapter 1", "Chapter 2"}, F.SJLChapters.Items.Select(Function(R) R.Text))
+        Finally
+            F.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub J34_RemovingAChapterBacksUpTheProjectAndMovesItsScenesToTrash()
         Dim F = Open()
         Try
@@ -197,13 +211,16 @@ Public Class ChapterSceneTests
             Assert.Equal({2, 3}, F.cProject.ChapterByID(2).SceneIDs.Cast(Of Integer))
             Assert.Equal({1}, F.cProject.ChapterByID(1).SceneIDs.Cast(Of Integer))
 
-            ' Anna dragged from the full character list onto Chapter Two.
+            ' Anna dragged from the full character list onto Chapter Two, once the lists have caught up.
+            Pump(500)
             F.SJLCharAll.Items(0).Selected = True
             F.GetType().GetMethod("SJLCharAll_ItemDrag", Instance).Invoke(F, New Object() {F.SJLCharAll, Nothing})
             Dim B As Rectangle = F.SJLChapters.Items("2").Bounds
             Dim At As Point = F.SJLChapters.PointToScreen(New Point(B.X + 5, B.Y + B.Height \ 2))
             Dim Data As New DataObject(DataFormats.StringFormat, F.SJLCharAll.SelectedKeys())
-            GetType(Control).GetMethod("OnDragDrop", Instance).Invoke(F.SJLChapters, New Object() {New DragEventArgs(Data, 0, At.X, At.Y, DragDropEffects.All, DragDropEffects.Copy)})
+            For Each Name As String In {"OnDragOver", "OnDragDrop"}
+                GetType(Control).GetMethod(Name, Instance).Invoke(F.SJLChapters, New Object() {New DragEventArgs(Data, 0, At.X, At.Y, DragDropEffects.All, DragDropEffects.Copy)})
+            Next
             Dim Anna As Integer = CInt(F.SJLCharAll.Items(0).Key)
             Assert.True(F.cProject.SceneByID(2).CharIDs.Contains(Anna))
             Assert.True(F.cProject.SceneByID(3).CharIDs.Contains(Anna))

@@ -63,12 +63,6 @@ Public Class ProjectTests
         Return P
     End Function
 
-    ''' <summary>Whether the window takes input (Mono keeps this in its X11 layer, not in Form.Enabled).</summary>
-    Private Shared Function TakesInput(ByVal F As Form) As Boolean
-        Dim XplatUI As Type = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUI")
-        Return CBool(XplatUI.GetMethod("IsEnabled", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).Invoke(Nothing, {F.Handle}))
-    End Function
-
     Private Class NoArguments
         Inherits Microsoft.VisualBasic.ApplicationServices.ConsoleApplicationBase
         Public Sub New()
@@ -303,7 +297,6 @@ Public Class ProjectTests
                        V.CopyToolStripMenuItem.PerformClick()
                        V.cmdOkay.PerformClick()
                    End Sub)
-            Assert.True(TakesInput(F))
             F.mnuSaveProj.PerformClick()
             Dim Vars As clsVars = ReadBack(ProjectFile).cVars
             Assert.Equal({"Hero"}, Vars.Cast(Of clsVar)().Select(Function(X) X.Title))

@@ -336,6 +336,10 @@ Partial Friend Class frmMain
 									ChapterListNeedsRefill = True
 							End Select
 
+						' All chapters renumbered or resorted: the rows are rebuilt in the new order.
+						Case eRecord.AllChapters
+							ChapterListNeedsRefill = True
+
 						' * * * * * * * * * * * * changing characters * * * * * * * * * * *
 						Case eRecord.CharacterProject, eRecord.PrefixedCharacter
 							CharListNeedsRefill = True

@@ -155,12 +155,10 @@ Public Class frmProjectVar
     ''' </summary>
     Private Sub cmdOkay_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOkay.Click
         Call AddUpdate()
-        Me.DialogResult = DialogResult.OK
         Me.Hide()
     End Sub
 
     Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
-        Me.DialogResult = DialogResult.Cancel
         Me.Hide()
     End Sub
 

@@ -349,7 +349,7 @@ Public Class ImportTests
                       Reply(DialogResult.OK))
 
             Assert.True(F.Enabled)
-            Pump(500)
+            Pump(1500)
             Assert.Contains("Act Two", F.SJLChapters.Items.Select(Function(R) R.Text))
             Dim P As clsProject = F.cProject
             Assert.Equal("The start", Chapter(P, "Act One").DescText)

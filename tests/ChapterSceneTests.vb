@@ -23,7 +23,7 @@ Public Class ChapterSceneTests
         For Each Name As String In {"OnMouseDown", "OnMouseUp", "OnClick", "OnMouseClick"}
             GetType(Control).GetMethod(Name, Instance).Invoke(List, New Object() {E})
         Next
-        Pump(200)
+        Pump(600)
     End Sub
 
     ''' <summary>Clicks the first key's row, then adds the other rows to the selection.</summary>
@@ -109,7 +109,7 @@ Public Class ChapterSceneTests
             F.cProject.ChapterByID(1).Title = "Chapter 5"
             F.cProject.ChapterByID(2).Title = "Chapter 9"
             WithDialog(Of Form)(Sub() F.mnuRenumber.PerformClick(), AddressOf Yes)
-            Pump(600)
+            PumpUntil(Function() F.SJLChapters.Items(0).Text = "Chapter 1")
             Assert.Equal({"Chapter 1", "Chapter 2"}, F.SJLChapters.Items.Select(Function(R) R.Text))
         Finally
             F.Dispose()

@@ -349,7 +349,7 @@ Public Class ImportTests
                       Reply(DialogResult.OK))
 
             Assert.True(F.Enabled)
-            Pump(1500)
+            PumpUntil(Function() F.SJLChapters.Items.Select(Function(R) R.Text).Contains("Act Two"))
             Assert.Contains("Act Two", F.SJLChapters.Items.Select(Function(R) R.Text))
             Dim P As clsProject = F.cProject
             Assert.Equal("The start", Chapter(P, "Act One").DescText)

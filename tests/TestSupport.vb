@@ -71,11 +71,21 @@ Friend Module TestSupport
     Public Function StartMainWindow(ByVal ParamArray Args As String()) As yWriter7.frmMain
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", NewFolder())
         LibSpacejockWin.modMy.MyApplication = New TestCommandLine(Args)
+        ' a new start of the program: a window left behind by an earlier test may have left project events off
+        yWriter7.MainFormSubs.modMainDisplay.IgnoreProjectEvents = False
         Dim F As New yWriter7.frmMain
         F.Show()
         Pump()
         Return F
     End Function
+
+    ''' <summary>Lets the message loop run until Done holds, 10 seconds at most (the main window refreshes from a queue).</summary>
+    Public Sub PumpUntil(ByVal Done As Func(Of Boolean))
+        For I As Integer = 1 To 200
+            If Done() Then Exit Sub
+            Pump(50)
+        Next
+    End Sub
 
     ''' <summary>Lets the message loop run for a while.</summary>
     Public Sub Pump(Optional ByVal Milliseconds As Integer = 300)

@@ -61,13 +61,6 @@ Public Class WebTests
         cSettings.sSet("UpdateServer", "http://127.0.0.1:" & Port & "/")
     End Sub
 
-    Private Shared Sub PumpUntil(ByVal Done As Func(Of Boolean))
-        For I As Integer = 1 To 200
-            If Done() Then Exit Sub
-            Pump(50)
-        Next
-    End Sub
-
     ''' <summary>What the program asked to open, once Count things were asked.</summary>
     Private Function Opened(ByVal Count As Integer) As String()
         Dim Record As String = Path.Combine(Folder, "opened.txt")

@@ -27,8 +27,7 @@ Namespace LibSpacejockWin
             numSize.SetBounds(90, 10, 70, 22)
             numSize.Minimum = 6
             numSize.Maximum = 24
-            Dim current As Decimal = CDec(Val(CoreGlobals.cSettings.sGet(UIFontSizeSetting, "0")))
-            If current <= 0 Then current = CDec(Control.DefaultFont.Size)
+            Dim current As Decimal = CDec(Math.Round(Globals.modGlobalsWin.cUIFont.UIFont.SizeInPoints))
             numSize.Value = Math.Max(numSize.Minimum, Math.Min(numSize.Maximum, current))
             AddHandler numSize.ValueChanged, AddressOf ShowSample
 

@@ -57,6 +57,7 @@ Public Class SettingsTests
         Dim Inc As String = NewFolder(), Ebook As String = NewFolder()
         Dim F As yWriter7.frmMain = StartMainWindow(WriteSampleProject(NewFolder()))
         Dim F2 As yWriter7.frmMain = Nothing
+        Dim Shown As Decimal
         Try
             WithDialog(Of yWriter7.frmSettings)(Sub() F.tsmyWriterSettings.PerformClick(),
                                                 Sub(D)
@@ -65,17 +66,21 @@ Public Class SettingsTests
                                                     D.cmdOk.PerformClick()
                                                 End Sub)
             Assert.Equal(Inc, LibYW7.modGlobals.INCLUDES_PATH)
+            Dim Before As Single = F.Font.SizeInPoints
             WithDialog(Of LibSpacejockWin.frmSetFontSize)(Sub() F.mnuUIFontSize.PerformClick(),
                                                           Sub(D)
+                                                              Shown = D.Controls.OfType(Of NumericUpDown).First.Value
                                                               D.Controls.OfType(Of NumericUpDown).First.Value = 12
                                                               CType(D.AcceptButton, Button).PerformClick()
                                                           End Sub)
+            Assert.Equal(CDec(Before), Shown)
             Assert.Equal(12.0F, F.Font.SizeInPoints)
 
             ' The program writes its settings when it ends; the next start is a new process holding no settings.
             modGlobals.cSettings.SaveSettings(yWriter7.SETTINGS_FILE)
             F.Dispose()
             LibYW7.modGlobals.INCLUDES_PATH = ""
+            LibYW7.modGlobals.EBOOK_EXPORT_PATH = ""
             modGlobals.cSettings = New LibSpacejock.clsSettings
             F2 = New yWriter7.frmMain
             F2.Show()
@@ -87,6 +92,8 @@ Public Class SettingsTests
             F.Dispose()
             If F2 IsNot Nothing Then F2.Dispose()
             modGlobals.cSettings = New LibSpacejock.clsSettings
+            LibYW7.modGlobals.INCLUDES_PATH = ""
+            LibYW7.modGlobals.EBOOK_EXPORT_PATH = ""
         End Try
     End Sub
 

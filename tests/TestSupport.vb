@@ -71,7 +71,11 @@ Friend Module TestSupport
     Public Function StartMainWindow(ByVal ParamArray Args As String()) As yWriter7.frmMain
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", NewFolder())
         LibSpacejockWin.modMy.MyApplication = New TestCommandLine(Args)
-        ' a new start of the program: a window left behind by an earlier test may have left project events off
+        ' a new start of the program: the main window keeps its refresh flags in a module, so a main window left open
+        ' by an earlier test would take them; such windows go, and project events are on again
+        For Each Left As yWriter7.frmMain In Application.OpenForms.OfType(Of yWriter7.frmMain)().ToList()
+            Left.Dispose()
+        Next
         yWriter7.MainFormSubs.modMainDisplay.IgnoreProjectEvents = False
         Dim F As New yWriter7.frmMain
         F.Show()

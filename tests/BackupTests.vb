@@ -10,39 +10,6 @@ Imports LibSpacejock.Globals
 ''' </summary>
 Public Class BackupTests
 
-    ''' <summary>Runs Open and answers the modal windows it shows, one after another, with Answers in turn.</summary>
-    Private Shared Sub Answering(ByVal Open As Action, ByVal ParamArray Answers As Action(Of Form)())
-        Dim Done As Integer = 0
-        Dim Last As Form = Nothing
-        Dim Watch As New Timer With {.Interval = 50}
-        AddHandler Watch.Tick, Sub()
-                                   For Each Fm As Form In Application.OpenForms
-                                       If Done < Answers.Length AndAlso Fm IsNot Last AndAlso Fm.Visible AndAlso Fm.Modal Then
-                                           Last = Fm
-                                           Done += 1
-                                           Answers(Done - 1)(Fm)
-                                           Exit For
-                                       End If
-                                   Next
-                               End Sub
-        Watch.Start()
-        Try
-            Open()
-        Finally
-            Watch.Dispose()
-        End Try
-        Assert.Equal(Answers.Length, Done)
-    End Sub
-
-    Private Shared Function AllControls(ByVal C As Control) As IEnumerable(Of Control)
-        Return C.Controls.Cast(Of Control).SelectMany(Function(X) {X}.Concat(AllControls(X)))
-    End Function
-
-    ''' <summary>Clicks the button captioned Caption (a message box's, an input box's or a dialog's).</summary>
-    Private Shared Sub Click(ByVal Box As Form, ByVal Caption As String)
-        AllControls(Box).OfType(Of Button).First(Function(B) B.Text.Replace("&", "") = Caption).PerformClick()
-    End Sub
-
     ''' <summary>Types Text into an input box and presses OK.</summary>
     Private Shared Sub Answer(ByVal Box As Form, ByVal Text As String)
         AllControls(Box).OfType(Of TextBox).First().Text = Text

@@ -35,45 +35,6 @@ Public Class ChapterSceneTests
         Pump(100)
     End Sub
 
-    Private Shared Sub Yes(ByVal Box As Form)
-        Box.DialogResult = DialogResult.Yes
-    End Sub
-
-    ''' <summary>
-    ''' Runs Open and gives the modal windows it shows, one after the other, these answers; any further window is
-    ''' cancelled and fails the test.
-    ''' </summary>
-    Private Shared Sub WithAnswers(ByVal Open As Action, ByVal ParamArray Answers As DialogResult())
-        Dim Done As New List(Of Form)
-        Dim Watch As New Timer With {.Interval = 50}
-        AddHandler Watch.Tick, Sub()
-                                   For Each Box As Form In Application.OpenForms
-                                       If Box.Visible AndAlso Box.Modal AndAlso Not Done.Contains(Box) Then
-                                           Done.Add(Box)
-                                           Box.DialogResult = If(Done.Count <= Answers.Length, Answers(Done.Count - 1), DialogResult.Cancel)
-                                           Exit For
-                                       End If
-                                   Next
-                               End Sub
-        Watch.Start()
-        Try
-            Open()
-        Finally
-            Watch.Dispose()
-        End Try
-        Assert.True(Answers.Length = Done.Count, "Windows shown: " & String.Join(", ", Done.Select(Function(W) W.GetType().Name & " '" & W.Text & "'")))
-    End Sub
-
-    ''' <summary>A stand-in xdg-open first on the PATH; returns the file it writes each opened address to.</summary>
-    Private Shared Function RecordOpener() As String
-        Dim Folder As String = NewFolder()
-        Dim Opener As String = Path.Combine(Folder, "xdg-open")
-        File.WriteAllText(Opener, "#!/bin/sh" & vbLf & "echo ""$1"" >> '" & Path.Combine(Folder, "opened.txt") & "'" & vbLf)
-        Process.Start("chmod", "+x """ & Opener & """").WaitForExit()
-        Environment.SetEnvironmentVariable("PATH", Folder & ":" & Environment.GetEnvironmentVariable("PATH"))
-        Return Path.Combine(Folder, "opened.txt")
-    End Function
-
     Private Shared Function Opened(ByVal Record As String) As String
         For I As Integer = 1 To 50
             If File.Exists(Record) Then Return File.ReadAllText(Record).Trim()
@@ -109,7 +70,7 @@ Public Class ChapterSceneTests
             Dim Backups As String = Path.Combine(F.cProject.ProjectPath, "Autobackups")
             If Directory.Exists(Backups) Then Directory.Delete(Backups, True)
             ClickRow(F.SJLChapters, 1)
-            WithDialog(Of Form)(Sub() F.mnuRemoveChapter.PerformClick(), AddressOf Yes)
+            WithDialog(Of Form)(Sub() F.mnuRemoveChapter.PerformClick(), Reply(DialogResult.Yes))
             Assert.False(F.cProject.Chapters.IDUsed(1))
             Assert.Equal({"Arrival", "Storm"}, F.cProject.TrashChapter.SceneIDs.Cast(Of Integer).Select(Function(ID) F.cProject.SceneByID(ID).Title).OrderBy(Function(T) T))
             Assert.NotEmpty(Directory.GetFiles(Backups, "*.zip", SearchOption.AllDirectories))
@@ -157,7 +118,7 @@ Public Class ChapterSceneTests
             Assert.Equal({"Arrival", "Storm", "New Scene", "Storm"}, F.cProject.ChapterByID(1).SceneIDs.Cast(Of Integer).Select(Function(ID) F.cProject.SceneByID(ID).Title))
 
             ClickRow(F.SJLScenes, NewID)
-            WithDialog(Of Form)(Sub() F.mnuRemoveScene.PerformClick(), AddressOf Yes)
+            WithDialog(Of Form)(Sub() F.mnuRemoveScene.PerformClick(), Reply(DialogResult.Yes))
             Assert.Contains(NewID, F.cProject.TrashChapter.SceneIDs.Cast(Of Integer))
             Assert.DoesNotContain(NewID, F.cProject.ChapterByID(1).SceneIDs.Cast(Of Integer))
         Finally
@@ -227,7 +188,7 @@ Public Class ChapterSceneTests
         Dim Target = Open()
         Try
             ClickRow(Target.SJLChapters, 2)
-            WithDialog(Of Form)(Sub() Target.ctxPasteScenesFromClipboard.PerformClick(), AddressOf Yes)
+            WithDialog(Of Form)(Sub() Target.ctxPasteScenesFromClipboard.PerformClick(), Reply(DialogResult.Yes))
             Dim Pasted = Target.cProject.ChapterByID(2).SceneIDs.Cast(Of Integer).Select(Function(ID) Target.cProject.SceneByID(ID))
             Assert.Equal({"Departure", "Storm"}, Pasted.Select(Function(S) S.Title))
             Assert.Equal("The storm broke at night.", Pasted.Last.Markup)
@@ -238,7 +199,7 @@ Public Class ChapterSceneTests
 
     <Fact>
     Public Sub J40_SceneTabFieldsAreSavedWhenTheyLoseFocusAndTheirLinksOpen()
-        Dim Record As String = RecordOpener()
+        Dim Record As String = StandInOpener()
         Dim F = Open()
         Try
             ClickRow(F.SJLScenes, 2)
@@ -251,7 +212,7 @@ Public Class ChapterSceneTests
             Assert.Equal("Storm at sea", F.SJLScenes.Items("2").Cells(2).Text)
             Assert.Equal("See http://example.com/tides", F.cProject.SceneByID(2).DescText)
 
-            WithAnswers(Sub() GetType(RichTextBox).GetMethod("OnLinkClicked", Instance).Invoke(F.txtDesc, New Object() {New LinkClickedEventArgs("http://example.com/tides")}))
+            Answering(Sub() GetType(RichTextBox).GetMethod("OnLinkClicked", Instance).Invoke(F.txtDesc, New Object() {New LinkClickedEventArgs("http://example.com/tides")}))
             Assert.Equal("http://example.com/tides", Opened(Record))
         Finally
             F.Dispose()
@@ -264,7 +225,7 @@ Public Class ChapterSceneTests
         Try
             F.cProject.SceneByID(2).Markup = "Thunder rolled. The storm broke."
             SelectRows(F.SJLScenes, 1, 2)
-            WithDialog(Of Form)(Sub() F.mnuToSelectedScenesTitle.PerformClick(), AddressOf Yes)
+            WithDialog(Of Form)(Sub() F.mnuToSelectedScenesTitle.PerformClick(), Reply(DialogResult.Yes))
             Assert.Equal("Anna came to the harbour with the lantern.", F.cProject.SceneByID(1).Title)
             Assert.Equal("Thunder rolled.", F.cProject.SceneByID(2).Title)
             Assert.Equal("Departure", F.cProject.SceneByID(3).Title)
@@ -280,12 +241,12 @@ Public Class ChapterSceneTests
             F.cProject.SceneByID(2).Markup = "One." & vbCrLf & vbCrLf & "Two."
             F.cProject.SceneByID(3).Markup = "A." & vbCrLf & vbCrLf & "B."
             ClickRow(F.SJLScenes, 2)
-            WithDialog(Of Form)(Sub() F.tsmRemoveBlankLines.PerformClick(), AddressOf Yes)
+            WithDialog(Of Form)(Sub() F.tsmRemoveBlankLines.PerformClick(), Reply(DialogResult.Yes))
             Assert.Equal("One." & vbCrLf & "Two.", F.cProject.SceneByID(2).Markup)
             Assert.Equal("A." & vbCrLf & vbCrLf & "B.", F.cProject.SceneByID(3).Markup)
 
             ' Confirmed, then the backup taken first is reported.
-            WithAnswers(Sub() F.RemoveFormattingFromAllScenesToolStripMenuItem.PerformClick(), DialogResult.Yes, DialogResult.OK)
+            Answering(Sub() F.RemoveFormattingFromAllScenesToolStripMenuItem.PerformClick(), Reply(DialogResult.Yes), Reply(DialogResult.OK))
             Assert.Equal("Anna came to the harbour with the lantern.", F.cProject.SceneByID(1).Markup)
         Finally
             F.Dispose()
@@ -294,7 +255,7 @@ Public Class ChapterSceneTests
 
     <Fact>
     Public Sub J43_SceneEditedInAnExternalEditorIsTakenBack()
-        Dim Record As String = RecordOpener()
+        Dim Record As String = StandInOpener()
         Dim F = Open()
         Try
             ClickRow(F.SJLScenes, 2)
@@ -325,7 +286,7 @@ Public Class ChapterSceneTests
             Assert.Equal("Fishing boats at dawn.", Boats.DescText)
 
             ClickRow(F.SJLProjectNotes, Boats.ID)
-            WithDialog(Of Form)(Sub() F.DeleteNoteToolStripMenuItem.PerformClick(), AddressOf Yes)
+            WithDialog(Of Form)(Sub() F.DeleteNoteToolStripMenuItem.PerformClick(), Reply(DialogResult.Yes))
             Assert.Equal({"Research"}, F.cProject.Notes.Cast(Of clsNote).Select(Function(N) N.Title))
             Assert.Equal({"Research"}, F.SJLProjectNotes.Items.Select(Function(R) R.Text))
         Finally

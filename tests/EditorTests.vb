@@ -15,16 +15,6 @@ Public Class EditorTests
         Return F.colEditors.Item(CStr(ScID))
     End Function
 
-    ''' <summary>Clicks the button of a message box whose text is Answer.</summary>
-    Private Shared Sub Click(ByVal Box As Form, ByVal Answer As String)
-        Box.Controls.OfType(Of Button).First(Function(B) B.Text.Replace("&", "") = Answer).PerformClick()
-    End Sub
-
-    ''' <summary>Raises a control's own event method (OnClick, OnKeyDown ...) as a click or key press does.</summary>
-    Private Shared Sub Raise(ByVal C As Control, ByVal Method As String, ByVal Args As EventArgs)
-        GetType(Control).GetMethod(Method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(C, {Args})
-    End Sub
-
     ''' <summary>Selects the first occurrence of Word in the scene text.</summary>
     Private Shared Sub SelectWord(ByVal E As yWriter7.frmEditor, ByVal Word As String)
         E.txtMain.Select(E.txtMain.Text.IndexOf(Word), Word.Length)
@@ -212,10 +202,7 @@ Public Class EditorTests
 
     <Fact>
     Public Sub J80_LookupOpensTheUrlTemplateFromTheSettings()
-        Dim Folder As String = NewFolder()
-        File.WriteAllText(Path.Combine(Folder, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" >> '" & Path.Combine(Folder, "opened.txt") & "'" & vbLf)
-        Process.Start("chmod", "+x """ & Path.Combine(Folder, "xdg-open") & """").WaitForExit()
-        Environment.SetEnvironmentVariable("PATH", Folder & ":" & Environment.GetEnvironmentVariable("PATH"))
+        Dim Opened As String = StandInOpener()
         Dim F As yWriter7.frmMain = Nothing
         Dim E As yWriter7.frmEditor = OpenEditor(F)
         Try
@@ -226,7 +213,6 @@ Public Class EditorTests
                                                        End Sub)
             SelectWord(E, "harbour")
             E.ctxDictLookup.PerformClick()
-            Dim Opened As String = Path.Combine(Folder, "opened.txt")
             Dim Until As Date = Now.AddSeconds(5)
             While Not File.Exists(Opened) AndAlso Now < Until
                 Pump(100)

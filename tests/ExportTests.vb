@@ -10,16 +10,12 @@ Public Class ExportProject
     Public P As New clsProject
     Public Folder As String
     Private ReadOnly OldPath As String = Environment.GetEnvironmentVariable("PATH")
+    Private ReadOnly Record As String = StandInOpener()
     Public Ch1, Ch2, Sc1, Sc2, Sc3, Sc4, CharID, LocID, ItemID As Integer
 
     Public Sub New()
         Folder = Path.Combine(Path.GetTempPath(), "exporttests_" & Guid.NewGuid.ToString("N"))
-        Dim BinDir As String = Path.Combine(Folder, "bin")
-        Directory.CreateDirectory(BinDir)
-        Dim Opener As String = Path.Combine(BinDir, "xdg-open")
-        File.WriteAllText(Opener, "#!/bin/sh" & vbLf & "echo ""$1"" >> '" & Path.Combine(Folder, "opened.txt") & "'" & vbLf)
-        Process.Start("chmod", "+x """ & Opener & """").WaitForExit()
-        Environment.SetEnvironmentVariable("PATH", BinDir & ":" & OldPath)
+        Directory.CreateDirectory(Folder)
 
         Assert.True(P.CreateEmptyProject(Path.Combine(Folder, "Harbour.yw7")))
         P.Title = "Harbour Lights"
@@ -67,9 +63,8 @@ Public Class ExportProject
 
     ''' <summary>True once the stand-in opener has been asked to open Target (it runs on its own).</summary>
     Public Function Opened(Target As String) As Boolean
-        Dim F As String = Path.Combine(Folder, "opened.txt")
         For I As Integer = 1 To 50
-            If File.Exists(F) AndAlso File.ReadAllLines(F).Contains(Target) Then Return True
+            If File.Exists(Record) AndAlso File.ReadAllLines(Record).Contains(Target) Then Return True
             Threading.Thread.Sleep(100)
         Next
         Return False

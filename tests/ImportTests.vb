@@ -12,61 +12,6 @@ Public Class ImportTests
 
 #Region "Helpers"
 
-    ''' <summary>
-    ''' Runs Open and answers the modal windows it shows, one answer each in the order they appear (a window opened
-    ''' from inside an answer is answered next). A modal window beyond the answers, or one still open after 30 s, is
-    ''' closed and fails the test.
-    ''' </summary>
-    Private Shared Sub Answering(ByVal Open As Action, ByVal ParamArray Answers As Action(Of Form)())
-        Dim Seen As New List(Of Form)
-        Dim Unexpected As New List(Of String)
-        Dim Watch As New Timer With {.Interval = 50}
-        Dim Deadline As Date = Now.AddSeconds(30)
-        AddHandler Watch.Tick, Sub()
-                                   For Each D As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                       If Now > Deadline AndAlso D.Visible AndAlso D.Modal Then
-                                           Unexpected.Add("Still open: " & D.Text)
-                                           D.DialogResult = DialogResult.Cancel
-                                       ElseIf D.Visible AndAlso D.Modal AndAlso Not Seen.Contains(D) Then
-                                           Seen.Add(D)
-                                           If Seen.Count > Answers.Length Then
-                                               Unexpected.Add(D.Text & ": " & String.Join(" ", D.Controls.Cast(Of Control).Select(Function(C) C.Text)))
-                                               D.DialogResult = DialogResult.Cancel
-                                           Else
-                                               ' Answered from the message loop, not from this tick, so a window the answer
-                                               ' opens is found by the ticks of its own modal loop.
-                                               Dim Answer As Action(Of Form) = Answers(Seen.Count - 1)
-                                               D.BeginInvoke(Sub() Answer(D))
-                                           End If
-                                           Exit For
-                                       End If
-                                   Next
-                               End Sub
-        Watch.Start()
-        Try
-            Open()
-            Pump()
-        Finally
-            Watch.Stop()
-            Watch.Dispose()
-        End Try
-        Assert.Empty(Unexpected)
-        Assert.Equal(Answers.Length, Seen.Count)
-    End Sub
-
-    ''' <summary>Answers a message box with Result.</summary>
-    Private Shared Function Reply(ByVal Result As DialogResult) As Action(Of Form)
-        Return Sub(D) D.DialogResult = Result
-    End Function
-
-    ''' <summary>Answers a file dialog with Name (several files as "a" "b").</summary>
-    Private Shared Function PickFile(ByVal Name As String) As Action(Of Form)
-        Return Sub(D)
-                   D.Controls.OfType(Of ComboBox)().First(Function(C) C.DropDownStyle = ComboBoxStyle.DropDown).Text = Name
-                   CType(D.AcceptButton, Button).PerformClick()
-               End Sub
-    End Function
-
     Private Shared Function Chapter(ByVal P As clsProject, ByVal Title As String) As clsChapter
         Return P.ChaptersAsList.Single(Function(C) C.Title = Title)
     End Function

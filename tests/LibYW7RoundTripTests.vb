@@ -1,95 +1,40 @@
 Imports System.Windows.Forms
 
 ''' <summary>
-''' Round trips through LibYW7's own code: a project saved to a .yw7 file and loaded back, and
-''' scene text taken from RTF to markup and back to RTF.
+''' Round trips through LibYW7's own code: a project (the sample, with a scene of two lines) saved to a .yw7 file and
+''' loaded back, and scene text taken from RTF to markup and back to RTF.
 ''' </summary>
 Public Class LibYW7RoundTripTests
 
-    Private Const Text1 As String = "She said [b]no[/b] and [i]meant[/i] it."
     Private Const Text2 As String = "The [i]second[/i] scene." & vbCrLf & "A [b]bold[/b] line."
-
-    Private Shared Function NewFolder() As String
-        Dim Folder As String = Path.Combine(Path.GetTempPath(), "yw7test_" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(Folder)
-        Return Folder
-    End Function
 
     <Fact>
     Public Sub ProjectSurvivesSaveAndLoad()
-        Dim Folder As String = NewFolder()
-        Dim FileName As String = Path.Combine(Folder, "RoundTrip.yw7")
+        Dim FileName As String = WriteSampleProject(NewFolder())
+        Dim P As New clsProject
+        P.StopAutoSaveTimer()
+        Assert.True(P.LoadProjV7(FileName))
+        P.SceneByID(2).Markup = Text2
+        Assert.True(P.CriticalSave())
+        P.Clear(True, True)
+
+        Dim Q As New clsProject
+        Q.StopAutoSaveTimer()
+        Assert.True(Q.LoadProjV7(FileName))
         Try
-            Dim P As New clsProject
-            P.StopAutoSaveTimer()
-            P.Title = "Round Trip"
-            P.AuthorName = "A. Writer"
-
-            Dim ChID1 As Integer = P.AddNewChapter()
-            Dim ChID2 As Integer = P.AddNewChapter()
-            P.ChapterByID(ChID2).Title = "The End"
-
-            Dim CharID As Integer = P.AddNewChar()
-            P.CharByID(CharID).Title = "Anna"
-            Dim LocID As Integer = P.AddNewLocation(False)
-            P.LocationByID(LocID).Title = "Harbour"
-            Dim ItemID As Integer = P.AddNewItem(False)
-            P.ItemByID(ItemID).Title = "Lantern"
-            Dim Note As New clsNote
-            Note.Title = "Research"
-            Note.DescText = "Tides at night."
-            Assert.True(P.AddNote(Note))
-
-            Dim ScID1 As Integer = P.AddNewScene(ChID1)
-            Dim ScID2 As Integer = P.AddNewScene(ChID1)
-            Dim ScID3 As Integer = P.AddNewScene(ChID2)
-            With P.SceneByID(ScID1)
-                .Title = "Arrival"
-                .Markup = Text1
-                .AddCharByID(CharID)
-                .AddLocationByID(LocID)
-                .AddItemByID(ItemID)
-            End With
-            P.SceneByID(ScID2).Markup = Text2
-            P.SceneByID(ScID3).Title = "Departure"
-
-            P.FileWithPath = FileName
-            Assert.True(P.CriticalSave())
-
-            Dim Q As New clsProject
-            Q.StopAutoSaveTimer()
-            Assert.True(Q.LoadProjV7(FileName))
-            Try
-                Assert.Equal("Round Trip", Q.Title)
-                Assert.Equal("A. Writer", Q.AuthorName)
-                Assert.Equal(2, Q.ChapterCount)
-                Assert.Equal(P.ChapterByID(ChID1).Title, Q.ChapterByID(ChID1).Title)
-                Assert.Equal("The End", Q.ChapterByID(ChID2).Title)
-                Assert.Equal(2, Q.ChapterByID(ChID1).SceneCount)
-                Assert.Equal(ScID1, Q.ChapterByID(ChID1).SceneIDByIndex(1))
-                Assert.Equal(ScID2, Q.ChapterByID(ChID1).SceneIDByIndex(2))
-                Assert.Equal(ScID3, Q.ChapterByID(ChID2).SceneIDByIndex(1))
-
-                Dim S1 As clsScene = Q.SceneByID(ScID1)
-                Assert.Equal("Arrival", S1.Title)
-                Assert.Equal(Text1, S1.Markup)
-                Assert.Equal(Text2, Q.SceneByID(ScID2).Markup)
-                Assert.Equal("Departure", Q.SceneByID(ScID3).Title)
-                Assert.Equal(CharID, S1.ViewPointID)
-                Assert.True(S1.ContainsLocID(LocID))
-                Assert.True(S1.ContainsItemID(ItemID))
-
-                Assert.Equal("Anna", Q.CharByID(CharID).Title)
-                Assert.Equal("Harbour", Q.LocationByID(LocID).Title)
-                Assert.Equal("Lantern", Q.ItemByID(ItemID).Title)
-                Assert.Equal(1, Q.NoteCount)
-                Assert.Equal("Research", Q.NoteByID(Note.ID).Title)
-                Assert.Equal("Tides at night.", Q.NoteByID(Note.ID).DescText)
-            Finally
-                Q.Clear(True, True)
-            End Try
+            Assert.Equal({"Sample", "A. Writer"}, {Q.Title, Q.AuthorName})
+            Assert.Equal({"Chapter One", "Chapter Two"}, {Q.ChapterByID(1).Title, Q.ChapterByID(2).Title})
+            Assert.Equal({1, 2, 3}, {Q.ChapterByID(1).SceneIDByIndex(1), Q.ChapterByID(1).SceneIDByIndex(2), Q.ChapterByID(2).SceneIDByIndex(1)})
+            Dim S1 As clsScene = Q.SceneByID(1)
+            Assert.Equal({"Arrival", "Anna came to the [b]harbour[/b] with the [i]lantern[/i]."}, {S1.Title, S1.Markup})
+            Assert.Equal(Text2, Q.SceneByID(2).Markup)
+            Assert.Equal("Departure", Q.SceneByID(3).Title)
+            Assert.Equal(1, S1.ViewPointID)
+            Assert.True(S1.ContainsLocID(1) AndAlso S1.ContainsItemID(1))
+            Assert.Equal({"Anna", "Harbour", "Lantern"}, {Q.CharByID(1).Title, Q.LocationByID(1).Title, Q.ItemByID(1).Title})
+            Assert.Equal({"Research", "Tides at night."}, {Q.NoteByID(1).Title, Q.NoteByID(1).DescText})
         Finally
-            Directory.Delete(Folder, True)
+            Q.Clear(True, True)
         End Try
     End Sub
 

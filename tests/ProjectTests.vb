@@ -3,57 +3,9 @@ Imports LibSpacejock.Globals
 
 ''' <summary>
 ''' [project]: new, wizard, open, save, close, settings and variables, each driven through the main window's own
-''' menu items and answered through the dialogs the program shows. (Exit ends with End, so it is tried by hand only;
-''' the command line is StartTests.)
+''' menu items and answered through the dialogs the program shows. (The command line and exit are StartTests.)
 ''' </summary>
 Public Class ProjectTests
-
-    ''' <summary>
-    ''' Runs Open and hands each new modal window it shows (a form of the program, a message box, a file dialog),
-    ''' in the order shown, to the next of Answers. Each answer runs from the message loop, so it may itself open
-    ''' a window that the next answer handles. An answer that throws closes its window; the exception is rethrown
-    ''' once Open returns. Fails unless every answer was used.
-    ''' </summary>
-    Private Shared Sub Answer(ByVal Open As Action, ByVal ParamArray Answers As Action(Of Form)())
-        Dim Seen As New List(Of Form)(Application.OpenForms.Cast(Of Form)())
-        Dim Used As Integer = 0
-        Dim Failure As Exception = Nothing
-        Dim Watch As New Timer With {.Interval = 50}
-        AddHandler Watch.Tick, Sub()
-                                   If Used = Answers.Length Then Exit Sub
-                                   For Each D As Form In Application.OpenForms
-                                       If D.Visible AndAlso D.Modal AndAlso Not Seen.Contains(D) Then
-                                           Seen.Add(D)
-                                           Dim A As Action(Of Form) = Answers(Used)
-                                           Used += 1
-                                           D.BeginInvoke(Sub()
-                                                             Try
-                                                                 A(D)
-                                                             Catch ex As Exception
-                                                                 Failure = ex
-                                                                 D.Close()
-                                                             End Try
-                                                         End Sub)
-                                           Exit For
-                                       End If
-                                   Next
-                               End Sub
-        Watch.Start()
-        Try
-            Open()
-        Finally
-            Watch.Stop()
-            Watch.Dispose()
-        End Try
-        If Failure IsNot Nothing Then Throw New Exception("An answer failed", Failure)
-        Assert.Equal(Answers.Length, Used)
-    End Sub
-
-    ''' <summary>Types FileName into a file dialog's name box and presses its Open/Save button.</summary>
-    Private Shared Sub ChooseFile(ByVal D As Form, ByVal FileName As String)
-        D.Controls.OfType(Of ComboBox)().First(Function(C) C.DropDownStyle = ComboBoxStyle.DropDown).Text = FileName
-        CType(D.AcceptButton, Button).PerformClick()
-    End Sub
 
     ''' <summary>A project read back from its file by LibYW7.</summary>
     Private Shared Function ReadBack(ByVal ProjectFile As String) As clsProject
@@ -78,7 +30,7 @@ Public Class ProjectTests
         Try
             F.cProject.Title = "Pending edit"
             F.cProject.QuickSave()
-            Answer(Sub() F.mnuNewProj.PerformClick(), Sub(D) ChooseFile(D, NewFile))
+            Answering(Sub() F.mnuNewProj.PerformClick(), PickFile(NewFile))
             Assert.Equal(NewFile, F.cProject.FileWithPath)
             Assert.True(File.Exists(NewFile & ".lock"))
             Assert.True(Directory.Exists(Path.Combine(Path.GetDirectoryName(NewFile), "Export")))
@@ -107,7 +59,7 @@ Public Class ProjectTests
         Dim Folder As String = NewFolder()
         Dim F As yWriter7.frmMain = StartMainWindow(WriteSampleProject(NewFolder()))
         Try
-            Answer(Sub() F.mnuProjectWizard.PerformClick(), Sub(D) RunWizard(D, Folder), Sub(Hint) Hint.Close())
+            Answering(Sub() F.mnuProjectWizard.PerformClick(), Sub(D) RunWizard(D, Folder), Sub(Hint) Hint.Close())
             Dim NewFile As String = Path.Combine(Folder, "Night Harbour.yw7")
             Dim P As clsProject = ReadBack(NewFile)
             Assert.Equal({"Night Harbour", "B. Author"}, {P.Title, P.AuthorName})
@@ -125,7 +77,7 @@ Public Class ProjectTests
         File.WriteAllText(Path.Combine(Folder, "Other.yw7"), "")
         Dim F As yWriter7.frmMain = StartMainWindow(WriteSampleProject(NewFolder()))
         Try
-            Answer(Sub() F.mnuProjectWizard.PerformClick(), Sub(D) RunWizard(D, Folder), Sub(Refusal) Refusal.Close())
+            Answering(Sub() F.mnuProjectWizard.PerformClick(), Sub(D) RunWizard(D, Folder), Sub(Refusal) Refusal.Close())
             Assert.False(File.Exists(Path.Combine(Folder, "Night Harbour.yw7")))
         Finally
             F.Dispose()
@@ -138,7 +90,7 @@ Public Class ProjectTests
         Dim B As String = WriteSampleProject(NewFolder())
         Dim F As yWriter7.frmMain = StartMainWindow(A)
         Try
-            Answer(Sub() F.mnuLoadProj.PerformClick(), Sub(D) ChooseFile(D, B))
+            Answering(Sub() F.mnuLoadProj.PerformClick(), PickFile(B))
             Assert.Equal(B, F.cProject.FileWithPath)
             Assert.True(File.Exists(B & ".lock"))
             Assert.False(File.Exists(A & ".lock"))
@@ -224,7 +176,7 @@ Public Class ProjectTests
         Dim F As yWriter7.frmMain = StartMainWindow(ProjectFile)
         Dim PasswordShown As Boolean = True
         Try
-            Answer(Sub() F.mnuSettings.PerformClick(),
+            Answering(Sub() F.mnuSettings.PerformClick(),
                    Sub(D)
                        Dim S As yWriter7.frmProjectSettings = CType(D, yWriter7.frmProjectSettings)
                        PasswordShown = S.pnlPassword.Visible
@@ -256,7 +208,7 @@ Public Class ProjectTests
         Dim F2 As yWriter7.frmMain = StartMainWindow(Path.ChangeExtension(ProjectFile, ".yw6"))
         Dim Shown As yWriter7.frmProjectSettings = Nothing
         Try
-            Answer(Sub() F2.mnuSettings.PerformClick(),
+            Answering(Sub() F2.mnuSettings.PerformClick(),
                    Sub(D)
                        Shown = CType(D, yWriter7.frmProjectSettings)
                        Shown.cmdCancel.PerformClick()
@@ -280,7 +232,7 @@ Public Class ProjectTests
         Dim F As yWriter7.frmMain = StartMainWindow(ProjectFile)
         Try
             F.cProject.AddToAllExporters("Kindle")
-            Answer(Sub() F.ProjectVariablesToolStripMenuItem.PerformClick(),
+            Answering(Sub() F.ProjectVariablesToolStripMenuItem.PerformClick(),
                    Sub(D)
                        Dim V As yWriter7.frmProjectVar = CType(D, yWriter7.frmProjectVar)
                        For Each Name As String In {"Hero", "Villain"}
@@ -302,7 +254,7 @@ Public Class ProjectTests
             Assert.Equal({"Hero"}, Vars.Cast(Of clsVar)().Select(Function(X) X.Title))
             Assert.Equal("Kindle", Vars.Cast(Of clsVar)().First().ImageFile)
 
-            Answer(Sub() F.GlobalVariablesToolStripMenuItem.PerformClick(),
+            Answering(Sub() F.GlobalVariablesToolStripMenuItem.PerformClick(),
                    Sub(D)
                        Dim V As yWriter7.frmProjectVar = CType(D, yWriter7.frmProjectVar)
                        V.PasteToolStripMenuItem.PerformClick()

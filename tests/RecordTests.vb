@@ -19,31 +19,9 @@ Public Class RecordTests
         Return FileName
     End Function
 
-    ''' <summary>Runs Open, which shows a file dialog over the dialogs already open, and chooses FileName in it.</summary>
-    Private Shared Sub PickFile(ByVal Open As Action, ByVal FileName As String)
-        Dim Seen As New List(Of Form)(Application.OpenForms.Cast(Of Form)())
-        Dim Watch As New Timer With {.Interval = 50}
-        AddHandler Watch.Tick, Sub()
-                                   For Each D As Form In Application.OpenForms
-                                       If D.Visible AndAlso D.Modal AndAlso Not Seen.Contains(D) Then
-                                           Watch.Stop()
-                                           D.Controls.OfType(Of ComboBox)().First(Function(C) C.DropDownStyle = ComboBoxStyle.DropDown).Text = FileName
-                                           CType(D.AcceptButton, Button).PerformClick()
-                                           Exit For
-                                       End If
-                                   Next
-                               End Sub
-        Watch.Start()
-        Try
-            Open()
-        Finally
-            Watch.Dispose()
-        End Try
-    End Sub
-
     ''' <summary>The text of a message box, which is then closed with the button named Answer.</summary>
     Private Shared Function Answer(ByVal Box As Form, Optional ByVal Button As String = "OK") As String
-        Dim Text As String = CStr(Box.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Box))
+        Dim Text As String = MessageText(Box)
         Box.Controls.OfType(Of Button).First(Function(B) B.Text.Replace("&", "") = Button).PerformClick()
         Return Text
     End Function
@@ -72,7 +50,7 @@ Public Class RecordTests
                                                     Sub(E)
                                                         E.txtShortName.Text = "Bob"
                                                         E.TabControl1.SelectedTab = E.TabImage
-                                                        PickFile(Sub() E.cmdSelectImage.PerformClick(), Picture)
+                                                        Answering(Sub() E.cmdSelectImage.PerformClick(), PickFile(Picture))
                                                         E.cmdSave.PerformClick()
                                                     End Sub)
             Assert.True(File.Exists(Path.Combine(Folder, "Images", "face.png")))
@@ -121,7 +99,7 @@ Public Class RecordTests
                                                                                              Sub(E)
                                                                                                  E.txtTitle.Text = "Castle"
                                                                                                  E.TabControl1.SelectedTab = E.TabImage
-                                                                                                 PickFile(Sub() E.cmdSelectImage.PerformClick(), Picture)
+                                                                                                 Answering(Sub() E.cmdSelectImage.PerformClick(), PickFile(Picture))
                                                                                                  E.cmdOK.PerformClick()
                                                                                              End Sub)
                                                       WithDialog(Of yWriter7.frmEditLocation)(Sub() L.cmdAdd.PerformClick(), Sub(E) E.cmdCancel.PerformClick())
@@ -148,7 +126,7 @@ Public Class RecordTests
                                                Sub(E)
                                                    E.txtTitle.Text = "Sword"
                                                    E.TabControl1.SelectedTab = E.TabImage
-                                                   PickFile(Sub() E.cmdSelectImage.PerformClick(), Picture)
+                                                   Answering(Sub() E.cmdSelectImage.PerformClick(), PickFile(Picture))
                                                    E.cmdOK.PerformClick()
                                                End Sub)
             F.TabControlMain.SelectedTab = F.TabProjectItem

@@ -10,16 +10,12 @@ Public Class ReportProject
     Implements IDisposable
     Public P As New clsProject
     Public Folder As String
+    Private ReadOnly Record As String = StandInOpener()
     Public Ch1, Ch2, Sc1, Sc2, Sc3, Anna, Ben, LocID, ItemID, Note1, Note2 As Integer
 
     Public Sub New()
         Folder = Path.Combine(Path.GetTempPath(), "reporttests_" & Guid.NewGuid.ToString("N"))
-        Dim BinDir As String = Path.Combine(Folder, "bin")
-        Directory.CreateDirectory(BinDir)
-        Dim Opener As String = Path.Combine(BinDir, "xdg-open")
-        File.WriteAllText(Opener, "#!/bin/sh" & vbLf & "echo ""$1"" >> '" & Path.Combine(Folder, "opened.txt") & "'" & vbLf)
-        Process.Start("chmod", "+x """ & Opener & """").WaitForExit()
-        Environment.SetEnvironmentVariable("PATH", BinDir & ":" & Environment.GetEnvironmentVariable("PATH"))
+        Directory.CreateDirectory(Folder)
 
         Assert.True(P.CreateEmptyProject(Path.Combine(Folder, "Harbour.yw7")))
         P.StopAutoSaveTimer()
@@ -84,10 +80,9 @@ Public Class ReportProject
     ''' <summary>The HTML in File, once the stand-in opener has been asked to open it.</summary>
     Public Function Shown(Target As String) As String
         Assert.True(File.Exists(Target), "not written: " & Target)
-        Dim F As String = Path.Combine(Folder, "opened.txt")
         For I As Integer = 1 To 50
-            If File.Exists(F) AndAlso File.ReadAllLines(F).Contains(Target) Then
-                File.Delete(F) ' so a second report to the same file waits for its own opening
+            If File.Exists(Record) AndAlso File.ReadAllLines(Record).Contains(Target) Then
+                File.Delete(Record) ' so a second report to the same file waits for its own opening
                 Return File.ReadAllText(Target)
             End If
             Threading.Thread.Sleep(100)

@@ -14,63 +14,6 @@ Public Class SearchToolTests
         Return StartMainWindow(WriteSampleProject(NewFolder()))
     End Function
 
-    ''' <summary>Raises a control's own event method (OnClick, OnMouseDown ...) as the mouse or keyboard does.</summary>
-    Private Shared Sub Raise(ByVal C As Control, ByVal Method As String, ByVal Args As EventArgs)
-        C.GetType().GetMethod(Method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(C, {Args})
-    End Sub
-
-    ''' <summary>
-    ''' Runs Open and gives the new modal windows it shows (message boxes, the program's dialogs), one after the other, to
-    ''' these answers; a window beyond them is cancelled and fails the test.
-    ''' </summary>
-    Private Shared Sub WithAnswers(ByVal Open As Action, ByVal ParamArray Answers As Action(Of Form)())
-        Dim Done As New List(Of Form)
-        Dim Before As Form() = Application.OpenForms.Cast(Of Form).ToArray()
-        Dim Watch As New Timer With {.Interval = 50}
-        AddHandler Watch.Tick, Sub()
-                                   For Each Box As Form In Application.OpenForms
-                                       If Box.Visible AndAlso Box.Modal AndAlso Not Done.Contains(Box) AndAlso Not Before.Contains(Box) Then
-                                           Done.Add(Box)
-                                           If Done.Count <= Answers.Length Then Answers(Done.Count - 1)(Box) Else Box.DialogResult = DialogResult.Cancel
-                                           Exit For
-                                       End If
-                                   Next
-                               End Sub
-        Watch.Start()
-        Try
-            Open()
-        Finally
-            Watch.Dispose()
-        End Try
-        Assert.Equal(Answers.Length, Done.Count)
-    End Sub
-
-    Private Shared Sub Yes(ByVal Box As Form)
-        Box.DialogResult = DialogResult.Yes
-    End Sub
-
-    Private Shared Sub OK(ByVal Box As Form)
-        Box.DialogResult = DialogResult.OK
-    End Sub
-
-    ''' <summary>An answer that reads the message box's text into Text and presses OK.</summary>
-    Private Shared Function Read(ByVal Text As List(Of String)) As Action(Of Form)
-        Return Sub(Box)
-                   Text.Add(CStr(Box.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Box)))
-                   Box.DialogResult = DialogResult.OK
-               End Sub
-    End Function
-
-    ''' <summary>A stand-in xdg-open first on the PATH that runs Script with the opened file as $1; returns the PATH before.</summary>
-    Private Shared Function StandInOpener(ByVal Script As String) As String
-        Dim Folder As String = NewFolder()
-        Dim OldPath As String = Environment.GetEnvironmentVariable("PATH")
-        File.WriteAllText(Path.Combine(Folder, "xdg-open"), "#!/bin/sh" & vbLf & Script & vbLf)
-        Process.Start("chmod", "+x """ & Path.Combine(Folder, "xdg-open") & """").WaitForExit()
-        Environment.SetEnvironmentVariable("PATH", Folder & ":" & OldPath)
-        Return OldPath
-    End Function
-
     Private Shared Function OpenForm(Of T As Form)() As T
         Return Application.OpenForms.OfType(Of T).Single(Function(W) W.Visible)
     End Function
@@ -93,7 +36,7 @@ Public Class SearchToolTests
             F.ToolStripItemFindNext.PerformClick()
             Assert.Equal(3, F.CurrentScID)
             Dim Said As New List(Of String)
-            WithAnswers(Sub() Raise(F, "OnKeyDown", New KeyEventArgs(Keys.F3)), Read(Said))
+            Answering(Sub() Raise(F, "OnKeyDown", New KeyEventArgs(Keys.F3)), Read(Said))
             Assert.Contains("No more matches", Said.Single())
             Find.Dispose()
         Finally
@@ -120,7 +63,7 @@ Public Class SearchToolTests
             F.mnuUD.DropDownItems(1).PerformClick()
             Assert.Equal({2, "night"}, New Object() {F.CurrentScID, F.txtBody.SelectedText})
             Dim Said As New List(Of String)
-            WithAnswers(Sub() Raise(F, "OnKeyDown", New KeyEventArgs(Keys.F5)), Read(Said))
+            Answering(Sub() Raise(F, "OnKeyDown", New KeyEventArgs(Keys.F5)), Read(Said))
             Assert.Equal("The storm broke at evening.", F.cProject.SceneByID(2).PlainText)
             Assert.Equal("The storm broke at evening.", F.txtBody.Text)
             Assert.Contains("No more matches", Said.Single())
@@ -152,7 +95,7 @@ Public Class SearchToolTests
                                                      D.txtLookfor.Text = "at"
                                                      D.txtReplaceWith.Text = "AT"
                                                      D.chkWholeWordOnly.Checked = True
-                                                     WithAnswers(Sub() D.cmdOK.PerformClick(), Answers)
+                                                     Answering(Sub() D.cmdOK.PerformClick(), Answers)
                                                      D.cmdExit.PerformClick()
                                                  End Sub)
     End Sub
@@ -168,7 +111,7 @@ Public Class SearchToolTests
                 .ChapterByID(2).DescText = "at last"
             End With
             Dim Said As New List(Of String)
-            GlobalReplaceAtWithAT(F, AddressOf Yes, Read(Said))
+            GlobalReplaceAtWithAT(F, Reply(DialogResult.Yes), Read(Said))
             Assert.Contains("Replaced 6 occurrences", Said(0))
             With F.cProject
                 Assert.Equal({"Anna came to the harbour with the lantern.", "The storm broke AT night.", "She left AT dawn."},
@@ -189,7 +132,8 @@ Public Class SearchToolTests
 
     <Fact>
     Public Sub J54_SpellingListFindsTheWordAndEditedCustomDictionaryDropsIt()
-        Dim OldPath As String = StandInOpener("echo wierd >> ""$1""")
+        Dim OldPath As String = Environment.GetEnvironmentVariable("PATH")
+        StandInOpener("echo wierd >> ""$1""")
         Dim F = Open()
         Try
             F.cProject.SceneByID(2).Markup = "The storm was wierd."
@@ -204,7 +148,7 @@ Public Class SearchToolTests
 
             ' Tools - Edit custom dictionary: the text editor (stand-in) adds the word, OK reloads the dictionary.
             Dim Dict As String = LibSpacejockWin.Globals.modGlobals.cSpell.CustomDictFile
-            WithAnswers(Sub() F.EditCustomDictionaryToolStripMenuItem.PerformClick(),
+            Answering(Sub() F.EditCustomDictionaryToolStripMenuItem.PerformClick(),
                         Sub(Box)
                             Dim Until As Date = Now.AddSeconds(5)
                             While Not File.ReadAllText(Dict).Contains("wierd") AndAlso Now < Until
@@ -250,9 +194,9 @@ Public Class SearchToolTests
             ' File - Page setup, then Print preview draws the board (a printer is needed: CUPS with its PDF printer).
             Dim Pages As Integer = 0
             AddHandler Board.PrintDocument1.PrintPage, Sub() Pages += 1
-            WithAnswers(Sub() Board.PageSetupToolStripMenuItem.PerformClick(), AddressOf OK)
+            Answering(Sub() Board.PageSetupToolStripMenuItem.PerformClick(), Reply(DialogResult.OK))
             Dim Shown As Form = Nothing
-            WithAnswers(Sub() Board.PrintPreviewToolStripMenuItem.PerformClick(),
+            Answering(Sub() Board.PrintPreviewToolStripMenuItem.PerformClick(),
                         Sub(D)
                             Shown = D
                             ' Closed once it is idle (without a printer a message box opens inside it first).
@@ -272,8 +216,8 @@ Public Class SearchToolTests
 
     <Fact>
     Public Sub J56_SceneListSetsStatusCopiesPrintsAndEditsAndTheGridListsTheScenes()
-        Dim Record As String = Path.Combine(NewFolder(), "opened.txt")
-        Dim OldPath As String = StandInOpener("echo ""$1"" > '" & Record & "'")
+        Dim OldPath As String = Environment.GetEnvironmentVariable("PATH")
+        Dim Record As String = StandInOpener()
         Dim F = Open()
         Try
             F.mnuSceneList.PerformClick()
@@ -392,7 +336,7 @@ Public Class SearchToolTests
                                                   Sub(T)
                                                       T.txtWordsToWrite.Text = "1017"
                                                       ' The end date label opens a date picker: ten days from the start.
-                                                      WithAnswers(Sub() Raise(T.lblEndDate, "OnClick", EventArgs.Empty),
+                                                      Answering(Sub() Raise(T.lblEndDate, "OnClick", EventArgs.Empty),
                                                                   Sub(D)
                                                                       D.Controls.OfType(Of DateTimePicker).First.Value = Today.AddDays(9)
                                                                       CType(D.AcceptButton, Button).PerformClick()
@@ -417,7 +361,7 @@ Public Class SearchToolTests
             WithDialog(Of yWriter7.frmWordLog)(Sub() F.tsmDailyLog.PerformClick(),
                                                Sub(L)
                                                    Rows.Add(L.ListWords.Items.Count)
-                                                   WithAnswers(Sub() L.cmdResetToday.PerformClick(), AddressOf Yes)
+                                                   Answering(Sub() L.cmdResetToday.PerformClick(), Reply(DialogResult.Yes))
                                                    Rows.Add(L.ListWords.Items.Count)
                                                    L.cmdClip.PerformClick()
                                                    L.cmdOK.PerformClick()
@@ -431,7 +375,7 @@ Public Class SearchToolTests
 
             WithDialog(Of yWriter7.frmWordLog)(Sub() F.tsmDailyLog.PerformClick(),
                                                Sub(L)
-                                                   WithAnswers(Sub() L.cmdWipeLog.PerformClick(), AddressOf Yes)
+                                                   Answering(Sub() L.cmdWipeLog.PerformClick(), Reply(DialogResult.Yes))
                                                    Rows.Add(L.ListWords.Items.Count)
                                                    L.cmdOK.PerformClick()
                                                End Sub)

@@ -11,12 +11,8 @@ Public Class SettingsTests
 
     ''' <summary>Runs Body with a stand-in xdg-open on the PATH; gives the paths it was asked to open.</summary>
     Private Shared Function Opened(ByVal Body As Action) As String()
-        Dim Folder As String = NewFolder()
-        Dim Record As String = Path.Combine(Folder, "opened.txt")
-        File.WriteAllText(Path.Combine(Folder, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" >> '" & Record & "'" & vbLf)
-        Process.Start("chmod", "+x """ & Path.Combine(Folder, "xdg-open") & """").WaitForExit()
         Dim OldPath As String = Environment.GetEnvironmentVariable("PATH")
-        Environment.SetEnvironmentVariable("PATH", Folder & ":" & OldPath)
+        Dim Record As String = StandInOpener()
         Try
             Body()
             Pump(500)
@@ -25,32 +21,6 @@ Public Class SettingsTests
         End Try
         Return If(File.Exists(Record), File.ReadAllLines(Record), New String() {})
     End Function
-
-    ''' <summary>Runs Open and hands Answer the modal window it shows (one not open before, such as a common dialog).</summary>
-    Private Shared Sub WithNewDialog(ByVal Open As Action, ByVal Answer As Action(Of Form))
-        Dim Seen As New List(Of Form)(Application.OpenForms.Cast(Of Form)())
-        Dim Answered As Boolean = False
-        Dim Watch As New Timer With {.Interval = 50}
-        AddHandler Watch.Tick, Sub()
-                                   For Each D As Form In Application.OpenForms
-                                       If D.Visible AndAlso D.Modal AndAlso Not Seen.Contains(D) Then
-                                           Watch.Stop()
-                                           Answered = True
-                                           Answer(D)
-                                           Exit For
-                                       End If
-                                   Next
-                               End Sub
-        Watch.Start()
-        Open()
-        Watch.Dispose()
-        Assert.True(Answered)
-    End Sub
-
-    ''' <summary>Clicks the button captioned Caption on a dialog or message box.</summary>
-    Private Shared Sub Click(ByVal Box As Form, ByVal Caption As String)
-        Box.Controls.OfType(Of Button).First(Function(B) B.Text.Replace("&", "") = Caption).PerformClick()
-    End Sub
 
     <Fact>
     Public Sub J67_PathsAndInterfaceFontSizeAreKeptForTheNextStart()
@@ -106,18 +76,14 @@ Public Class SettingsTests
             WithDialog(Of yWriter7.frmYWColours)(Sub() F.ThemeToolStripMenuItem.PerformClick(),
                 Sub(D)
                     D.ListBox1.SelectedIndex = D.ListBox1.Items.Cast(Of LibSpacejockWin.ThemeItem).ToList.FindIndex(Function(T) T.Name = Field)
-                    WithNewDialog(Sub() D.cmdSelectColour.PerformClick(),
-                                        Sub(C)
-                                            CType(C.GetType.GetField("owner", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(C), ColorDialog).Color = Color.Yellow
-                                            Click(C, "OK")
-                                        End Sub)
+                    Answering(Sub() D.cmdSelectColour.PerformClick(),
+                              Sub(C)
+                                  CType(C.GetType.GetField("owner", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(C), ColorDialog).Color = Color.Yellow
+                                  Click(C, "OK")
+                              End Sub)
                     D.cmdApply.PerformClick()
                     Applied = {F.txtSceneTitle.BackColor.ToArgb, F.SJLChapters.BackColor.ToArgb}
-                    WithNewDialog(Sub() D.cmdSaveAs.PerformClick(),
-                                        Sub(S)
-                                            S.Controls.OfType(Of ComboBox)().First(Function(C) C.DropDownStyle = ComboBoxStyle.DropDown).Text = "Sunny.SJTheme"
-                                            CType(S.AcceptButton, Button).PerformClick()
-                                        End Sub)
+                    Answering(Sub() D.cmdSaveAs.PerformClick(), PickFile("Sunny.SJTheme"))
                     D.cmdOkay.PerformClick()
                 End Sub)
             Assert.Equal({Color.Yellow.ToArgb, Color.Yellow.ToArgb}, Applied)

@@ -128,4 +128,107 @@ Friend Module TestSupport
         If Not Answered Then Throw New InvalidOperationException("No " & GetType(T).Name & " was shown")
     End Sub
 
+    ''' <summary>
+    ''' Runs Open and hands each new modal window it shows (a form of the program, a message box, a file dialog), in
+    ''' the order shown, to the next of Answers. Each answer runs from the message loop, so a window it opens is found
+    ''' by the ticks of its own modal loop and answered next. A modal window beyond the answers, or one still open
+    ''' after 30 s, is cancelled and fails the test; an answer that throws cancels its window and fails the test.
+    ''' </summary>
+    Public Sub Answering(ByVal Open As Action, ByVal ParamArray Answers As Action(Of Form)())
+        Dim Before As New List(Of Form)(Application.OpenForms.Cast(Of Form)())
+        Dim Seen As New List(Of Form)
+        Dim Unexpected As New List(Of String)
+        Dim Deadline As Date = Now.AddSeconds(30)
+        Dim Watch As New Timer With {.Interval = 50}
+        AddHandler Watch.Tick, Sub()
+                                   For Each D As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                       If Before.Contains(D) OrElse Not D.Visible OrElse Not D.Modal Then Continue For
+                                       If Seen.Contains(D) Then
+                                           If Now < Deadline Then Continue For
+                                           Unexpected.Add("Still open: " & D.Text)
+                                           D.DialogResult = DialogResult.Cancel
+                                       ElseIf Seen.Count = Answers.Length Then
+                                           Seen.Add(D)
+                                           Unexpected.Add(D.Text & ": " & String.Join(" ", D.Controls.Cast(Of Control).Select(Function(C) C.Text)))
+                                           D.DialogResult = DialogResult.Cancel
+                                       Else
+                                           Seen.Add(D)
+                                           Dim Answer As Action(Of Form) = Answers(Seen.Count - 1)
+                                           D.BeginInvoke(Sub()
+                                                             Try
+                                                                 Answer(D)
+                                                             Catch ex As Exception
+                                                                 Unexpected.Add("Answer failed: " & ex.ToString())
+                                                                 D.DialogResult = DialogResult.Cancel
+                                                             End Try
+                                                         End Sub)
+                                       End If
+                                       Exit For
+                                   Next
+                               End Sub
+        Watch.Start()
+        Try
+            Open()
+            Pump()
+        Finally
+            Watch.Stop()
+            Watch.Dispose()
+        End Try
+        Assert.Empty(Unexpected)
+        Assert.Equal(Answers.Length, Seen.Count)
+    End Sub
+
+    ''' <summary>Answers a message box with Result.</summary>
+    Public Function Reply(ByVal Result As DialogResult) As Action(Of Form)
+        Return Sub(D) D.DialogResult = Result
+    End Function
+
+    ''' <summary>Answers a file dialog with Name (several files as "a" "b").</summary>
+    Public Function PickFile(ByVal Name As String) As Action(Of Form)
+        Return Sub(D)
+                   D.Controls.OfType(Of ComboBox)().First(Function(C) C.DropDownStyle = ComboBoxStyle.DropDown).Text = Name
+                   CType(D.AcceptButton, Button).PerformClick()
+               End Sub
+    End Function
+
+    ''' <summary>Answers a message box: adds its text to Text and presses OK.</summary>
+    Public Function Read(ByVal Text As List(Of String)) As Action(Of Form)
+        Return Sub(Box)
+                   Text.Add(MessageText(Box))
+                   Box.DialogResult = DialogResult.OK
+               End Sub
+    End Function
+
+    ''' <summary>The text of a message box (Mono's message box form keeps it in msgbox_text).</summary>
+    Public Function MessageText(ByVal Box As Form) As String
+        Return CStr(Box.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Box))
+    End Function
+
+    Public Function AllControls(ByVal C As Control) As IEnumerable(Of Control)
+        Return C.Controls.Cast(Of Control).SelectMany(Function(X) {X}.Concat(AllControls(X)))
+    End Function
+
+    ''' <summary>Clicks the button captioned Caption (a message box's, an input box's or a dialog's).</summary>
+    Public Sub Click(ByVal Box As Form, ByVal Caption As String)
+        AllControls(Box).OfType(Of Button).First(Function(B) B.Text.Replace("&", "") = Caption).PerformClick()
+    End Sub
+
+    ''' <summary>Raises a control's own event method (OnClick, OnMouseDown ...) as the mouse or keyboard does.</summary>
+    Public Sub Raise(ByVal C As Control, ByVal Method As String, ByVal Args As EventArgs)
+        C.GetType().GetMethod(Method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(C, {Args})
+    End Sub
+
+    ''' <summary>
+    ''' Puts a stand-in xdg-open first on the PATH, before the recording one build.sh gives: it runs Script with the
+    ''' path or address to open as $1, by default adding it to a file of its own; returns that file.
+    ''' </summary>
+    Public Function StandInOpener(Optional ByVal Script As String = Nothing) As String
+        Dim Folder As String = NewFolder()
+        Dim Record As String = Path.Combine(Folder, "opened.txt")
+        File.WriteAllText(Path.Combine(Folder, "xdg-open"), "#!/bin/sh" & vbLf & If(Script, "echo ""$1"" >> '" & Record & "'") & vbLf)
+        Diagnostics.Process.Start("chmod", "+x """ & Path.Combine(Folder, "xdg-open") & """").WaitForExit()
+        Environment.SetEnvironmentVariable("PATH", Folder & ":" & Environment.GetEnvironmentVariable("PATH"))
+        Return Record
+    End Function
+
 End Module

@@ -14,14 +14,12 @@ Public Class WebTests
 
     Private ReadOnly Folder As String = NewFolder()
     Private ReadOnly OldPath As String = Environment.GetEnvironmentVariable("PATH")
+    Private ReadOnly Record As String
     Private ReadOnly F As yWriter7.frmMain
     Private Server As Process
 
     Public Sub New()
-        Dim Opener As String = Path.Combine(Folder, "xdg-open")
-        File.WriteAllText(Opener, "#!/bin/sh" & vbLf & "echo ""$1"" >> '" & Path.Combine(Folder, "opened.txt") & "'" & vbLf)
-        Process.Start("chmod", "+x """ & Opener & """").WaitForExit()
-        Environment.SetEnvironmentVariable("PATH", Folder & ":" & OldPath)
+        Record = StandInOpener()
         F = StartMainWindow(WriteSampleProject(NewFolder()))
     End Sub
 
@@ -63,14 +61,8 @@ Public Class WebTests
 
     ''' <summary>What the program asked to open, once Count things were asked.</summary>
     Private Function Opened(ByVal Count As Integer) As String()
-        Dim Record As String = Path.Combine(Folder, "opened.txt")
         PumpUntil(Function() File.Exists(Record) AndAlso File.ReadAllLines(Record).Length >= Count)
         Return If(File.Exists(Record), File.ReadAllLines(Record), {})
-    End Function
-
-    ''' <summary>The text of a message box (Mono's message box form keeps it in msgbox_text).</summary>
-    Private Shared Function MessageText(ByVal D As Form) As String
-        Return CStr(D.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(D))
     End Function
 
     ''' <summary>J71: the check at start reports a newer version in the status bar; clicking it shows the notes, and

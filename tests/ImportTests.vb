@@ -294,6 +294,8 @@ Public Class ImportTests
                       Reply(DialogResult.OK))
 
             Assert.True(F.Enabled)
+            PumpUntil(Function() F.SJLChapters.Items.Select(Function(R) R.Text).Contains("Act Two"))
+            Assert.Contains("Act Two", F.SJLChapters.Items.Select(Function(R) R.Text))
             Dim P As clsProject = F.cProject
             Assert.Equal("The start", Chapter(P, "Act One").DescText)
             Assert.Equal({"Meeting", "Quarrel"}, ScenesOf(P, Chapter(P, "Act One")).Select(Function(S) S.Title))

@@ -109,7 +109,7 @@ Public Class ProjectTests
         File.WriteAllText(Path.Combine(Settings, LibSpacejockWin.App.App.ExeRoot() & ".ini"), "LoadPreviousProjectOnStartup=True" & vbCrLf & "LastProjectFileV7=" & B & vbCrLf)
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Path.GetDirectoryName(Settings))
         LibSpacejockWin.modMy.MyApplication = New NoArguments
-        Dim F2 As New yWriter7.frmMain
+        Dim F2 As yWriter7.frmMain = NewMainWindow()
         Try
             F2.Show()
             Pump()

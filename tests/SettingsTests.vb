@@ -52,7 +52,7 @@ Public Class SettingsTests
             LibYW7.modGlobals.INCLUDES_PATH = ""
             LibYW7.modGlobals.EBOOK_EXPORT_PATH = ""
             modGlobals.cSettings = New LibSpacejock.clsSettings
-            F2 = New yWriter7.frmMain
+            F2 = NewMainWindow()
             F2.Show()
             Pump()
             Assert.Equal(12.0F, F2.Font.SizeInPoints)

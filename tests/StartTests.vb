@@ -39,16 +39,16 @@ Public Class StartTests
                     Threading.Thread.Sleep(100)
                 Next
                 Assert.NotEqual(IntPtr.Zero, Main)
-                Assert.True(File.Exists(ProjectFile & ".lock"))
+                Assert.True(File.Exists(ProjectFile & ".lock"), "not locked while open")
                 SendDeleteWindow(Main)
                 ' (the exit code is not checked: Mono's own finalizers may fail after End, see README)
-                Assert.True(Run.WaitForExit(60000))
+                Assert.True(Run.WaitForExit(60000), "still running")
             Finally
                 If Not Run.HasExited Then Run.Kill()
             End Try
         End Using
         Assert.False(File.Exists(ProjectFile & ".lock"))
-        Assert.True(File.Exists(Path.Combine(Folder, "Sample.V7.bak")))
+        Assert.True(File.Exists(Path.Combine(Folder, "Sample.V7.bak")), "no alternative backup")
         Dim Ini As String = File.ReadAllText(Path.Combine(Config, "yWriter7", "yWriter7.ini"))
         Assert.Contains("Main_WinWidth=", Ini)
         Assert.Contains("MainChapSJ_Columns=", Ini)

@@ -64,6 +64,28 @@ Friend Module TestSupport
         End Sub
     End Class
 
+    Private ReadOnly Started As New List(Of yWriter7.frmMain)
+
+    ''' <summary>
+    ''' A new main window, as at a new start of the program. The main window keeps its update queue and refresh flags
+    ''' in a module, so the windows of earlier tests go first, cut off from their projects' events and with their queue
+    ''' timers stopped (a timer that an event restarts after Dispose goes on taking the new window's updates), and the
+    ''' queue, the flags and project events are as at a start.
+    ''' </summary>
+    Public Function NewMainWindow() As yWriter7.frmMain
+        For Each Left As yWriter7.frmMain In Started
+            Left.Dispose()
+            Left.cProject = Nothing
+            Left.TimerHandleQ.Stop()
+        Next
+        Started.Clear()
+        yWriter7.MainFormSubs.modMainDisplay.colUpdateQ.Clear()
+        yWriter7.MainFormSubs.modMainDisplay.TurnOffAll()
+        yWriter7.MainFormSubs.modMainDisplay.IgnoreProjectEvents = False
+        Started.Add(New yWriter7.frmMain)
+        Return Started(0)
+    End Function
+
     ''' <summary>
     ''' Starts the main window as the program does, with Args as its command line and a fresh settings folder,
     ''' and waits until its Load has run.
@@ -71,13 +93,7 @@ Friend Module TestSupport
     Public Function StartMainWindow(ByVal ParamArray Args As String()) As yWriter7.frmMain
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", NewFolder())
         LibSpacejockWin.modMy.MyApplication = New TestCommandLine(Args)
-        ' a new start of the program: the main window keeps its refresh flags in a module, so a main window left open
-        ' by an earlier test would take them; such windows go, and project events are on again
-        For Each Left As yWriter7.frmMain In Application.OpenForms.OfType(Of yWriter7.frmMain)().ToList()
-            Left.Dispose()
-        Next
-        yWriter7.MainFormSubs.modMainDisplay.IgnoreProjectEvents = False
-        Dim F As New yWriter7.frmMain
+        Dim F As yWriter7.frmMain = NewMainWindow()
         F.Show()
         Pump()
         Return F

@@ -64,6 +64,20 @@ Public Class ChapterSceneTests
     End Sub
 
     <Fact>
+    Public Sub J34_RenumberedChapterTitlesShowInTheChapterList()
+        Dim F = Open()
+        Try
+            F.cProject.ChapterByID(1).Title = "Chapter 5"
+            F.cProject.ChapterByID(2).Title = "Chapter 9"
+            WithDialog(Of Form)(Sub() F.mnuRenumber.PerformClick(), Reply(DialogResult.Yes))
+            PumpUntil(Function() F.SJLChapters.Items(0).Text = "Chapter 1")
+            Assert.Equal({"Chapter 1", "Chapter 2"}, F.SJLChapters.Items.Select(Function(R) R.Text))
+        Finally
+            F.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub J34_RemovingAChapterBacksUpTheProjectAndMovesItsScenesToTrash()
         Dim F = Open()
         Try

@@ -31,7 +31,6 @@ Friend Class frmGlobalReplace
     End Sub
 
     Private Sub cmdExit_Click(eventSender As System.Object, eventArgs As System.EventArgs) Handles cmdExit.Click
-        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.Hide()
     End Sub
 

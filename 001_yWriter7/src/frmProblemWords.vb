@@ -81,8 +81,7 @@ Friend Class frmProblemWords
 	Private Sub cmdOK_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOK.Click
 		SaveWords()
 		' Hides rather than closes, so FormClosing and its window and column settings are not run
-		' here. Mono ends the modal loop only on a DialogResult, not on Hide.
-		Me.DialogResult = System.Windows.Forms.DialogResult.OK
+		' here.
 		Me.Hide()
         cDelay.DoEvents()
     End Sub

@@ -19,7 +19,6 @@ Friend Class frmWordCount
 
     Private Sub cmdOK_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOK.Click
         ' Hide keeps the form instance and its filled list alive for later reuse.
-        Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Hide()
     End Sub
 

@@ -8,7 +8,6 @@ Public Class frmWordLog
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
         ' Hide does not raise FormClosing, so window and column settings are stored only when the
         ' form is really closed.
-        Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Hide()
     End Sub
 

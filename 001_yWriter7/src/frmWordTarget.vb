@@ -31,7 +31,6 @@ Friend Class frmWordTarget
     End Sub
     Private Sub cmdExit_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdExit.Click
         ' dont save
-        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.Hide()
         LibSpacejockWin.cDelay.DoEvents()
     End Sub
@@ -39,7 +38,6 @@ Friend Class frmWordTarget
 
         SaveValues()
         ' Hide rather than Close keeps the form instance alive for the caller.
-        Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Hide()
         LibSpacejockWin.cDelay.DoEvents()
     End Sub

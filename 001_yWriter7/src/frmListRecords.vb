@@ -39,14 +39,14 @@ Friend Class frmListRecords
     End Function
 
     ''' <summary>
-    ''' Every name of the three record kinds comes down to Character, Location or Item.
+    ''' Every name of the three record kinds (the enum's aliases) comes down to Character, Location or Item.
     ''' </summary>
     Private Sub SetWhat(ByVal NewWhat As eRecord)
         Select Case NewWhat
-            Case eRecord.Location, eRecord.Locations, eRecord.Locs, eRecord.eLocation
+            Case eRecord.Location
                 mvarWhat = eRecord.Location
                 Me.Text = "Locations"
-            Case eRecord.Item, eRecord.Items, eRecord.eItem
+            Case eRecord.Item
                 mvarWhat = eRecord.Item
                 Me.Text = "Items"
             Case Else
@@ -70,14 +70,8 @@ Friend Class frmListRecords
     ''' The rows are rebuilt after every add, edit or delete.
     ''' </summary>
     Private Sub FillList()
-        Select Case mvarWhat
-            Case eRecord.Location
-                cFill.FillAll(cProject, eRecord.Location, SJL)
-            Case eRecord.Item
-                cFill.FillAll(cProject, eRecord.Item, SJL)
-            Case Else
-                cFill.FillAll(cProject, eRecord.Character, SJL, False, True, True)
-        End Select
+        ' The full name and AKA columns count for characters only.
+        cFill.FillAll(cProject, mvarWhat, SJL, False, True, True)
     End Sub
 
     Private Sub cmdAdd_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdAdd.Click

@@ -72,8 +72,9 @@ Public Class clsBackupProject
             Dim Files() As String = {P.FileWithPath}
             If Complete Then Files = IO.Directory.GetFiles(ProjectPath, "*", IO.SearchOption.AllDirectories)
             Dim Skip As String = AutobackupsFolder(ProjectPath) & IO.Path.DirectorySeparatorChar
+            Dim Lock As String = modLockUnlock.LockFile(P, P.FileWithPath)
             For Each F As String In Files
-                If Not F.StartsWith(Skip) AndAlso F <> P.FileWithPath & ".lock" Then
+                If Not F.StartsWith(Skip) AndAlso F <> Lock Then
                     If Not BackupThisFile(F, ZipFile, ProjectPath) Then Return False
                 End If
             Next

@@ -50,7 +50,7 @@ Public Module modLockUnlock
             Throw excp
         End Try
     End Function
-    Private Function LockFile(ByVal P As clsProject, ByVal ProjectFilename As String) As String
+    Friend Function LockFile(ByVal P As clsProject, ByVal ProjectFilename As String) As String
         Try
             If ProjectFilename = "" Then
                 Throw New Exception("Projectfilename empty in LockFile")

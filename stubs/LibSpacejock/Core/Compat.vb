@@ -1,5 +1,4 @@
 ' Replacement for the maker's support library (stubs/LibSpacejock): namespace LibSpacejock.Compat (App, CompatStd, cSubs, modCompatGlobals).
-Imports System.Reflection
 Imports VB = Microsoft.VisualBasic
 
 Namespace LibSpacejock.Compat
@@ -7,23 +6,14 @@ Namespace LibSpacejock.Compat
     ''' <summary>Facts about the running program and system.</summary>
     Public Module App
 
-        Private Function MainAssembly() As Assembly
-            Dim A As Assembly = Assembly.GetEntryAssembly()
-            If A Is Nothing Then A = Assembly.GetExecutingAssembly()
-            Return A
-        End Function
-
         ''' <summary>The program's title (its assembly title, else its assembly name).</summary>
         Public Function Title() As String
-            Dim A As Assembly = MainAssembly()
-            Dim T As AssemblyTitleAttribute = CType(Attribute.GetCustomAttribute(A, GetType(AssemblyTitleAttribute)), AssemblyTitleAttribute)
-            If T IsNot Nothing AndAlso T.Title <> "" Then Return T.Title
-            Return A.GetName().Name
+            Return LibSpacejockWin.App.App.Title()
         End Function
 
         ''' <summary>The program's version as major.minor.build.revision.</summary>
         Public Function Version() As String
-            Return MainAssembly().GetName().Version.ToString()
+            Return LibSpacejockWin.App.App.ProgramAssembly().GetName().Version.ToString()
         End Function
 
         Public Function IsWindows() As Boolean

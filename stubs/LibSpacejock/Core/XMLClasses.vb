@@ -90,8 +90,7 @@ Namespace LibSpacejock.XMLClasses
         ''' </summary>
         Public ReadOnly Property AKAArray As String()
             Get
-                If mvarAKA Is Nothing Then mvarAKA = ""
-                If mvarAKA <> mvarAKAArrayFrom Or (mvarAKA = "" And mvarAKAArray.Length > 0) Then
+                If mvarAKA <> mvarAKAArrayFrom Then
                     mvarAKAArray = If(mvarAKA = "", New String() {}, mvarAKA.Split(";"c))
                     mvarAKAArrayFrom = mvarAKA
                 End If

@@ -100,10 +100,6 @@ Namespace LibSpacejock
             mLists.Clear()
         End Sub
 
-        Private Shared Function Escape(ByVal s As String) As String
-            Return s.Replace("&", "&amp;").Replace("<", "&lt;").Replace(">", "&gt;")
-        End Function
-
         Private Shared Function Unescape(ByVal s As String) As String
             Return s.Replace("&lt;", "<").Replace("&gt;", ">").Replace("&amp;", "&")
         End Function
@@ -114,13 +110,13 @@ Namespace LibSpacejock
             Dim SB As New StringBuilder
             SB.Append(vbTab & vbTab & BlockOpen & vbCrLf)
             For Each KV As KeyValuePair(Of String, String) In mValues
-                SB.Append(vbTab & vbTab & vbTab & "<" & ValuePrefix & KV.Key & ">" & Escape(KV.Value) & "</" & ValuePrefix & KV.Key & ">" & vbCrLf)
+                SB.Append(vbTab & vbTab & vbTab & "<" & ValuePrefix & KV.Key & ">" & clsXML.Escape(KV.Value) & "</" & ValuePrefix & KV.Key & ">" & vbCrLf)
             Next
             For Each KV As KeyValuePair(Of String, clsCollection(Of String)) In mLists
                 If KV.Value.Count = 0 Then Continue For
                 SB.Append(vbTab & vbTab & vbTab & "<" & ListPrefix & KV.Key & ">")
                 For Each Item As String In KV.Value
-                    SB.Append("<Item>" & Escape(If(Item, "")) & "</Item>")
+                    SB.Append("<Item>" & clsXML.Escape(If(Item, "")) & "</Item>")
                 Next
                 SB.Append("</" & ListPrefix & KV.Key & ">" & vbCrLf)
             Next
@@ -135,7 +131,7 @@ Namespace LibSpacejock
         Public Function CreateFromXML(ByVal XMLData As String, Optional ByVal ClearFirst As Boolean = True) As Boolean
             If ClearFirst Then Clear()
             If XMLData Is Nothing Then Return False
-            Dim Block As String = New clsXML().ExtractWithTags(XMLData, BlockOpen, BlockClose)
+            Dim Block As String = Globals.cXML.ExtractWithTags(XMLData, BlockOpen, BlockClose)
             If Block = "" Then Return False
             Dim Body As String = Block.Substring(BlockOpen.Length, Block.Length - BlockOpen.Length - BlockClose.Length)
 

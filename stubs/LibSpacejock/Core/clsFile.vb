@@ -15,7 +15,7 @@ Namespace LibSpacejock
         Private Shared ReadOnly Utf8Strict As New UTF8Encoding(False, True)
 
         ''' <summary>The Windows ANSI code page (1252), or Latin-1 where it is not installed.</summary>
-        Private Shared Function AnsiEncoding() As Encoding
+        Friend Shared Function AnsiEncoding() As Encoding
             Try
                 Return Encoding.GetEncoding(1252)
             Catch

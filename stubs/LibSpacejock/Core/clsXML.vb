@@ -80,7 +80,7 @@ Namespace LibSpacejock
 
         '---------------- escaping ----------------
 
-        Private Shared Function Escape(ByVal Text As String) As String
+        Friend Shared Function Escape(ByVal Text As String) As String
             If Text Is Nothing Then Return ""
             Return Text.Replace("&", "&amp;").Replace("<", "&lt;").Replace(">", "&gt;")
         End Function

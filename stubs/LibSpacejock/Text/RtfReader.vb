@@ -259,11 +259,7 @@ Namespace LibSpacejock
             Try
                 Return Encoding.GetEncoding(CodePage).GetString(b)
             Catch ex As Exception
-                Try
-                    Return Encoding.GetEncoding(1252).GetString(b)
-                Catch ex2 As Exception
-                    Return Encoding.GetEncoding(28591).GetString(b)
-                End Try
+                Return clsFile.AnsiEncoding().GetString(b)
             End Try
         End Function
 

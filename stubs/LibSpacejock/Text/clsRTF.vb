@@ -299,28 +299,7 @@ Namespace LibSpacejock
         ''' survives being written in any encoding.
         ''' </summary>
         Private Shared Function HtmlText(ByVal s As String) As String
-            Dim sb As New StringBuilder(s.Length + 16)
-            Dim i As Integer = 0
-            While i < s.Length
-                Dim c As Char = s(i)
-                Select Case c
-                    Case "&"c : sb.Append("&amp;")
-                    Case "<"c : sb.Append("&lt;")
-                    Case ">"c : sb.Append("&gt;")
-                    Case """"c : sb.Append("&quot;")
-                    Case Else
-                        If AscW(c) < 128 Then
-                            sb.Append(c)
-                        ElseIf Char.IsHighSurrogate(c) AndAlso i + 1 < s.Length AndAlso Char.IsLowSurrogate(s(i + 1)) Then
-                            sb.Append("&#").Append(Char.ConvertToUtf32(c, s(i + 1))).Append(";")
-                            i += 1
-                        Else
-                            sb.Append("&#").Append(AscW(c)).Append(";")
-                        End If
-                End Select
-                i += 1
-            End While
-            Return sb.ToString()
+            Return Globals.cHTML.TextToHtmlConst(s.Replace("&", "&amp;").Replace("<", "&lt;").Replace(">", "&gt;").Replace("""", "&quot;"))
         End Function
 
         Private Shared Function StripHtmlTags(ByVal s As String) As String
@@ -358,8 +337,7 @@ Namespace LibSpacejock
             Dim s As String = Regex.Replace(HTML, "<!--.*?-->", "", RegexOptions.Singleline)
             s = Regex.Replace(s, "<(script|style)[^>]*>.*?</\1\s*>", "", RegexOptions.Singleline Or RegexOptions.IgnoreCase)
             s = ConvertKnownHTMLTagsToMarkup(s)
-            s = StripHtmlTags(s)
-            s = Net.WebUtility.HtmlDecode(s)
+            s = Globals.cHTML.StripHTMLF(s)
             s = s.Replace(vbCrLf, vbLf).Replace(vbCr, vbLf).Replace(ChrW(160), " ")
             Return s
         End Function

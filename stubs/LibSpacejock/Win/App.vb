@@ -9,7 +9,7 @@ Namespace LibSpacejockWin.App
     ''' </summary>
     Public Module App
 
-        Private Function ProgramAssembly() As Assembly
+        Friend Function ProgramAssembly() As Assembly
             Dim a As Assembly = Assembly.GetEntryAssembly()
             If a Is Nothing Then a = Assembly.GetExecutingAssembly()
             Return a

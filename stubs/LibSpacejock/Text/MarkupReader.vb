@@ -61,6 +61,28 @@ Namespace LibSpacejock
         End Property
     End Class
 
+    ''' <summary>
+    ''' The character formats in force at a point of the markup: each kind counts its open tags (a stray close tag
+    ''' counts nothing), and an opening highlight tag sets the colour index.
+    ''' </summary>
+    Friend Class MarkupFormat
+        Public Bold, Italic, Under, Strike, High As Integer
+        Public HighIndex As Integer
+
+        Public Sub Apply(ByVal p As MarkupPiece)
+            Dim d As Integer = If(p.Closing, -1, 1)
+            Select Case p.Kind
+                Case MarkupTagKind.Bold : Bold = Math.Max(0, Bold + d)
+                Case MarkupTagKind.Italic : Italic = Math.Max(0, Italic + d)
+                Case MarkupTagKind.Underline : Under = Math.Max(0, Under + d)
+                Case MarkupTagKind.Strike : Strike = Math.Max(0, Strike + d)
+                Case MarkupTagKind.Highlight
+                    High = Math.Max(0, High + d)
+                    If Not p.Closing Then HighIndex = HighlightIndex(p.Arg)
+            End Select
+        End Sub
+    End Class
+
     Friend Module modMarkupReader
         Private ReadOnly TagPattern As New Regex("\[(/?)(b|i|u|s|c|r|l|h\d*|pb|style=[^\]\r\n]*|style)\]", RegexOptions.IgnoreCase Or RegexOptions.CultureInvariant)
 

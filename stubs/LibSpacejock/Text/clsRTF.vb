@@ -41,8 +41,7 @@ Namespace LibSpacejock
 
             Dim Size2 As Integer = CInt(Math.Round(Font.Size * 2))
             If Size2 <= 0 Then Size2 = 20
-            Dim Bold, Italic, Under, Strike, High As Integer
-            Dim HighIndex As Integer = -1
+            Dim Formats As New MarkupFormat
             Dim OnNow(4) As Boolean
 
             For li As Integer = 0 To Lines.Count - 1
@@ -59,29 +58,19 @@ Namespace LibSpacejock
                         sb.Append(EscapeRtfText(p.Text))
                         Continue For
                     End If
-                    Dim d As Integer = If(p.Closing, -1, 1)
-                    Select Case p.Kind
-                        Case MarkupTagKind.Bold : Bold = Math.Max(0, Bold + d)
-                        Case MarkupTagKind.Italic : Italic = Math.Max(0, Italic + d)
-                        Case MarkupTagKind.Underline : Under = Math.Max(0, Under + d)
-                        Case MarkupTagKind.Strike : Strike = Math.Max(0, Strike + d)
-                        Case MarkupTagKind.Highlight
-                            High = Math.Max(0, High + d)
-                            If Not p.Closing Then HighIndex = HighlightIndex(p.Arg)
-                        Case MarkupTagKind.PageBreak
-                            If Not p.Closing Then sb.Append("\page ")
-                    End Select
-                    SwitchFormat(sb, OnNow, 0, Bold > 0, "\b ", "\b0 ")
-                    SwitchFormat(sb, OnNow, 1, Italic > 0, "\i ", "\i0 ")
-                    SwitchFormat(sb, OnNow, 2, Under > 0, "\ul ", "\ulnone ")
-                    SwitchFormat(sb, OnNow, 3, Strike > 0, "\strike ", "\strike0 ")
+                    Formats.Apply(p)
+                    If p.Kind = MarkupTagKind.PageBreak AndAlso Not p.Closing Then sb.Append("\page ")
+                    SwitchFormat(sb, OnNow, 0, Formats.Bold > 0, "\b ", "\b0 ")
+                    SwitchFormat(sb, OnNow, 1, Formats.Italic > 0, "\i ", "\i0 ")
+                    SwitchFormat(sb, OnNow, 2, Formats.Under > 0, "\ul ", "\ulnone ")
+                    SwitchFormat(sb, OnNow, 3, Formats.Strike > 0, "\strike ", "\strike0 ")
                     If p.Kind = MarkupTagKind.Highlight Then
-                        If High > 0 Then
-                            sb.Append("\highlight").Append(Math.Min(HighIndex, Palette.Length - 1) + 1).Append(" ")
+                        If Formats.High > 0 Then
+                            sb.Append("\highlight").Append(Math.Min(Formats.HighIndex, Palette.Length - 1) + 1).Append(" ")
                         ElseIf OnNow(4) Then
                             sb.Append("\highlight0 ")
                         End If
-                        OnNow(4) = High > 0
+                        OnNow(4) = Formats.High > 0
                     End If
                 Next
                 If li < Lines.Count - 1 Then sb.Append("\par").Append(vbCrLf)

@@ -97,8 +97,7 @@ Namespace LibSpacejock.DocX
             sb.Append(XmlHead)
             sb.Append("<w:document xmlns:w=""").Append(W).Append("""><w:body>")
 
-            Dim Bold, Italic, Under, Strike, High As Integer
-            Dim HighIndex As Integer = 0
+            Dim Formats As New MarkupFormat
             Dim BreakBefore As Boolean = False
             For Each L As MarkupLine In ReadMarkup(Markup)
                 ' A line that is only a page break starts the next paragraph on a new page instead of adding one.
@@ -121,12 +120,12 @@ Namespace LibSpacejock.DocX
                     If Not p.IsTag Then
                         If p.Text = "" Then Continue For
                         Dim rPr As New StringBuilder
-                        If Bold > 0 Then rPr.Append("<w:b/><w:bCs/>")
-                        If Italic > 0 Then rPr.Append("<w:i/><w:iCs/>")
-                        If Strike > 0 Then rPr.Append("<w:strike/>")
-                        If Under > 0 Then rPr.Append("<w:u w:val=""single""/>")
-                        If High > 0 Then
-                            Dim c As Color = HighlightColour(Palette, HighIndex)
+                        If Formats.Bold > 0 Then rPr.Append("<w:b/><w:bCs/>")
+                        If Formats.Italic > 0 Then rPr.Append("<w:i/><w:iCs/>")
+                        If Formats.Strike > 0 Then rPr.Append("<w:strike/>")
+                        If Formats.Under > 0 Then rPr.Append("<w:u w:val=""single""/>")
+                        If Formats.High > 0 Then
+                            Dim c As Color = HighlightColour(Palette, Formats.HighIndex)
                             rPr.Append("<w:shd w:val=""clear"" w:color=""auto"" w:fill=""").Append(c.R.ToString("X2")).Append(c.G.ToString("X2")).Append(c.B.ToString("X2")).Append("""/>")
                         End If
                         sb.Append("<w:r>")
@@ -139,18 +138,8 @@ Namespace LibSpacejock.DocX
                         sb.Append("</w:r>")
                         Continue For
                     End If
-                    Dim d As Integer = If(p.Closing, -1, 1)
-                    Select Case p.Kind
-                        Case MarkupTagKind.Bold : Bold = Math.Max(0, Bold + d)
-                        Case MarkupTagKind.Italic : Italic = Math.Max(0, Italic + d)
-                        Case MarkupTagKind.Underline : Under = Math.Max(0, Under + d)
-                        Case MarkupTagKind.Strike : Strike = Math.Max(0, Strike + d)
-                        Case MarkupTagKind.Highlight
-                            High = Math.Max(0, High + d)
-                            If Not p.Closing Then HighIndex = HighlightIndex(p.Arg)
-                        Case MarkupTagKind.PageBreak
-                            If Not p.Closing Then sb.Append("<w:r><w:br w:type=""page""/></w:r>")
-                    End Select
+                    Formats.Apply(p)
+                    If p.Kind = MarkupTagKind.PageBreak AndAlso Not p.Closing Then sb.Append("<w:r><w:br w:type=""page""/></w:r>")
                 Next
                 sb.Append("</w:p>")
             Next

@@ -401,7 +401,6 @@ Namespace LibSpacejockControls.CustomControls
         Private Sub UpdateScrollBars()
             ' Which bars are needed (each one takes room from the other direction).
             mHScroll = TotalWidth() > ClientSize.Width
-            mVScroll = False
             mVScroll = mItems.Count > VisibleRowCount()
             If Not mHScroll AndAlso TotalWidth() > BodyRight() Then mHScroll = True
             If mHScroll AndAlso Not mVScroll Then mVScroll = mItems.Count > VisibleRowCount()
@@ -662,7 +661,7 @@ Namespace LibSpacejockControls.CustomControls
                     mDownCollapse = e.Button = MouseButtons.Left
                     Changed = SetFocus(Row, True)
                 Else
-                    Changed = SelectOnly(Row)
+                    Changed = SelectRange(Row, Row)
                     Changed = SetFocus(Row, True) Or Changed
                 End If
                 If e.Button = MouseButtons.Left Then
@@ -702,7 +701,7 @@ Namespace LibSpacejockControls.CustomControls
                 Dim c As Integer = HeaderColumnAt(e.X)
                 If c >= 0 AndAlso HeaderEdgeAt(e.X) < 0 Then SortByColumn(c)
             ElseIf mDownCollapse AndAlso mDownRow IsNot Nothing Then
-                If SelectOnly(mDownRow) Then
+                If SelectRange(mDownRow, mDownRow) Then
                     RedrawBody()
                     RaiseSelectionChanged()
                 End If
@@ -769,7 +768,7 @@ Namespace LibSpacejockControls.CustomControls
                 Changed = SelectRange(mAnchor, TargetRow)
                 Changed = SetFocus(TargetRow, False) Or Changed
             Else
-                Changed = SelectOnly(TargetRow)
+                Changed = SelectRange(TargetRow, TargetRow)
                 Changed = SetFocus(TargetRow, True) Or Changed
             End If
             EnsureVisible(TargetRow)
@@ -784,22 +783,7 @@ Namespace LibSpacejockControls.CustomControls
             Return Changed
         End Function
 
-        ''' <summary>Selects Row alone; True when anything changed.</summary>
-        Private Function SelectOnly(ByVal Row As clsRow) As Boolean
-            Dim Changed As Boolean = False
-            BeginUpdate()
-            For Each r As clsRow In mItems
-                Dim Want As Boolean = (r Is Row) AndAlso AllowSelectableRows
-                If r.Selected <> Want Then
-                    r.Selected = Want
-                    Changed = True
-                End If
-            Next
-            mUpdating -= 1
-            Return Changed
-        End Function
-
-        ''' <summary>Selects the rows from A to B alone; True when anything changed.</summary>
+        ''' <summary>Selects the rows from A to B alone (one row: A and B the same); True when anything changed.</summary>
         Private Function SelectRange(ByVal A As clsRow, ByVal B As clsRow) As Boolean
             Dim ia As Integer = mItems.IndexOf(A)
             Dim ib As Integer = mItems.IndexOf(B)
@@ -846,9 +830,7 @@ Namespace LibSpacejockControls.CustomControls
         Private Shared Function CompareCells(ByVal a As clsRow, ByVal b As clsRow, ByVal Column As Integer) As Integer
             Dim ta As String = If(Column < a.Cells.Count, a.Cells(Column).Text, "")
             Dim tb As String = If(Column < b.Cells.Count, b.Cells(Column).Text, "")
-            Dim da, db As Double
-            If Double.TryParse(ta, da) AndAlso Double.TryParse(tb, db) Then Return da.CompareTo(db)
-            Return String.Compare(ta, tb, StringComparison.CurrentCultureIgnoreCase)
+            Return LibSpacejockWin.clsListViewSort.CompareCellText(ta, tb)
         End Function
 
 #End Region
@@ -860,10 +842,11 @@ Namespace LibSpacejockControls.CustomControls
         ''' keys as a String array (under the text format).
         ''' </summary>
         Private Sub StartDrag(ByVal At As Point)
-            If SelectedKeys() Is Nothing Then Exit Sub
+            Dim Keys As String() = SelectedKeys()
+            If Keys Is Nothing Then Exit Sub
             Dim Data As New DataObject()
             Data.SetData(GetType(SJList).FullName, Me)
-            Data.SetData(DataFormats.StringFormat, SelectedKeys())
+            Data.SetData(DataFormats.StringFormat, Keys)
             Dim Allowed As DragDropEffects = DragDropEffects.Copy Or DragDropEffects.Move
             Dim Screen As Point = PointToScreen(At)
             RaiseEvent ItemDrag(Me, New DragEventArgs(Data, 0, Screen.X, Screen.Y, Allowed, DragDropEffects.None))

@@ -83,36 +83,6 @@ Namespace LibSpacejockWin.Globals
             End Get
         End Property
 
-        Public Shared ReadOnly Property cXML As LibSpacejock.clsXML
-            Get
-                Return LibSpacejock.Globals.modGlobals.cXML
-            End Get
-        End Property
-
-        Public Shared ReadOnly Property cText As LibSpacejock.clsText
-            Get
-                Return LibSpacejock.Globals.modGlobals.cText
-            End Get
-        End Property
-
-        Public Shared ReadOnly Property cHTML As LibSpacejock.clsHTML
-            Get
-                Return LibSpacejock.Globals.modGlobals.cHTML
-            End Get
-        End Property
-
-        Public Shared ReadOnly Property cRTF As LibSpacejock.clsRTF
-            Get
-                Return LibSpacejock.Globals.modGlobals.cRTF
-            End Get
-        End Property
-
-        Public Shared ReadOnly Property cSettingsW As LibSpacejockWin.clsSettingsW
-            Get
-                Return modGlobalsWin.cSettingsW
-            End Get
-        End Property
-
         Public Shared ReadOnly Property cUIFont As LibSpacejockWin.clsUIFont
             Get
                 Return modGlobalsWin.cUIFont
@@ -131,63 +101,9 @@ Namespace LibSpacejockWin.Globals
             End Get
         End Property
 
-        Public Shared ReadOnly Property cTextDirection As LibSpacejockWin.clsTextDirection
-            Get
-                Return modGlobalsWin.cTextDirection
-            End Get
-        End Property
-
         Public Shared ReadOnly Property cCol As LibSpacejockWin.clsCollectionSubs
             Get
                 Return modGlobalsWin.cCol
-            End Get
-        End Property
-
-        Public Shared ReadOnly Property cCombo As LibSpacejockWin.clsComboSubs
-            Get
-                Return modGlobalsWin.cCombo
-            End Get
-        End Property
-
-        Public Shared ReadOnly Property cFileSel As LibSpacejockWin.clsFileSel
-            Get
-                Return modGlobalsWin.cFileSel
-            End Get
-        End Property
-
-        Public Shared ReadOnly Property cMenuSubs As LibSpacejockWin.clsMenuSubs
-            Get
-                Return modGlobalsWin.cMenuSubs
-            End Get
-        End Property
-
-        Public Shared ReadOnly Property cSpecialFolders As LibSpacejockWin.clsSpecialFolders
-            Get
-                Return modGlobalsWin.cSpecialFolders
-            End Get
-        End Property
-
-        Public Shared ReadOnly Property cHelp As LibSpacejockWin.clsHelp
-            Get
-                Return modGlobalsWin.cHelp
-            End Get
-        End Property
-
-        Public Shared ReadOnly Property cGetDate As LibSpacejockWin.clsGetDate
-            Get
-                Return modGlobalsWin.cGetDate
-            End Get
-        End Property
-
-        Public Shared ReadOnly Property cGetTime As LibSpacejockWin.clsGetTime
-            Get
-                Return modGlobalsWin.cGetTime
-            End Get
-        End Property
-
-        Public Shared ReadOnly Property cSounds As LibSpacejockWin.clsSounds
-            Get
-                Return modGlobalsWin.cSounds
             End Get
         End Property
 
@@ -197,35 +113,6 @@ Namespace LibSpacejockWin.Globals
             End Get
         End Property
 
-        Public Shared ReadOnly Property cOSInfo As LibSpacejockWin.clsOSInfo
-            Get
-                Return modGlobalsWin.cOSInfo
-            End Get
-        End Property
-
-        Public Shared ReadOnly Property cWWW As LibSpacejockWin.clsWWW
-            Get
-                Return modGlobalsWin.cWWW
-            End Get
-        End Property
-
-        Public Shared ReadOnly Property cDecrypt As LibSpacejockWin.clsDecrypt
-            Get
-                Return modGlobalsWin.cDecrypt
-            End Get
-        End Property
-
-        Public Shared ReadOnly Property cSMTPServers As LibSpacejockWin.clsSMTPServers
-            Get
-                Return modGlobalsWin.cSMTPServers
-            End Get
-        End Property
-
-        Public Shared ReadOnly Property HighlightColors As Color()
-            Get
-                Return modGlobalsWin.HighlightColors
-            End Get
-        End Property
     End Class
 
 End Namespace

@@ -8,21 +8,31 @@ Namespace LibSpacejockWin
         ''' returns the picked date, or DateTime.FromOADate(0) when the user cancels.
         ''' </summary>
         Public Function GetDate(ByVal Prompt As String, ByVal DefaultDate As Date) As Date
-            Using f As New Form, Picker As New DateTimePicker, OK As New Button, Cancel As New Button
-                f.Text = Prompt
-                f.FormBorderStyle = FormBorderStyle.FixedDialog
-                f.MaximizeBox = False
-                f.MinimizeBox = False
-                f.ShowInTaskbar = False
-                f.StartPosition = FormStartPosition.CenterParent
+            Using Picker As New DateTimePicker
                 Picker.Format = DateTimePickerFormat.Long
-                Picker.Location = New Point(8, 8)
                 Picker.Width = 240
                 If DefaultDate >= DateTimePicker.MinimumDateTime AndAlso DefaultDate <= DateTimePicker.MaximumDateTime Then
                     Picker.Value = DefaultDate
                 Else
                     Picker.Value = Date.Today
                 End If
+                If ShowPickerDialog(Prompt, Picker) Then Return Picker.Value.Date
+                Return DateTime.FromOADate(0)
+            End Using
+        End Function
+
+        ''' <summary>
+        ''' Shows Picker in a small dialog titled Title with OK and Cancel under it (the time dialog's too); True on OK.
+        ''' </summary>
+        Friend Shared Function ShowPickerDialog(ByVal Title As String, ByVal Picker As DateTimePicker) As Boolean
+            Using f As New Form, OK As New Button, Cancel As New Button
+                f.Text = Title
+                f.FormBorderStyle = FormBorderStyle.FixedDialog
+                f.MaximizeBox = False
+                f.MinimizeBox = False
+                f.ShowInTaskbar = False
+                f.StartPosition = FormStartPosition.CenterParent
+                Picker.Location = New Point(8, 8)
                 OK.Text = "OK"
                 OK.DialogResult = DialogResult.OK
                 Cancel.Text = "Cancel"
@@ -35,8 +45,9 @@ Namespace LibSpacejockWin
                 f.AcceptButton = OK
                 f.CancelButton = Cancel
                 f.ClientSize = New Size(Math.Max(Picker.Right, Cancel.Right) + 8, OK.Bottom + 8)
-                If f.ShowDialog() = DialogResult.OK Then Return Picker.Value.Date
-                Return DateTime.FromOADate(0)
+                Dim Answer As Boolean = f.ShowDialog() = DialogResult.OK
+                f.Controls.Remove(Picker)
+                Return Answer
             End Using
         End Function
 

@@ -8,34 +8,15 @@ Namespace LibSpacejockWin
         ''' time on DefaultTime's day, or DateTime.FromOADate(0) when the user cancels.
         ''' </summary>
         Public Function GetTime(ByVal DefaultTime As Date, ByVal ShowSeconds As Boolean, ByVal Prompt As String) As Date
-            Using f As New Form, Picker As New DateTimePicker, OK As New Button, Cancel As New Button
-                f.Text = If(Prompt = "", "Time", Prompt)
-                f.FormBorderStyle = FormBorderStyle.FixedDialog
-                f.MaximizeBox = False
-                f.MinimizeBox = False
-                f.ShowInTaskbar = False
-                f.StartPosition = FormStartPosition.CenterParent
+            Using Picker As New DateTimePicker
                 Picker.Format = DateTimePickerFormat.Custom
                 Picker.CustomFormat = If(ShowSeconds, "HH:mm:ss", "HH:mm")
                 Picker.ShowUpDown = True
-                Picker.Location = New Point(8, 8)
                 Picker.Width = 120
                 Dim Day As Date = DefaultTime.Date
                 If Day < DateTimePicker.MinimumDateTime Then Day = Date.Today
                 Picker.Value = Day.Add(DefaultTime.TimeOfDay)
-                OK.Text = "OK"
-                OK.DialogResult = DialogResult.OK
-                Cancel.Text = "Cancel"
-                Cancel.DialogResult = DialogResult.Cancel
-                OK.Location = New Point(8, Picker.Bottom + 12)
-                Cancel.Location = New Point(OK.Right + 8, OK.Top)
-                f.Controls.Add(Picker)
-                f.Controls.Add(OK)
-                f.Controls.Add(Cancel)
-                f.AcceptButton = OK
-                f.CancelButton = Cancel
-                f.ClientSize = New Size(Cancel.Right + 8, OK.Bottom + 8)
-                If f.ShowDialog() = DialogResult.OK Then
+                If clsGetDate.ShowPickerDialog(If(Prompt = "", "Time", Prompt), Picker) Then
                     Dim t As TimeSpan = Picker.Value.TimeOfDay
                     If Not ShowSeconds Then t = New TimeSpan(t.Hours, t.Minutes, 0)
                     Return DefaultTime.Date.Add(t)

@@ -14,15 +14,16 @@ Namespace LibSpacejockWin
             If Order = SortOrder.None Then Return 0
             Dim a As String = CellText(CType(x, ListViewItem))
             Dim b As String = CellText(CType(y, ListViewItem))
-            Dim na, nb As Double
-            Dim Result As Integer
-            If Double.TryParse(a, na) AndAlso Double.TryParse(b, nb) Then
-                Result = na.CompareTo(nb)
-            Else
-                Result = String.Compare(a, b, StringComparison.CurrentCultureIgnoreCase)
-            End If
+            Dim Result As Integer = CompareCellText(a, b)
             If Order = SortOrder.Descending Then Result = -Result
             Return Result
+        End Function
+
+        ''' <summary>Two cells' texts compared as numbers when both are numbers, else as text ignoring case (SJList too).</summary>
+        Friend Shared Function CompareCellText(ByVal a As String, ByVal b As String) As Integer
+            Dim na, nb As Double
+            If Double.TryParse(a, na) AndAlso Double.TryParse(b, nb) Then Return na.CompareTo(nb)
+            Return String.Compare(a, b, StringComparison.CurrentCultureIgnoreCase)
         End Function
 
         Private Function CellText(ByVal Item As ListViewItem) As String

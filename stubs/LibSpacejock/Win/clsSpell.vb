@@ -144,7 +144,11 @@ Namespace LibSpacejockWin
         ''' trailing 's is known. Surrounding apostrophes and punctuation are ignored.
         ''' </summary>
         Public Function WordOK(ByVal Word As String) As Boolean
-            Dim w As String = CleanPunctuationF(Word).Trim.Trim("'"c)
+            Return CleanWordOK(CleanPunctuationF(Word).Trim.Trim("'"c))
+        End Function
+
+        ''' <summary>WordOK for a word already without punctuation, spaces and surrounding apostrophes.</summary>
+        Private Function CleanWordOK(ByVal w As String) As Boolean
             If w = "" Then Return True
             If w.Any(Function(ch) Char.IsDigit(ch)) Then Return True
             If Known(w) Then Return True
@@ -196,7 +200,7 @@ Namespace LibSpacejockWin
                 While e > s AndAlso Clean(e - 1) = "'"c
                     e -= 1
                 End While
-                If e > s AndAlso Not WordOK(Clean.Substring(s, e - s)) Then
+                If e > s AndAlso Not CleanWordOK(Clean.Substring(s, e - s)) Then
                     Result.Add(New LibSpacejock.clsTextMatch With {.Loc = s, .Len = e - s})
                 End If
             End While

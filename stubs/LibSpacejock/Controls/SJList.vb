@@ -239,11 +239,9 @@ Namespace LibSpacejockControls.CustomControls
 
         ''' <summary>Deselects every row; Redraw repaints.</summary>
         Public Sub DeselectAll(ByVal Redraw As Boolean)
-            BeginUpdate()
             For Each Row As clsRow In mItems
-                Row.Selected = False
+                Row.SetSelectedQuietly(False)
             Next
-            mUpdating -= 1
             If Redraw Then RedrawBody()
         End Sub
 
@@ -650,9 +648,7 @@ Namespace LibSpacejockControls.CustomControls
                     Changed = SelectRange(mAnchor, Row)
                     Changed = SetFocus(Row, False) Or Changed
                 ElseIf Multi AndAlso (Control.ModifierKeys And Keys.Control) = Keys.Control Then
-                    BeginUpdate()
-                    If AllowSelectableRows Then Row.Selected = Not Row.Selected
-                    mUpdating -= 1
+                    If AllowSelectableRows Then Row.SetSelectedQuietly(Not Row.Selected)
                     Changed = True
                     SetFocus(Row, True)
                 ElseIf Row.Selected Then
@@ -748,11 +744,9 @@ Namespace LibSpacejockControls.CustomControls
                 Case Keys.End : Target = mItems.Count - 1
                 Case Keys.A
                     If e.Control AndAlso AllowMultiSelect AndAlso AllowSelectableRows Then
-                        BeginUpdate()
                         For Each Row As clsRow In mItems
-                            Row.Selected = True
+                            Row.SetSelectedQuietly(True)
                         Next
-                        mUpdating -= 1
                         RedrawBody()
                         RaiseSelectionChanged()
                         e.Handled = True
@@ -791,17 +785,15 @@ Namespace LibSpacejockControls.CustomControls
             Dim lo As Integer = Math.Min(ia, ib)
             Dim hi As Integer = Math.Max(ia, ib)
             Dim Changed As Boolean = False
-            BeginUpdate()
             Dim i As Integer = 0
             For Each r As clsRow In mItems
                 Dim Want As Boolean = i >= lo AndAlso i <= hi AndAlso AllowSelectableRows
                 If r.Selected <> Want Then
-                    r.Selected = Want
+                    r.SetSelectedQuietly(Want)
                     Changed = True
                 End If
                 i += 1
             Next
-            mUpdating -= 1
             Return Changed
         End Function
 

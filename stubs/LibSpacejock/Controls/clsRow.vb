@@ -127,6 +127,11 @@ Namespace LibSpacejockControls.CustomControls
             End Set
         End Property
 
+        ''' <summary>Sets Selected without telling the owning list (for the list's own changes of the selection).</summary>
+        Friend Sub SetSelectedQuietly(ByVal Value As Boolean)
+            mSelected = Value
+        End Sub
+
         ''' <summary>0-based position in the owning list's Items; -1 when in none.</summary>
         Public ReadOnly Property Index As Integer
             Get

@@ -15,13 +15,6 @@ Public Class ProjectTests
         Return P
     End Function
 
-    Private Class NoArguments
-        Inherits Microsoft.VisualBasic.ApplicationServices.ConsoleApplicationBase
-        Public Sub New()
-            InternalCommandLine = New ObjectModel.ReadOnlyCollection(Of String)(New String() {})
-        End Sub
-    End Class
-
     <Fact>
     Public Sub J01_CreateEmptyProject_SavesTheOpenOneFirst()
         Dim OldFile As String = WriteSampleProject(NewFolder())
@@ -108,7 +101,7 @@ Public Class ProjectTests
         Directory.CreateDirectory(Settings)
         File.WriteAllText(Path.Combine(Settings, LibSpacejockWin.App.App.ExeRoot() & ".ini"), "LoadPreviousProjectOnStartup=True" & vbCrLf & "LastProjectFileV7=" & B & vbCrLf)
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Path.GetDirectoryName(Settings))
-        LibSpacejockWin.modMy.MyApplication = New NoArguments
+        LibSpacejockWin.modMy.MyApplication = New TestCommandLine(New String() {})
         Dim F2 As yWriter7.frmMain = NewMainWindow()
         Try
             F2.Show()

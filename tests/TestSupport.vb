@@ -57,7 +57,7 @@ Friend Module TestSupport
         Return P.FileWithPath
     End Function
 
-    Private Class TestCommandLine
+    Public Class TestCommandLine
         Inherits ConsoleApplicationBase
         Public Sub New(ByVal Args As String())
             InternalCommandLine = New ReadOnlyCollection(Of String)(Args)

@@ -246,12 +246,8 @@ Public Class ExportTests
         Exporter.sSet("ExportToEpub", True) : Exporter.sSet("ExportToMobi", False)
         Exporter.sSet("Language", "en") : Exporter.sSet("PubDate", New Date(2024, 3, 1))
         Exporter.SaveSettings(clsEpub.CreateFilenameFromExportName(P.EBKFolder, "Tablet"))
-        ' Calibre's folder, as frmMobiEpub stores it; an empty stand-in where Calibre is not installed.
+        ' Calibre's folder, as frmMobiEpub stores it (.ci/run installs Calibre).
         Dim Calibre As String = "/usr/bin"
-        If Not File.Exists("/usr/bin/ebook-convert") Then
-            Calibre = Path.Combine(X.Folder, "bin")
-            File.WriteAllText(Path.Combine(Calibre, "ebook-convert"), "")
-        End If
         cSettings.sSet("CalibrePath", Calibre)
 
         Dim Settings As New clsEbookExportSettings
@@ -274,14 +270,12 @@ Public Class ExportTests
         Dim Epub As String = Exported("Harbour [" & Format(Now, "yyyy-MM-dd") & "].epub")
         Assert.StartsWith(Path.Combine(Calibre, "ebook-convert") & " " & cFile.EscapeUnixFile(Exported("Harbour_epub.html")) & " " & cFile.EscapeUnixFile(Epub), Script)
         Assert.Contains("--title='Harbour Lights'", Script) : Assert.Contains("--authors='Ann Author'", Script)
-        If Calibre = "/usr/bin" Then
-            ' Run as frmMain's EbookBatchRunner runs it.
-            cFile.RunFileWithWait(Scripts(0), "")
-            Using Z As ZipArchive = ZipFile.OpenRead(Epub)
-                Dim All As String = String.Concat(From F In Z.Entries Where F.Name.EndsWith("html") Select New StreamReader(F.Open).ReadToEnd)
-                Assert.Contains("came in at", All) : Assert.Contains("with the lantern.", All)
-            End Using
-        End If
+        ' Run as frmMain's EbookBatchRunner runs it.
+        cFile.RunFileWithWait(Scripts(0), "")
+        Using Z As ZipArchive = ZipFile.OpenRead(Epub)
+            Dim All As String = String.Concat(From F In Z.Entries Where F.Name.EndsWith("html") Select New StreamReader(F.Open).ReadToEnd)
+            Assert.Contains("came in at", All) : Assert.Contains("with the lantern.", All)
+        End Using
     End Sub
 
     <Fact>

@@ -38,6 +38,29 @@ Public Class ExportProgramTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub J85_ProjectNamedRelativeToTheCurrentFolderListsItsEbookExporters()
+        Dim FileName As String = WriteSampleProject(NewFolder())
+        Dim Exporter As New clsSettings
+        Exporter.sSet("Title", "Sample")
+        Exporter.SaveSettings(clsEpub.CreateFilenameFromExportName(Path.Combine(Path.GetDirectoryName(FileName), "YWebk"), "Tablet"))
+        Dim Here As String = Environment.CurrentDirectory
+        Environment.CurrentDirectory = Path.GetDirectoryName(Path.GetDirectoryName(FileName))
+        Dim Listed As New List(Of String)
+        Try
+            Dim F As yWriter7.frmMain = StartMainWindow(Path.Combine(Path.GetFileName(Path.GetDirectoryName(FileName)), "Sample.yw7"))
+            WithDialog(Of yWriter7.frmPickChapters)(Sub() F.ToEbookToolStripMenuItem.PerformClick(),
+                                                    Sub(D)
+                                                        Listed.AddRange(D.cmbEbookExporters.Items.Cast(Of String))
+                                                        D.cmdCancel.PerformClick()
+                                                    End Sub)
+            F.Dispose()
+        Finally
+            Environment.CurrentDirectory = Here
+        End Try
+        Assert.Equal({"Tablet"}, Listed)
+    End Sub
+
     ''' <summary>Runs the program on Project with Switches; it must write its export and quit by itself.</summary>
     Private Shared Sub RunUnattended(ByVal Project As String, ByVal ParamArray Switches As String())
         Dim Info As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "yWriter7.exe") & """ """ & Project & """ " & String.Join(" ", Switches)) With {.UseShellExecute = False}

@@ -189,9 +189,14 @@ Public Class ProjectTests
                    End Sub,
                    Sub(CssWritten) CssWritten.Close())
             Assert.False(PasswordShown)
-            Assert.True(File.Exists(Path.Combine(Folder, "Project.css")))
             Assert.True(cSettings.sGet("OverwriteExport", False))
             Assert.Contains("Night Harbour", F.Text)
+            ' The HTML export takes its style from the edited project.css.
+            File.AppendAllText(Path.Combine(Folder, "project.css"), "p.edited { color: teal; }")
+            Dim O As New clsPickOpts With {.ExportFilename = Path.Combine(Folder, "Out.html")}
+            O.colPickedChIDs.Add(CStr(F.cProject.Chapters.ChapterByIndex(1).ID))
+            Call New clsExportToHTML().ExportToHTML(F.cProject, O)
+            Assert.Contains("p.edited { color: teal; }", File.ReadAllText(O.ExportFilename))
         Finally
             cSettings.sSet("OverwriteExport", False)
             F.Dispose()

@@ -223,13 +223,17 @@ Public Class ReportTests
             H = R.Run(New clsPrintWorkSchedule(R.P), New clsPickOpts With {.OnlyThisStatus = 0})
             Assert.Contains("into 'Done'", H) : Assert.Contains("Storm", H)
 
+            ' The schedule ends on the end date at the target, whether its start date has passed or not.
             R.P.WordTarget = 1000
             R.P.WordCountStart = R.P.Wordcount
-            R.P.WordTargetStartDate = Date.Today
             R.P.WordTargetEndDate = Date.Today.AddDays(9)
-            H = R.Run(New clsPrintDailyWritingTarget(R.P), New clsPickOpts)
-            Assert.Contains("Harbour Lights by Ann Author", H)
-            Assert.Matches("<td>100\s*</td>(?s).*<td>1000\s*</td>", H)
+            For Each Start As Date In {Date.Today, Date.Today.AddDays(-5)}
+                R.P.WordTargetStartDate = Start
+                H = R.Run(New clsPrintDailyWritingTarget(R.P), New clsPickOpts)
+                Assert.Contains("Harbour Lights by Ann Author", H)
+                Assert.Matches("<td>" & CStr(Date.Today.AddDays(9)) & "\s*</td>\s*<td>100\s*</td>\s*<td>1000\s*</td>", H)
+                Assert.DoesNotContain(CStr(Date.Today.AddDays(10)), H)
+            Next
 
             H = R.Run(New clsPrintOneDayWorksheet(R.P), New clsPickOpts With {.TotalWords = 1500, .PerHour = 500, .StartTime = New Date(1, 1, 1, 9, 0, 0)})
             Assert.Matches("(?s)10:00.*500.*11:00.*1000.*12:00.*1500", H)

@@ -150,6 +150,7 @@ Public Class SettingsTests
             F.EnableExtraLoggingToolStripMenuItem.PerformClick()
             Assert.False(LibYW7.modGlobals.EXTRALOGGING)
 
+            F.cProject.CharByIndex(1).Notes = "Afraid of deep water."
             WithDialog(Of Form)(Sub() F.mnuCreateDebug.PerformClick(), Sub(Box) Click(Box, "OK"))
             Dim Zip As String = Path.Combine(F.cProject.ProjectPath, "Sample_yw7.zip")
             Using Z As IO.Compression.ZipArchive = IO.Compression.ZipFile.OpenRead(Zip)
@@ -157,7 +158,7 @@ Public Class SettingsTests
                 Using R As New StreamReader(Z.GetEntry("Sample_yw7.txt").Open())
                     Dim Text As String = R.ReadToEnd()
                     Assert.Contains("<SceneContent>Scene Content Removed</SceneContent>", Text)
-                    Assert.DoesNotContain("harbour", Text)
+                    Assert.DoesNotContain("harbour", Text) : Assert.DoesNotContain("deep water", Text)
                 End Using
             End Using
             Assert.False(File.Exists(Path.Combine(F.cProject.ProjectPath, "Sample_yw7.txt")))

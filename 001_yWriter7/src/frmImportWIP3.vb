@@ -9,6 +9,8 @@ Imports LibSpacejockWin.Globals
 Friend Class frmImportWIP3
     Inherits System.Windows.Forms.Form
 
+    Private PreviewMarkup As String = ""
+
     ''' <summary>
     ''' Chapters are counted with the same pattern the import splits on: the heading text followed by
     ''' spaces and a number.
@@ -23,7 +25,7 @@ Friend Class frmImportWIP3
             lblChapters.Text = cLang.GetTranslation("Chapter headings found") & ": " & Chapters
             lblScenes.Text = cLang.GetTranslation("Scene dividers found") & ": " & Dividers
 
-            RichTextBox1.Rtf = cRTF.MarkupToRTF(ContentMarkup)
+            PreviewMarkup = ContentMarkup
         Catch ex As Exception
             cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod)
         End Try
@@ -51,6 +53,9 @@ Friend Class frmImportWIP3
         cFormFont.SetFormFont(Me, cUIFont.UIFont)
 
         cTheme.SetTheme(Me)
+
+        ' The preview is filled once the form's font is set, which would otherwise drop its bold and italic.
+        RichTextBox1.Rtf = cRTF.MarkupToRTF(PreviewMarkup)
 
     End Sub
 

@@ -292,6 +292,7 @@ Partial Friend Class frmMain
 			txt = cHTML.ReplaceBetweenTags(txt, "<goals>", "</goals>", "Goals Removed")
 			txt = cHTML.ReplaceBetweenTags(txt, "<wclog>", "</wclog>", "Goals Removed")
 			txt = cHTML.ReplaceBetweenTags(txt, "<SceneContent>", "</SceneContent>", "Scene Content Removed")
+			txt = cHTML.ReplaceBetweenTags(txt, "<notes>", "</notes>", "Notes Removed")
 
 			' For example, Book.yw7 gives Book_yw7.txt here and Book_yw7.zip below.
 			debugfile = cFile.FileWithoutExt(cProject.FileWithPath) & "_yw7.txt"

@@ -433,9 +433,9 @@ Friend Class frmProjectSettings
         
         la = cProject.ProjectPath
         Try
-            Dim testCss As String = IO.Path.Combine(la, "Project.css")
+            Dim testCss As String = IO.Path.Combine(la, "project.css")
             resp = True
-            ' The user is asked before an existing Project.css is replaced. Answering anything but
+            ' The user is asked before an existing project.css is replaced. Answering anything but
             ' Yes leaves the file untouched.
             If cFile.FileExists(testCss) Then
                 If MsgBox("Overwrite the existing project.css file?", MsgBoxStyle.YesNo) <> MsgBoxResult.Yes Then resp = False

@@ -793,6 +793,7 @@ Friend Class frmStoryBoard
             If PrintDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 PrintDocument1.PrinterSettings = PrintDialog1.PrinterSettings
                 PrintDocument1.DocumentName = "Storyboard for " & cProject.Title
+                PrintDocument1.PrintController = New Printing.StandardPrintController
                 PrintDocument1.Print()
             End If
         Catch ex As Exception
@@ -876,6 +877,7 @@ Friend Class frmStoryBoard
 
     Private Sub PrintPreviewToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintPreviewToolStripMenuItem.Click
         Try
+            PrintDocument1.PrintController = New Printing.StandardPrintController
             PrintPreviewDialog1.ShowDialog()
         Catch ex As Exception
             cLog.AddAction(ex, Reflection.MethodBase.GetCurrentMethod)

@@ -54,10 +54,10 @@ Public Class clsPrintDailyWritingTarget : Implements IReport
             cReport.CloseRow()
 
             Dim intDays As Integer
-            ' Once the start date has passed, the schedule restarts today and counts days to the
-            ' end date without the +1. Example: an end date 10 days away gives intDays = 10.
+            ' Once the start date has passed, the schedule restarts today. Both ends count: an end
+            ' date 10 days away gives intDays = 11.
             If Compat.CompatStd.Now.Date > dtmTargetStartDate Then
-                intDays = (dtmTargetEndDate - Compat.CompatStd.Now.Date).Days
+                intDays = (dtmTargetEndDate - Compat.CompatStd.Now.Date).Days + 1
                 dtmTargetStartDate = Compat.CompatStd.Now.Date
             Else
                 intDays = (dtmTargetEndDate - dtmTargetStartDate).Days + 1
@@ -76,10 +76,10 @@ Public Class clsPrintDailyWritingTarget : Implements IReport
             Dim intTotalTarget As Integer
 
 
-            ' The bounds are inclusive, giving intDays + 1 rows. A negative intDays gives none.
-            For i = 0 To intDays
+            ' One row a day, ending on the end date at the target. A negative intDays gives none.
+            For i = 0 To intDays - 1
 
-                intTotalTarget = intTotalTarget + intEachDay
+                intTotalTarget = (intTarget - intExtra) * (i + 1) / intDays
 
                 cReport.OpenRow("")
                 cReport.AddCell(dtmTargetStartDate.AddDays(i).Date, "")

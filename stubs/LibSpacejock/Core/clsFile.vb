@@ -183,7 +183,7 @@ Namespace LibSpacejock
         Public Function FilesInFolder(ByVal Folder As String, ByVal Recursive As Boolean, ByVal Pattern As String) As String()
             If Not Directory.Exists(Folder) Then Return New String() {}
             If Pattern = "" Then Pattern = "*"
-            Dim Files As String() = Directory.GetFiles(Folder, Pattern, If(Recursive, SearchOption.AllDirectories, SearchOption.TopDirectoryOnly))
+            Dim Files As String() = Directory.GetFiles(Path.GetFullPath(Folder), Pattern, If(Recursive, SearchOption.AllDirectories, SearchOption.TopDirectoryOnly))
             Array.Sort(Files, StringComparer.OrdinalIgnoreCase)
             Return Files
         End Function

@@ -8,8 +8,8 @@ Namespace LibSpacejock
     ''' <summary>
     ''' Translations read from the language files in LanguagesFolder: "&lt;Language&gt;.txt", UTF-8
     ''' lines "Key=Text" (a line end inside a text written as \n). A key is either an English
-    ''' phrase, or "FormName" / "FormName.ControlName" for a window's caption and its controls and
-    ''' menu items (the form that FormToTemplateFile writes into Template.txt).
+    ''' phrase, or "FormName.ControlName" for the captions of a window's controls and menu items
+    ''' (the form that FormToTemplateFile writes into Template.txt).
     ''' English is built in: with it, or with no language file, every text stays as it is.
     ''' </summary>
     Public Class clsLang
@@ -136,19 +136,23 @@ Namespace LibSpacejock
 
         '---------------- windows ----------------
 
-        ''' <summary>Calls Action for every control (at any depth) and every menu item of the form.</summary>
+        ''' <summary>
+        ''' Calls Action for every control (at any depth) and every menu item of the form that shows a
+        ''' caption: not the fields that hold the user's data, nor the status-bar labels, which the
+        ''' program fills from the project.
+        ''' </summary>
         Private Shared Sub ForEachTextItem(ByVal F As Form, ByVal Action As Action(Of String, Object))
             Dim Visit As Action(Of Control) = Nothing
             Dim VisitItems As Action(Of ToolStripItemCollection) = Nothing
             VisitItems = Sub(Items As ToolStripItemCollection)
                              For Each It As ToolStripItem In Items
-                                 If It.Name <> "" Then Action(It.Name, It)
+                                 If It.Name <> "" And Not TypeOf It Is ToolStripStatusLabel Then Action(It.Name, It)
                                  If TypeOf It Is ToolStripDropDownItem Then VisitItems(CType(It, ToolStripDropDownItem).DropDownItems)
                              Next
                          End Sub
             Visit = Sub(C As Control)
                         For Each Child As Control In C.Controls
-                            If Child.Name <> "" Then Action(Child.Name, Child)
+                            If Child.Name <> "" And Not (TypeOf Child Is TextBoxBase Or TypeOf Child Is ListControl Or TypeOf Child Is UpDownBase Or TypeOf Child Is DateTimePicker) Then Action(Child.Name, Child)
                             If TypeOf Child Is ToolStrip Then VisitItems(CType(Child, ToolStrip).Items)
                             Visit(Child)
                         Next
@@ -183,20 +187,18 @@ Namespace LibSpacejock
             End If
         End Sub
 
-        ''' <summary>Puts the window's caption, controls and menu items into the current language.</summary>
+        ''' <summary>Puts the captions of the window's controls and menu items into the current language.</summary>
         Public Sub TranslateForm(ByVal F As Form)
             If F Is Nothing Then Exit Sub
-            Translate(F.Name, F)
             ForEachTextItem(F, Sub(Name As String, Item As Object) Translate(F.Name & "." & Name, Item))
         End Sub
 
         ''' <summary>
-        ''' Writes the window's caption and the texts of its controls and menu items to a template
-        ''' file as "Key=Text" lines: a new file with StartNewFile, else added to the end.
+        ''' Writes the captions of the window's controls and menu items to a template file as
+        ''' "Key=Text" lines: a new file with StartNewFile, else added to the end.
         ''' </summary>
         Public Sub FormToTemplateFile(ByVal F As Form, ByVal Filename As String, ByVal StartNewFile As Boolean)
             Dim SB As New StringBuilder
-            If F.Text <> "" Then SB.AppendLine(LineFor(F.Name, F.Text))
             ForEachTextItem(F, Sub(Name As String, Item As Object)
                                    Dim T As String = GetText(Item)
                                    If T <> "" Then SB.AppendLine(LineFor(F.Name & "." & Name, T))

@@ -141,6 +141,63 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
+    Public Sub J69_TemplateAndLanguageLeaveTheRecordsDataInTheEditWindows()
+        Dim Folder As String = Path.Combine(LibSpacejockWin.App.Path, "Languages")
+        Directory.CreateDirectory(Folder)
+        Dim French As String = Path.Combine(Folder, "French.txt")
+        File.WriteAllText(French, "frmEditCharacter.cmdCancel=Annuler" & vbLf & "frmEditLocation.cmdCancel=Annuler" & vbLf & "frmEditItem.cmdCancel=Annuler" & vbLf & "frmEditChapter.cmdExit=Annuler" & vbLf)
+        Dim F As yWriter7.frmMain = StartMainWindow(WriteSampleProject(NewFolder()))
+        Try
+            F.cProject.CharByID(1).FullName = "Anna Lee"
+            F.cProject.CharByID(1).DescText = "A sailor."
+            F.cProject.CharByID(F.cProject.AddNewChar()).Title = "Bob"
+            ' Character 2, location 1, item 1 and chapter 2 opened and closed with OK, then the project saved: what the
+            ' windows showed, and the saved project without the time of its saving.
+            Dim EditAndSave = Function(Seen As List(Of String)) As String
+                                  WithDialog(Of yWriter7.frmEditCharacter)(Sub() yWriter7.EditChar(F.cProject, 2),
+                                                                          Sub(E)
+                                                                              Seen.AddRange({E.Text, E.txtShortName.Text, E.txtFullname.Text, E.txtDesc.Text, E.cmdCancel.Text})
+                                                                              E.cmdSave.PerformClick()
+                                                                          End Sub)
+                                  WithDialog(Of yWriter7.frmEditLocation)(Sub() yWriter7.EditLocation(F.cProject, 1),
+                                                                         Sub(E)
+                                                                             Seen.AddRange({E.txtTitle.Text, E.cmdCancel.Text})
+                                                                             E.cmdOK.PerformClick()
+                                                                         End Sub)
+                                  WithDialog(Of yWriter7.frmEditItem)(Sub() yWriter7.EditItem(F.cProject, 1),
+                                                                     Sub(E)
+                                                                         Seen.AddRange({E.txtTitle.Text, E.cmdCancel.Text})
+                                                                         E.cmdOK.PerformClick()
+                                                                     End Sub)
+                                  WithDialog(Of yWriter7.frmEditChapter)(Sub() yWriter7.EditChapter(F.cProject, 2),
+                                                                        Sub(E)
+                                                                            Seen.AddRange({E.txtTitle.Text, E.cmdExit.Text})
+                                                                            E.cmdOK.PerformClick()
+                                                                        End Sub)
+                                  F.mnuSaveProj.PerformClick()
+                                  Return System.Text.RegularExpressions.Regex.Replace(File.ReadAllText(F.cProject.FileWithPath), "<SavedOn>.*</SavedOn>", "")
+                              End Function
+            Dim Saved As String = EditAndSave(New List(Of String)), Title As String = F.Text
+
+            Opened(Sub() F.RewriteAllLanguageFilesToolStripMenuItem.PerformClick())
+            Dim Template As String = File.ReadAllText(Path.Combine(Folder, "Template.txt"))
+            For Each Data As String In {"Anna", "sailor", "Chapter One", "A. Writer", "Sample.yw7", "Arrival", "harbour"}
+                Assert.DoesNotContain(Data, Template)
+            Next
+
+            F.mnuChooseLang.DropDownItems.Cast(Of ToolStripMenuItem).First(Function(I) I.Text = "French").PerformClick()
+            Assert.Equal({Title, "Arrival"}, {F.Text, F.txtSceneTitle.Text})
+            Dim Shown As New List(Of String)
+            Assert.Equal(Saved, EditAndSave(Shown))
+            Assert.Equal({"Bob", "Bob", "", "", "Annuler", "Harbour", "Annuler", "Lantern", "Annuler", "Chapter Two", "Annuler"}, Shown)
+        Finally
+            F.Dispose()
+            File.Delete(French)
+            File.Delete(Path.Combine(Folder, "Template.txt"))
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub J70_DebugZipContentRtfLoggingFoldersAndRefresh()
         Dim F As yWriter7.frmMain = StartMainWindow(WriteSampleProject(NewFolder()))
         Try

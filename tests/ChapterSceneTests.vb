@@ -288,6 +288,48 @@ Public Class ChapterSceneTests
     End Sub
 
     <Fact>
+    Public Sub J36_SceneSavedInTheEditorRecountsItsChapterAndTheTotal()
+        Dim F = Open()
+        Try
+            Assert.True(F.EditScene(2))
+            Pump()
+            Dim E As yWriter7.frmEditor = F.colEditors.Item("2")
+            E.txtMain.Select(0, 0)
+            E.txtMain.SelectedText = "Rain and wind. "
+            E.mnuSave.PerformClick()
+            Pump(1000)
+            Assert.Equal({"16", "4"}, {F.SJLChapters.Items("1").Cells(1).Text, F.SJLChapters.Items("2").Cells(1).Text})
+            Assert.StartsWith("Total words: 20 ", F.tssWordcount.Text)
+            Assert.Equal("8", F.SJLScenes.Items("2").Cells(1).Text)
+        Finally
+            F.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J38_SceneDraggedOntoAnotherChapterShowsInItsSceneList()
+        Dim F = Open()
+        Try
+            ClickRow(F.SJLChapters, 1)
+            SelectRows(F.SJLScenes, 2)
+            F.GetType().GetMethod("SJLScenes_ItemDrag", Instance).Invoke(F, New Object() {F.SJLScenes, Nothing})
+            Dim B As Rectangle = F.SJLChapters.Items("2").Bounds
+            Dim At As Point = F.SJLChapters.PointToScreen(New Point(B.X + 5, B.Y + B.Height \ 2))
+            Dim Data As New DataObject(DataFormats.StringFormat, F.SJLScenes.SelectedKeys())
+            For Each Name As String In {"OnDragOver", "OnDragDrop"}
+                GetType(Control).GetMethod(Name, Instance).Invoke(F.SJLChapters, New Object() {New DragEventArgs(Data, 0, At.X, At.Y, DragDropEffects.All, DragDropEffects.Move)})
+            Next
+            Pump(1000)
+            Assert.Equal({3, 2}, F.cProject.ChapterByID(2).SceneIDs.Cast(Of Integer))
+            Assert.Equal({"1"}, F.SJLScenes.Items.Select(Function(R) R.Key))
+            ClickRow(F.SJLChapters, 2)
+            Assert.Equal({"3", "2"}, F.SJLScenes.Items.Select(Function(R) R.Key))
+        Finally
+            F.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub J50_NewNoteIsSavedAndDeletedNotesLeaveTheList()
         Dim F = Open()
         Try

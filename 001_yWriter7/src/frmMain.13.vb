@@ -366,12 +366,6 @@ Partial Friend Class frmMain
 						Case eRecord.Location, eRecord.WorldBuildingProject
 							LocListNeedsRefill = True
 
-						' * * * * * * * * * * * * changing scenes * * * * * * * * * * *
-						Case eRecord.Scene
-							SceneListNeedsRefill = True
-							' might need rewritting when a new scene is added
-							CurrentSceneNeedsRefresh = True
-
 						' * * * * * * * * * * * * changing scene/chapters * * * * * * * * * * *
 						Case eRecord.ChapterScene
 							ChapterListNeedsRefill = True

@@ -44,6 +44,7 @@ Public Enum eRecord
     Scenes = eScene
     erScene = eScene
     ycScene = eScene
+    Outline = eScene
     Note = eNote
     Notes = eNote
     ProjectNote = eNote
@@ -80,7 +81,6 @@ Public Enum eRecord
     UnusedLoc = 24
     UnusedItem = 25
     ViewpointCharacter = 26
-    Outline = 27
 End Enum
 
 Public Enum ChapterOrSceneType

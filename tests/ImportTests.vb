@@ -280,6 +280,40 @@ Public Class ImportTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Every character, location and item of the appended scene takes a new ID (Martha the ID of Anna here, Eli the
+    ''' ID Martha then gets, and so on); the saved scene lists them in its own order, Martha still the viewpoint.
+    ''' </summary>
+    <Fact>
+    Public Sub J14_AppendedSceneKeepsTheOrderOfItsLinks()
+        Dim Other As New clsProject
+        Assert.True(Other.CreateEmptyProject(Path.Combine(NewFolder(), "Copper.yw7")))
+        Dim Sc As New clsScene With {.Title = "The sample"}
+        Assert.True(Other.AddSceneToProjectAndChapter(Sc, Other.AddNewChapter()))
+        For Each Name As String In {"Martha", "Eli"}
+            Dim ID As Integer = Other.AddNewChar() : Other.CharByID(ID).Title = Name : Sc.AddCharByID(ID)
+            ID = Other.AddNewLocation(False) : Other.LocationByID(ID).Title = Name & "'s house" : Sc.AddLocationByID(ID)
+            ID = Other.AddNewItem(False) : Other.ItemByID(ID).Title = Name & "'s key" : Sc.AddItemByID(ID)
+        Next
+        Assert.True(Other.CriticalSave())
+        Dim OtherFile As String = Other.FileWithPath
+        Other.Clear(True)
+
+        Dim F As yWriter7.frmMain = StartMainWindow(WriteSampleProject(NewFolder()))
+        Try
+            Answering(Sub() F.AppendYWriter5ProjectToolStripMenuItem.PerformClick(), PickFile(OtherFile))
+
+            Dim Saved = Xml.Linq.XDocument.Load(F.cProject.FileWithPath).Root
+            Dim Scene = Saved.Descendants("SCENE").Single(Function(S) S.Element("Title").Value = "The sample")
+            Dim Titles = Function(Kind As String, Link As String) Scene.Element(Kind).Elements(Link).Select(Function(L) Saved.Element(Kind.ToUpper()).Elements().Single(Function(R) R.Element("ID").Value = L.Value).Element("Title").Value)
+            Assert.Equal({"Martha", "Eli"}, Titles("Characters", "CharID"))
+            Assert.Equal({"Martha's house", "Eli's house"}, Titles("Locations", "LocID"))
+            Assert.Equal({"Martha's key", "Eli's key"}, Titles("Items", "ItemID"))
+        Finally
+            F.Dispose()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub J15_OutlineInsideTheProjectAddsChaptersAndScenes()
         Dim F As yWriter7.frmMain = StartMainWindow(WriteSampleProject(NewFolder()))

@@ -126,41 +126,21 @@ Partial Friend Class frmMain
                 NewChapters.Add(NewChapter)
             Next
 
+            ' The ID a record of the appended project was given here (kept in Tags); a record left
+            ' out of Map kept its own ID.
+            Dim NewID As Func(Of Collection, Integer, Integer) = Function(Map, ID) CInt(If(Map.Cast(Of XMLClasses.clsBase).FirstOrDefault(Function(R) R.ID = ID)?.Tags, CStr(ID)))
             For Each NewScene As clsScene In Proj2.Scenes
-                ' The maps run newest first: a new ID can equal the source ID of an earlier entry,
-                ' and taking that entry first would move the link on a second time.
-                For Each ExistingChar As clsCharacter In NewChars.Cast(Of clsCharacter).Reverse()
-                    Dim i As Integer = NewScene.CharCount
-                    ' The loop walks backwards so that removing an ID does not shift entries at
-                    ' indices not yet visited.
-                    Do While i >= 1
-                        If NewScene.CharIDByIndex(i) = ExistingChar.ID Then
-                            NewScene.RemoveCharByID(ExistingChar.ID)
-                            NewScene.AddCharByID(CInt(ExistingChar.Tags))
-                        End If
-                        i -= 1
-                    Loop
-                Next
-                For Each ExistingItem As clsItem In NewItems.Cast(Of clsItem).Reverse()
-                    Dim i As Integer = NewScene.ItemCount
-                    Do While i >= 1
-                        If NewScene.ItemIDByIndex(i) = ExistingItem.ID Then
-                            NewScene.RemoveItemByID(ExistingItem.ID)
-                            NewScene.AddItemByID(CInt(ExistingItem.Tags))
-                        End If
-                        i -= 1
-                    Loop
-                Next
-                For Each ExistingLocation As clsLocation In NewLocations.Cast(Of clsLocation).Reverse()
-                    Dim i As Integer = NewScene.LocationCount
-                    Do While i >= 1
-                        If NewScene.LocationIDByIndex(i) = ExistingLocation.ID Then
-                            NewScene.RemoveLocationByID(ExistingLocation.ID)
-                            NewScene.AddLocationByID(CInt(ExistingLocation.Tags))
-                        End If
-                        i -= 1
-                    Loop
-                Next
+                ' Each link is looked up once, and the lists are rebuilt in their own order, so the
+                ' first character stays the viewpoint and no ID is moved twice.
+                Dim Links As List(Of Integer) = NewScene.CharIDs.Select(Function(ID) NewID(NewChars, ID)).ToList()
+                NewScene.CharIDs.Clear()
+                Links.ForEach(AddressOf NewScene.AddCharByID)
+                Links = NewScene.ItemIDs.Select(Function(ID) NewID(NewItems, ID)).ToList()
+                NewScene.ItemIDs.Clear()
+                Links.ForEach(AddressOf NewScene.AddItemByID)
+                Links = NewScene.LocIDs.Select(Function(ID) NewID(NewLocations, ID)).ToList()
+                NewScene.LocIDs.Clear()
+                Links.ForEach(AddressOf NewScene.AddLocationByID)
 
                 Dim NewScene2 As New clsScene
                 NewScene2.ID = NewScene.ID

@@ -88,6 +88,27 @@ Public Class EditorTests
     End Sub
 
     <Fact>
+    Public Sub J75_EditedCharacterIsShownInTheEditorsLists()
+        Dim F As yWriter7.frmMain = Nothing
+        Dim E As yWriter7.frmEditor = OpenEditor(F)
+        Try
+            E.TabControlMain.SelectedTab = E.TabDetails
+            WithDialog(Of yWriter7.frmEditCharacter)(Sub() E.cmdEditChar.PerformClick(),
+                                                    Sub(D)
+                                                        D.txtShortName.Text = "Annie"
+                                                        D.txtFullname.Text = "Anna Berg"
+                                                        D.cmdSave.PerformClick()
+                                                    End Sub)
+            PumpUntil(Function() E.ListCharUsed.Items("1").Text = "Annie")
+            Assert.Equal({"Annie", "Anna Berg"}, {E.ListCharAll.Items("1").Text, E.ListCharAll.Items("1").Subitems(1).Text})
+            Assert.Equal("Annie", E.ListCharUsed.Items("1").Text)
+            Assert.DoesNotContain("SavedChar", File.ReadAllText(LibSpacejock.Globals.modGlobals.cLog.CurrentLogFilename))
+        Finally
+            F.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub J76_FormattingButtonsGiveMarkup()
         Dim F As yWriter7.frmMain = Nothing
         Dim E As yWriter7.frmEditor = OpenEditor(F)

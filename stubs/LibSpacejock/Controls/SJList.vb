@@ -188,9 +188,10 @@ Namespace LibSpacejockControls.CustomControls
 
 #Region "Rows"
 
-        ''' <summary>Adds a row named Key whose first cell shows Text; returns it.</summary>
+        ''' <summary>Adds a row named Key whose first cell shows Text, with an empty cell for each other column; returns it.</summary>
         Public Function Add(ByVal Key As String, ByVal Text As String) As clsRow
             Dim Row As New clsRow(Text, Key)
+            Row.Pad(mHeader.Cells.Count)
             mItems.Add(Row)
             Return Row
         End Function

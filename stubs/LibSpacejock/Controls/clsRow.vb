@@ -9,6 +9,7 @@ Namespace LibSpacejockControls.CustomControls
         Private ReadOnly mCells As New clsCells
         Private mSelected As Boolean
         Private mFG As Color = Color.Empty
+        Private mPadding As Integer
 
         ''' <summary>The list the row has been added to (Nothing while it is in none).</summary>
         Friend Owner As SJList
@@ -84,13 +85,29 @@ Namespace LibSpacejockControls.CustomControls
             End Get
         End Property
 
-        ''' <summary>Adds a cell; on a header row Alignment and Width (pixels, 0 = automatic) set the column.</summary>
+        ''' <summary>
+        ''' Adds a cell, or fills the first of the empty cells Pad added; on a header row Alignment and Width (pixels,
+        ''' 0 = automatic) set the column.
+        ''' </summary>
         Public Sub AddCell(ByVal Text As String, Optional ByVal Alignment As modGridGlobals.CellAlignment = modGridGlobals.CellAlignment.LeftAdjust, Optional ByVal Width As Integer = 0)
             Dim c As New clsCell
+            If mPadding > 0 Then
+                c = mCells(mCells.Count - mPadding)
+                mPadding -= 1
+            Else
+                mCells.Add(c)
+            End If
             c.Text = Text
             c.Alignment = Alignment
             c.Width = Width
-            mCells.Add(c)
+        End Sub
+
+        ''' <summary>Adds empty cells until the row has Count; AddCell fills them, in order.</summary>
+        Friend Sub Pad(ByVal Count As Integer)
+            While mCells.Count < Count
+                mCells.Add(New clsCell)
+                mPadding += 1
+            End While
         End Sub
 
         ''' <summary>Text colour of the row (Color.Empty = the list's ForeColor).</summary>

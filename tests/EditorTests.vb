@@ -145,6 +145,27 @@ Public Class EditorTests
     End Sub
 
     <Fact>
+    Public Sub J76_ParagraphSpacingKeepsTheAlignment()
+        Dim F As yWriter7.frmMain = Nothing
+        Dim E As yWriter7.frmEditor = OpenEditor(F)
+        Try
+            Dim Markup As String = "[c]Anna came.[/c]" & vbLf & "[r]To the harbour.[/r]" & vbLf & "With the lantern."
+            E.TabControlMain.SelectedTab = E.tabMarkup
+            E.rtbMarkup.Text = Markup
+            E.cmdStore.PerformClick()
+            WithDialog(Of Form)(Sub() E.ParagraphSpacingToolStripMenuItem.PerformClick(),
+                                Sub(Box)
+                                    AllControls(Box).OfType(Of TextBox).First().Text = "80"
+                                    Click(Box, "OK")
+                                End Sub)
+            E.mnuSave.PerformClick()
+            Assert.Equal(Markup, F.cProject.SceneByID(1).Markup)
+        Finally
+            F.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub J77_TextTools()
         Dim F As yWriter7.frmMain = Nothing
         Dim E As yWriter7.frmEditor = OpenEditor(F)

@@ -266,7 +266,7 @@ Partial Friend Class frmEditor
         AfterChanges(False)
     End Sub
 
-    Private Sub SetParaSpacing(RTFBox As RichTextBox)
+    Private Sub SetParaSpacing(RTFBox As LibSpacejockControls.RichTextBoxUndo)
         'Set paragraph spacing on Passed RTF control to match value
         'of current paraspacing variable
         'Used when loading scenes, and generally wherever

@@ -26,6 +26,21 @@ Public Class EditorTests
         CType(D.AcceptButton, Button).PerformClick()
     End Sub
 
+    ''' <summary>Types Text into the scene text as the keyboard does: a WM_CHAR message to the text box for each character.</summary>
+    Private Shared Sub TypeText(ByVal E As yWriter7.frmEditor, ByVal Text As String)
+        Dim WndProc As Reflection.MethodInfo = GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        For Each C As Char In Text
+            WndProc.Invoke(E.txtMain, {Message.Create(E.txtMain.Handle, &H102, New IntPtr(AscW(C)), IntPtr.Zero)})
+        Next
+    End Sub
+
+    ''' <summary>Opens the Edit menu (which sets its Undo and Redo items) and clicks Item.</summary>
+    Private Shared Sub EditMenu(ByVal E As yWriter7.frmEditor, ByVal Item As ToolStripMenuItem)
+        E.mnuEdit.ShowDropDown()
+        Item.PerformClick()
+        E.mnuEdit.HideDropDown()
+    End Sub
+
     <Fact>
     Public Sub J74_TypedTextIsSavedAndShownAgain()
         Dim F As yWriter7.frmMain = Nothing
@@ -183,6 +198,39 @@ Public Class EditorTests
             WithDialog(Of Form)(Sub() E.ChangeThirdToFirstToolStripMenuItem.PerformClick(), Sub(Box) Click(Box, "Yes"))
             E.mnuSave.PerformClick()
             Assert.Equal("I saw my [b]ship[/b].", F.cProject.SceneByID(1).Markup)
+        Finally
+            F.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J77_UndoTakesBackTheTypingAndNoOlderText()
+        Dim F As yWriter7.frmMain = Nothing
+        Dim E As yWriter7.frmEditor = OpenEditor(F)
+        Try
+            Dim Spell As LibSpacejockWin.clsSpell = LibSpacejockWin.Globals.modGlobalsWin.cSpell
+            Directory.CreateDirectory(Spell.DictionaryFolder)
+            File.WriteAllLines(Path.Combine(Spell.DictionaryFolder, "Words.txt"), {"came", "to", "the", "with", "harbour", "lantern"})
+            E.ReloadTheDictionaryFilesToolStripMenuItem.PerformClick()
+            Dim Scene As String = E.txtMain.Text
+            E.txtMain.Select(Scene.Length, 0)
+            TypeText(E, " Night fell.")
+            ' The program rewrites the text (spelling and name marks, on and off again) between the two typings.
+            E.mnuCheckNow.PerformClick()
+            E.mnuMarkKnownChar.PerformClick()
+            E.mnuMarkKnownChar.PerformClick()
+            E.txtMain.Select(0, 0)
+            TypeText(E, "At dawn ")
+            EditMenu(E, E.UndoCtrlZToolStripMenuItem)
+            Assert.Equal(Scene & " Night fell.", E.txtMain.Text)
+            EditMenu(E, E.UndoCtrlZToolStripMenuItem)
+            Assert.Equal(Scene, E.txtMain.Text)
+            ' The scene as loaded is where undo stops: nothing older comes back.
+            EditMenu(E, E.UndoCtrlZToolStripMenuItem)
+            Assert.Equal(Scene, E.txtMain.Text)
+            EditMenu(E, E.RedoCtrlYToolStripMenuItem)
+            EditMenu(E, E.RedoCtrlYToolStripMenuItem)
+            Assert.Equal("At dawn " & Scene & " Night fell.", E.txtMain.Text)
         Finally
             F.Dispose()
         End Try

@@ -166,4 +166,21 @@ Public Class WebTests
         Assert.Equal(Expected.OrderBy(Function(S) S), Opened(Expected.Length).OrderBy(Function(S) S))
     End Sub
 
+    ''' <summary>J73: Help > Manual and the sample project item name files beside the program; the sample zip,
+    ''' extracted into an empty folder, opens through Project > Open Project with its chapter and two scenes.</summary>
+    <Fact>
+    Public Sub J73_ManualAndSampleProjectAreFilesBesideTheProgram()
+        F.mnuManual.PerformClick()
+        Answering(Sub() F.ViewYWriter7SampleProjectZIPFileToolStripMenuItem.PerformClick(), Reply(DialogResult.OK))
+        ' The runner runs a shadow copy of the assemblies alone: the files are looked for in the program's own folder.
+        Dim Program As String = Path.GetDirectoryName(New Uri(GetType(yWriter7.frmMain).Assembly.CodeBase).LocalPath)
+        Dim Files As String() = Opened(2).Select(Function(S) S.Replace(LibSpacejockWin.App.App.Path, Program)).ToArray
+        Assert.Equal(2, Files.Length)
+        Assert.All(Files, Sub(S) Assert.True(File.Exists(S), S))
+        Dim Folder As String = NewFolder()
+        Compression.ZipFile.ExtractToDirectory(Files.Single(Function(S) S.EndsWith(".zip")), Folder)
+        Answering(Sub() F.mnuLoadProj.PerformClick(), PickFile(Directory.GetFiles(Folder, "*.yw7", SearchOption.AllDirectories).Single))
+        Assert.Equal({1, 2}, {F.SJLChapters.Items.Count, F.SJLScenes.Items.Count})
+    End Sub
+
 End Class

@@ -34,6 +34,14 @@ Public Class EditorTests
         Next
     End Sub
 
+    ''' <summary>Gives the spelling a dictionary of the sample scene's words and has the editor reload it.</summary>
+    Private Shared Sub LoadWords(ByVal E As yWriter7.frmEditor)
+        Dim Spell As LibSpacejockWin.clsSpell = LibSpacejockWin.Globals.modGlobalsWin.cSpell
+        Directory.CreateDirectory(Spell.DictionaryFolder)
+        File.WriteAllLines(Path.Combine(Spell.DictionaryFolder, "Words.txt"), {"came", "to", "the", "with", "harbour", "lantern"})
+        E.ReloadTheDictionaryFilesToolStripMenuItem.PerformClick()
+    End Sub
+
     ''' <summary>Opens the Edit menu (which sets its Undo and Redo items) and clicks Item.</summary>
     Private Shared Sub EditMenu(ByVal E As yWriter7.frmEditor, ByVal Item As ToolStripMenuItem)
         E.mnuEdit.ShowDropDown()
@@ -208,10 +216,7 @@ Public Class EditorTests
         Dim F As yWriter7.frmMain = Nothing
         Dim E As yWriter7.frmEditor = OpenEditor(F)
         Try
-            Dim Spell As LibSpacejockWin.clsSpell = LibSpacejockWin.Globals.modGlobalsWin.cSpell
-            Directory.CreateDirectory(Spell.DictionaryFolder)
-            File.WriteAllLines(Path.Combine(Spell.DictionaryFolder, "Words.txt"), {"came", "to", "the", "with", "harbour", "lantern"})
-            E.ReloadTheDictionaryFilesToolStripMenuItem.PerformClick()
+            LoadWords(E)
             Dim Scene As String = E.txtMain.Text
             E.txtMain.Select(Scene.Length, 0)
             TypeText(E, " Night fell.")
@@ -265,10 +270,7 @@ Public Class EditorTests
         Dim F As yWriter7.frmMain = Nothing
         Dim E As yWriter7.frmEditor = OpenEditor(F)
         Try
-            Dim Spell As LibSpacejockWin.clsSpell = LibSpacejockWin.Globals.modGlobalsWin.cSpell
-            Directory.CreateDirectory(Spell.DictionaryFolder)
-            File.WriteAllLines(Path.Combine(Spell.DictionaryFolder, "Words.txt"), {"came", "to", "the", "with", "harbour", "lantern"})
-            E.ReloadTheDictionaryFilesToolStripMenuItem.PerformClick()
+            LoadWords(E)
             E.txtMain.Select(5, 0)
             E.txtMain.SelectedText = "Teh "
             E.mnuCheckNow.PerformClick()
@@ -283,7 +285,7 @@ Public Class EditorTests
             E.tsbNextError.PerformClick()
             Assert.Equal("Teh", E.txtMain.SelectedText)
             E.ctxAddToDict.PerformClick()
-            Assert.Contains("Teh", File.ReadAllText(Spell.CustomDictFile))
+            Assert.Contains("Teh", File.ReadAllText(LibSpacejockWin.Globals.modGlobalsWin.cSpell.CustomDictFile))
             Assert.NotEqual(yWriter7.cTheme.Colour(yWriter7.ColourNames.Spelling).ToArgb, ColourAt(5).ToArgb)
         Finally
             F.Dispose()

@@ -35,6 +35,20 @@ Public Class ChapterSceneTests
         Pump(100)
     End Sub
 
+    ''' <summary>
+    ''' Drags the selected rows of Source (its drag starts in the main window's handler named ItemDrag) over the chapter
+    ''' row named ChapterKey and drops them there with Effect.
+    ''' </summary>
+    Private Shared Sub DragOntoChapter(ByVal F As yWriter7.frmMain, ByVal Source As SJList, ByVal ItemDrag As String, ByVal ChapterKey As Integer, ByVal Effect As DragDropEffects)
+        F.GetType().GetMethod(ItemDrag, Instance).Invoke(F, New Object() {Source, Nothing})
+        Dim B As Rectangle = F.SJLChapters.Items(ChapterKey.ToString()).Bounds
+        Dim At As Point = F.SJLChapters.PointToScreen(New Point(B.X + 5, B.Y + B.Height \ 2))
+        Dim Data As New DataObject(DataFormats.StringFormat, Source.SelectedKeys())
+        For Each Name As String In {"OnDragOver", "OnDragDrop"}
+            GetType(Control).GetMethod(Name, Instance).Invoke(F.SJLChapters, New Object() {New DragEventArgs(Data, 0, At.X, At.Y, DragDropEffects.All, Effect)})
+        Next
+    End Sub
+
     Private Shared Function Opened(ByVal Record As String) As String
         For I As Integer = 1 To 50
             If File.Exists(Record) Then Return File.ReadAllText(Record).Trim()
@@ -175,13 +189,7 @@ Public Class ChapterSceneTests
             ' Anna dragged from the full character list onto Chapter Two, once the lists have caught up.
             Pump(500)
             F.SJLCharAll.Items(0).Selected = True
-            F.GetType().GetMethod("SJLCharAll_ItemDrag", Instance).Invoke(F, New Object() {F.SJLCharAll, Nothing})
-            Dim B As Rectangle = F.SJLChapters.Items("2").Bounds
-            Dim At As Point = F.SJLChapters.PointToScreen(New Point(B.X + 5, B.Y + B.Height \ 2))
-            Dim Data As New DataObject(DataFormats.StringFormat, F.SJLCharAll.SelectedKeys())
-            For Each Name As String In {"OnDragOver", "OnDragDrop"}
-                GetType(Control).GetMethod(Name, Instance).Invoke(F.SJLChapters, New Object() {New DragEventArgs(Data, 0, At.X, At.Y, DragDropEffects.All, DragDropEffects.Copy)})
-            Next
+            DragOntoChapter(F, F.SJLCharAll, "SJLCharAll_ItemDrag", 2, DragDropEffects.Copy)
             Dim Anna As Integer = CInt(F.SJLCharAll.Items(0).Key)
             Assert.True(F.cProject.SceneByID(2).CharIDs.Contains(Anna))
             Assert.True(F.cProject.SceneByID(3).CharIDs.Contains(Anna))
@@ -312,13 +320,7 @@ Public Class ChapterSceneTests
         Try
             ClickRow(F.SJLChapters, 1)
             SelectRows(F.SJLScenes, 2)
-            F.GetType().GetMethod("SJLScenes_ItemDrag", Instance).Invoke(F, New Object() {F.SJLScenes, Nothing})
-            Dim B As Rectangle = F.SJLChapters.Items("2").Bounds
-            Dim At As Point = F.SJLChapters.PointToScreen(New Point(B.X + 5, B.Y + B.Height \ 2))
-            Dim Data As New DataObject(DataFormats.StringFormat, F.SJLScenes.SelectedKeys())
-            For Each Name As String In {"OnDragOver", "OnDragDrop"}
-                GetType(Control).GetMethod(Name, Instance).Invoke(F.SJLChapters, New Object() {New DragEventArgs(Data, 0, At.X, At.Y, DragDropEffects.All, DragDropEffects.Move)})
-            Next
+            DragOntoChapter(F, F.SJLScenes, "SJLScenes_ItemDrag", 2, DragDropEffects.Move)
             Pump(1000)
             Assert.Equal({3, 2}, F.cProject.ChapterByID(2).SceneIDs.Cast(Of Integer))
             Assert.Equal({"1"}, F.SJLScenes.Items.Select(Function(R) R.Key))

@@ -34,6 +34,17 @@ Public Class EditorTests
         Next
     End Sub
 
+    ''' <summary>Clicks in the scene text and sends Keys (xdotool's commands) through X as the keyboard does, the messages pumped meanwhile.</summary>
+    Private Shared Sub XKeys(ByVal E As yWriter7.frmEditor, ByVal ParamArray Keys As String())
+        Dim At As Point = E.txtMain.PointToScreen(New Point(E.txtMain.Width \ 2, E.txtMain.Height \ 2))
+        For Each Command As String In Keys.Prepend("mousemove " & At.X & " " & At.Y & " click 1")
+            Using X As Process = Process.Start("xdotool", Command)
+                PumpUntil(Function() X.HasExited)
+            End Using
+            Pump()
+        Next
+    End Sub
+
     ''' <summary>Gives the spelling a dictionary of the sample scene's words and has the editor reload it.</summary>
     Private Shared Sub LoadWords(ByVal E As yWriter7.frmEditor)
         Dim Spell As LibSpacejockWin.clsSpell = LibSpacejockWin.Globals.modGlobalsWin.cSpell
@@ -168,6 +179,19 @@ Public Class EditorTests
     End Sub
 
     <Fact>
+    Public Sub J76_CtrlBAndCtrlIFormatTheTextTypedNext()
+        Dim F As yWriter7.frmMain = Nothing
+        Dim E As yWriter7.frmEditor = OpenEditor(F, 2)
+        Try
+            XKeys(E, "key ctrl+End ctrl+b", "type Bold", "key ctrl+b", "type "" plain """, "key ctrl+i", "type slanted", "key ctrl+i", "type "" end""")
+            E.mnuSave.PerformClick()
+            Assert.Equal("The storm broke at night.[b]Bold[/b] plain [i]slanted[/i] end", F.cProject.SceneByID(2).Markup)
+        Finally
+            F.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub J76_ParagraphSpacingKeepsTheAlignment()
         Dim F As yWriter7.frmMain = Nothing
         Dim E As yWriter7.frmEditor = OpenEditor(F)
@@ -236,6 +260,28 @@ Public Class EditorTests
             EditMenu(E, E.RedoCtrlYToolStripMenuItem)
             EditMenu(E, E.RedoCtrlYToolStripMenuItem)
             Assert.Equal("At dawn " & Scene & " Night fell.", E.txtMain.Text)
+        Finally
+            F.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J77_FormatIsAnUndoStepOfItsOwn()
+        Dim F As yWriter7.frmMain = Nothing
+        Dim E As yWriter7.frmEditor = OpenEditor(F)
+        Try
+            E.txtMain.Select(0, 0)
+            TypeText(E, "Night fell. ")
+            SelectWord(E, "Night") : E.tsbBold.PerformClick()
+            E.tsbAlignCentre.PerformClick()
+            Dim Markups As New List(Of String)
+            For Each Item As ToolStripMenuItem In {E.UndoCtrlZToolStripMenuItem, E.UndoCtrlZToolStripMenuItem, E.RedoCtrlYToolStripMenuItem, E.RedoCtrlYToolStripMenuItem}
+                EditMenu(E, Item)
+                E.mnuSave.PerformClick()
+                Markups.Add(F.cProject.SceneByID(1).Markup)
+            Next
+            Const Scene As String = " fell. Anna came to the [b]harbour[/b] with the [i]lantern[/i]."
+            Assert.Equal(String.Join(" | ", {"[b]Night[/b]" & Scene, "Night" & Scene, "[b]Night[/b]" & Scene, "[c][b]Night[/b]" & Scene & "[/c]"}), String.Join(" | ", Markups))
         Finally
             F.Dispose()
         End Try

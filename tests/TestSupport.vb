@@ -87,11 +87,12 @@ Friend Module TestSupport
     End Function
 
     ''' <summary>
-    ''' Starts the main window as the program does, with Args as its command line and a fresh settings folder,
-    ''' and waits until its Load has run.
+    ''' Starts the main window as the program does, with Args as its command line and fresh settings (a new folder,
+    ''' none held), and waits until its Load has run.
     ''' </summary>
     Public Function StartMainWindow(ByVal ParamArray Args As String()) As yWriter7.frmMain
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", NewFolder())
+        LibSpacejock.Globals.modGlobals.cSettings = New LibSpacejock.clsSettings
         LibSpacejockWin.modMy.MyApplication = New TestCommandLine(Args)
         Dim F As yWriter7.frmMain = NewMainWindow()
         F.Show()

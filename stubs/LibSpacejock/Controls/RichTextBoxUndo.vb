@@ -25,6 +25,8 @@ Namespace LibSpacejockControls
         ' InStep: a step is running; Edited: the text changed during it.
         Private InStep As Boolean
         Private Edited As Boolean
+        ' A font set at the caret for the text typed next (Bold with nothing selected); a move of the caret drops it.
+        Private CaretFont As Font
 
         ''' <summary>
         ''' The RTF as Mono's writer should give it (escapes repaired, paragraph alignment kept); the RTF set has the
@@ -32,7 +34,10 @@ Namespace LibSpacejockControls
         ''' </summary>
         Public Shadows Property Rtf As String
             Get
-                Return LibSpacejock.modMonoRtfRepair.MonoRtfWithAlignment(Me)
+                ' Reading moves the caret, which drops the font set at it: it is set again.
+                Dim Caret As Font = CaretFont
+                Rtf = LibSpacejock.modMonoRtfRepair.MonoRtfWithAlignment(Me)
+                If Caret IsNot Nothing Then SelectionFont = Caret
             End Get
             Set(ByVal value As String)
                 Dim Before As String = Text
@@ -57,6 +62,30 @@ Namespace LibSpacejockControls
             End Get
             Set(ByVal value As String)
                 AsStep(Sub() MyBase.SelectedText = value, False)
+            End Set
+        End Property
+
+        ''' <summary>A font set on a selection is a step; one set at the caret is kept for the text typed next.</summary>
+        Public Shadows Property SelectionFont As Font
+            Get
+                Return If(CaretFont, MyBase.SelectionFont)
+            End Get
+            Set(ByVal value As Font)
+                If SelectionLength > 0 Then
+                    AsStep(Sub() MyBase.SelectionFont = value, False, True)
+                Else
+                    MyBase.SelectionFont = value
+                    CaretFont = value
+                End If
+            End Set
+        End Property
+
+        Public Shadows Property SelectionAlignment As HorizontalAlignment
+            Get
+                Return MyBase.SelectionAlignment
+            End Get
+            Set(ByVal value As HorizontalAlignment)
+                AsStep(Sub() MyBase.SelectionAlignment = value, False, True)
             End Set
         End Property
 
@@ -112,16 +141,21 @@ Namespace LibSpacejockControls
             m = Msg
         End Sub
 
+        Protected Overrides Sub OnSelectionChanged(ByVal e As EventArgs)
+            CaretFont = Nothing
+            MyBase.OnSelectionChanged(e)
+        End Sub
+
         Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
             Edited = True
             MyBase.OnTextChanged(e)
         End Sub
 
         ''' <summary>
-        ''' Runs Edit, an edit of the user's, as a step of the undo list when it changes the text; typing (Typed) at the
-        ''' caret where the last typing ended goes on that step.
+        ''' Runs Edit, an edit of the user's, as a step of the undo list when it changes the text or is a format
+        ''' (Formats); typing (Typed) at the caret where the last typing ended goes on that step.
         ''' </summary>
-        Private Sub AsStep(ByVal Edit As Action, ByVal Typed As Boolean)
+        Private Sub AsStep(ByVal Edit As Action, ByVal Typed As Boolean, Optional ByVal Formats As Boolean = False)
             If InStep Then
                 Edit()
                 Exit Sub
@@ -135,7 +169,7 @@ Namespace LibSpacejockControls
             Finally
                 InStep = False
             End Try
-            If Not Edited Then Exit Sub
+            If Not Edited AndAlso Not Formats Then Exit Sub
             If Not GoesOn Then
                 UndoSteps.Push(Before)
                 RedoSteps.Clear()

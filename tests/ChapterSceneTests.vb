@@ -331,6 +331,41 @@ Public Class ChapterSceneTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Drags the first chapter row onto the second with the mouse itself (xdotool on the tests' display): presses, moves
+    ''' down in small steps, waits Hold seconds and releases, while the main window runs.
+    ''' </summary>
+    Private Shared Sub MouseDragFirstChapterOntoSecond(ByVal F As yWriter7.frmMain, ByVal Hold As String)
+        Dim B As Rectangle = F.SJLChapters.Items(0).Bounds
+        Dim At As Point = F.SJLChapters.PointToScreen(New Point(B.X + 20, B.Y + B.Height \ 2))
+        Dim Steps As String = "mousemove " & At.X & " " & At.Y & " mousedown 1"
+        For Y As Integer = At.Y + 3 To At.Y + B.Height Step 3
+            Steps &= " sleep 0.03 mousemove " & At.X & " " & Y
+        Next
+        Using X As Diagnostics.Process = Diagnostics.Process.Start("xdotool", Steps & " sleep " & Hold & " mouseup 1")
+            PumpUntil(Function() X.HasExited)
+        End Using
+        Pump(1000)
+    End Sub
+
+    <Fact>
+    Public Sub J38_ChapterDraggedOntoAnotherWithTheMouseMovesWhetherReleasedAtOnceOrAfterAPause()
+        Dim F = Open()
+        Try
+            For Each Hold As String In {"0", "0.5", "1.5"}
+                Dim Order As Integer() = F.cProject.Chapters.Cast(Of clsChapter).Select(Function(C) C.ID).Reverse().ToArray()
+                MouseDragFirstChapterOntoSecond(F, Hold)
+                Assert.Equal(Order, F.cProject.Chapters.Cast(Of clsChapter).Select(Function(C) C.ID))
+                Assert.Equal(Order.Select(Function(ID) ID.ToString()), F.SJLChapters.Items.Select(Function(R) R.Key))
+            Next
+            F.mnuSaveProj.PerformClick()
+            Dim Saved As String = File.ReadAllText(F.cProject.FileWithPath)
+            Assert.True(Saved.IndexOf("[Chapter Two]") < Saved.IndexOf("[Chapter One]"), "saved in the old order")
+        Finally
+            F.Dispose()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub J50_NewNoteIsSavedAndDeletedNotesLeaveTheList()
         Dim F = Open()

@@ -866,8 +866,9 @@ Namespace LibSpacejockControls.CustomControls
         End Sub
 
         ' Under Mono a DragOver handler that pumps messages (DoEvents) can take the button release that
-        ' ends the drag: the release then reaches the list the drag started from as a plain message. The
-        ' drop is then made here, after the handler, and the drag is ended from QueryContinueDrag.
+        ' ends the drag: the release then reaches the list the drag started from as a plain message, which
+        ' WndProc keeps from the list (as a click it would run the list's Click handlers in the middle of the
+        ' drag). The drop is then made here, after the handler, and the drag is ended from QueryContinueDrag.
         Protected Overrides Sub OnDragOver(ByVal e As DragEventArgs)
             If sDropDone Then
                 e.Effect = DragDropEffects.None
@@ -893,7 +894,10 @@ Namespace LibSpacejockControls.CustomControls
 
         Protected Overrides Sub WndProc(ByRef m As Message)
             Const WM_LBUTTONUP As Integer = &H202
-            If m.Msg = WM_LBUTTONUP AndAlso mDragging Then sReleased = True
+            If m.Msg = WM_LBUTTONUP AndAlso mDragging Then
+                sReleased = True
+                Exit Sub
+            End If
             MyBase.WndProc(m)
         End Sub
 

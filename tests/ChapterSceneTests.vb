@@ -342,9 +342,7 @@ Public Class ChapterSceneTests
         For Y As Integer = At.Y + 3 To At.Y + B.Height Step 3
             Steps &= " sleep 0.03 mousemove " & At.X & " " & Y
         Next
-        Using X As Diagnostics.Process = Diagnostics.Process.Start("xdotool", Steps & " sleep " & Hold & " mouseup 1")
-            PumpUntil(Function() X.HasExited)
-        End Using
+        XInput(Steps & " sleep " & Hold & " mouseup 1")
         Pump(1000)
     End Sub
 

@@ -38,9 +38,7 @@ Public Class EditorTests
     Private Shared Sub XKeys(ByVal E As yWriter7.frmEditor, ByVal ParamArray Keys As String())
         Dim At As Point = E.txtMain.PointToScreen(New Point(E.txtMain.Width \ 2, E.txtMain.Height \ 2))
         For Each Command As String In Keys.Prepend("mousemove " & At.X & " " & At.Y & " click 1")
-            Using X As Process = Process.Start("xdotool", Command)
-                PumpUntil(Function() X.HasExited)
-            End Using
+            XInput(Command)
             Pump()
         Next
     End Sub

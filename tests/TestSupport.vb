@@ -108,6 +108,13 @@ Friend Module TestSupport
         Next
     End Sub
 
+    ''' <summary>Runs xdotool's Commands (the mouse and keys themselves, through X), the messages pumped meanwhile.</summary>
+    Public Sub XInput(ByVal Commands As String)
+        Using X As Process = Process.Start("xdotool", Commands)
+            PumpUntil(Function() X.HasExited)
+        End Using
+    End Sub
+
     ''' <summary>Lets the message loop run for a while.</summary>
     Public Sub Pump(Optional ByVal Milliseconds As Integer = 300)
         Dim Until As Date = Now.AddMilliseconds(Milliseconds)

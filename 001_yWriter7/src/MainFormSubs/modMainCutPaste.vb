@@ -134,8 +134,8 @@ Module modMainCutPaste
 				MsgBox("You must select a chapter before pasting scenes into the chapter list.")
 				Return False
 			End If
-			' No target scene is passed, so each scene takes the append path in MoveScene.
-			Call MoveScenes(F, cProject, DestChapterID)
+			' No target scene is passed, so each scene is appended to the destination chapter.
+			If Not MoveScenes(F, cProject, DestChapterID) Then Return False
 		ElseIf CurrentCut = CuttingWhat.Chapter Then
 			Call MoveChapters(F, cProject, DestChapterID)
 		End If
@@ -188,9 +188,16 @@ Module modMainCutPaste
 	Private Function MoveScenes(F As frmMain, cProject As clsProject, DestChID As Integer, Optional DestScID As Integer = -1) As Boolean
 		Try
 			For Each SrcScID As Integer In colCutIDs
-				Call MoveScene(F, cProject, SrcScID, DestScID)
+				If DestScID <= 0 AndAlso DestChID > 0 Then
+					RemoveSceneFromChapterSKIPTRASH(cProject, cProject.ChapterThatOwns(SrcScID), SrcScID)
+					AddSceneToChapter(cProject, cProject.ChapterByID(DestChID), SrcScID)
+				Else
+					Call MoveScene(F, cProject, SrcScID, DestScID)
+				End If
 			Next
 		Catch ex As Exception
+			MsgBox("Paste failed: " & ex.Message)
+			Return False
 		End Try
 		Return True
 	End Function

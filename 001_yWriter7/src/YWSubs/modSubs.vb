@@ -60,7 +60,7 @@ Module modSubs
 		'Remember if viewpoint was selected, so we can set another viewpoint
 		If ScID <= 0 Then Return
 
-		ReDim Selected(L.SelectedItems.Count)
+		ReDim Selected(L.SelectedItems.Count - 1)
 		i = 0
 		cScene = cProject.SceneByID(ScID)
 		For Each lItem In L.SelectedItems
@@ -118,7 +118,7 @@ Module modSubs
 		'Remember if viewpoint was selected, so we can set another viewpoint
 		If ScID <= 0 Then Return
 
-		ReDim Selected(L.SelectedItems.Count())
+		ReDim Selected(L.SelectedItems.Count() - 1)
 		i = 0
 		cScene = cProject.SceneByID(ScID)
 		For Each lItem In L.SelectedItems
@@ -243,7 +243,9 @@ Module modSubs
 		Try
 			' Image2 is cleared first, so an empty name, a missing file or a load error leaves it
 			' blank.
+			Dim OldImage As Image = Image2.Image
 			Image2.Image = Nothing
+			If OldImage IsNot Nothing Then OldImage.Dispose()
 
 			If cFile.FileOnly(Filename) = "" Then Exit Sub
 			' Only the file name is kept, and it is resolved under the project's images folder.

@@ -61,6 +61,9 @@ Public Class clsSpellRTFBox
                 Dim WordLength As Integer = sWord.Length
 
                 If sWord <> "" Then
+                    ' The first word starts at index 0, so its start is moved there before any
+                    ' leading quotes are counted.
+                    If WordPos = 1 Then WordPos = 0
                     ' Quotes are dropped from both ends, so the highlight covers only the word
                     ' itself.
                     Do Until Not sWord.StartsWith("'")
@@ -76,7 +79,7 @@ Public Class clsSpellRTFBox
 
                     If sWord <> "" Then
                         If Not LibSpacejockWin.Globals.modGlobals.cSpell.WordOK(sWord) Then
-                            If WordPos = 1 Then
+                            If WordPos = 0 Then
                                 ' First word
                                 txtMain.Select(0, WordLength)
                             Else

@@ -102,6 +102,7 @@ Friend Class frmBackupViewer
 				End If
 			End If
 		Next
+		brwsTxtBx.Dispose()
 	End Sub
 
 	''' <summary>
@@ -140,6 +141,7 @@ Friend Class frmBackupViewer
 					AddToList(Filename, "*" + BackupPath)
 				End If
 			Next
+			brwsTxtBx.Dispose()
 		End If
 	End Sub
 

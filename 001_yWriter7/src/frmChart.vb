@@ -86,7 +86,7 @@ Friend Class frmChart
                                 Y = PicChart.Height - 10 - (h * cScene.Field(FieldIndex))
                                 ' The first scene has no predecessor, so its segment collapses to
                                 ' a single point.
-                                If LastY = 0 Then LastY = Y
+                                If Index = 1 Then LastY = Y
                                 If LastX = 0 Then LastX = X
                                 G.DrawLine(PenOutline, LastX, LastY, X, Y)
                             End If
@@ -98,6 +98,8 @@ Friend Class frmChart
             Next
         Catch ex As Exception
             'Do not translate
+        Finally
+            If PenOutline IsNot Nothing Then PenOutline.Dispose()
         End Try
     End Sub
 
@@ -158,7 +160,9 @@ Friend Class frmChart
                 lblLegend(3).Text = "---"
             End If
 
+            Dim OldImage As Image = PicChart.Image
             PicChart.Image = Surface
+            If OldImage IsNot Nothing Then OldImage.Dispose()
             G.Dispose()
 
         Catch ex As Exception

@@ -165,7 +165,7 @@ Friend Class frmEditChapter
     End Sub
 
     Private Sub txtTitle_Enter(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles txtTitle.Enter, txtLatexTitle.Enter
-        txtTitle.SelectAll()
+        CType(eventSender, TextBox).SelectAll()
     End Sub
 
     Public Sub New(ByVal ProjectClass As clsProject, ByVal ChID As Integer)

@@ -130,8 +130,9 @@ Friend Class frmEditCharacter
             'Translate per language files
             If cLang.CurrentLanguage <> "English" Then
 
-                Text = cLang.GetTranslation(Text)
+                Dim strCaption As String = Text
                 cLang.TranslateForm(Me)
+                Text = strCaption
 
             End If
 
@@ -180,8 +181,8 @@ Friend Class frmEditCharacter
 
             If cChr.FullName.Trim = "" Then
 
-                ' Load runs after the constructor, so in a non-English UI this caption is passed
-                ' through GetTranslation.
+                ' Load runs after the constructor and keeps this caption as it is in a non-English
+                ' UI.
                 Text = cChr.Title
 
             Else

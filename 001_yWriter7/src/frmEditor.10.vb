@@ -354,6 +354,7 @@ Partial Friend Class frmEditor
         Try
             cHelp.ShowHelp()
         Catch ex As Exception
+            LogAndShow(ex, System.Reflection.MethodBase.GetCurrentMethod)
         End Try
 
     End Sub
@@ -481,7 +482,7 @@ Partial Friend Class frmEditor
         Try
             Dim lddate As Date
             Dim DefaultDate As Date = cProject.MRUSpecificDate
-            If DefaultDate.Year = 0 Then DefaultDate = [Now]
+            If DefaultDate = Date.MinValue Then DefaultDate = [Now]
             lddate = cGetDate.GetDate("Date of scene", DefaultDate)
             ' A result equal to DateTime.FromOADate(0) counts as no date chosen and leaves the
             ' label and MRU date unchanged.

@@ -254,10 +254,15 @@ Partial Friend Class frmEditor
             ' The "add as alternate" submenu is rebuilt from the project's characters each time
             ' the menu opens, so it always lists current characters.
             For Each c As ToolStripMenuItem In AddAsAlternateToToolStripMenuItem.DropDownItems
-                RemoveHandler tsmAddListItem.DropDownItemClicked, AddressOf AddAsAlt_Clicked
+                RemoveHandler c.Click, AddressOf AddAsAlt_Clicked
             Next
 
+            Dim OldItems(AddAsAlternateToToolStripMenuItem.DropDownItems.Count - 1) As ToolStripItem
+            AddAsAlternateToToolStripMenuItem.DropDownItems.CopyTo(OldItems, 0)
             AddAsAlternateToToolStripMenuItem.DropDownItems.Clear()
+            For Each o As ToolStripItem In OldItems
+                o.Dispose()
+            Next
 
             For Each cd As clsCharacter In cProject.Chars
                 Dim t As New ToolStripMenuItem

@@ -206,6 +206,8 @@ Partial Friend Class frmEditor
             End If
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            frmSettings.Dispose()
         End Try
 
     End Sub
@@ -249,6 +251,7 @@ Partial Friend Class frmEditor
         Dim frmHighlight As New frmHighlightColours
 
         frmHighlight.ShowDialog()
+        frmHighlight.Dispose()
 
         'REDO HIGHLIGHT MENU
 		FillHighlightMenu()

@@ -185,7 +185,7 @@ Partial Friend Class frmEditor
     End Sub
 
     Private Sub frmEditor_KeyDown(eventSender As Object, eventArgs As KeyEventArgs) Handles Me.KeyDown
-        If UseRightControl = False And eventArgs.KeyData And Keys.RControlKey Then
+        If UseRightControl = False And eventArgs.KeyCode = Keys.RControlKey Then
             Exit Sub
         End If
 
@@ -591,14 +591,27 @@ Partial Friend Class frmEditor
         If txtMain.SelectedText = "" Then Exit Sub
         MyComputer.Clipboard.Clear()
         ' One data object carries plain text, RTF and HTML, so the receiving program can take the
-        ' richest format it understands. The HTML is the selection's RTF converted and wrapped in
-        ' html and body tags.
+        ' richest format it understands. The HTML is the selection's RTF converted, wrapped in
+        ' html and body tags and preceded by the clipboard HTML header.
         Dim d As New DataObject()
         d.SetText(txtMain.SelectedText)
         d.SetData("Rich Text Format", txtMain.SelectedRtf)
-        d.SetData("HTML Format", "<html><body>" & cRTF.RtfToHTMLExport(txtMain.SelectedRtf, False) & "</body></html>")
+        d.SetData("HTML Format", BuildClipboardHtml(cRTF.RtfToHTMLExport(txtMain.SelectedRtf, False)))
         MyComputer.Clipboard.SetDataObject(d)
     End Sub
+
+    Private Function BuildClipboardHtml(fragment As String) As String
+        Const Header As String = "Version:0.9" & vbCrLf & "StartHTML:{0:D10}" & vbCrLf & "EndHTML:{1:D10}" & vbCrLf &
+            "StartFragment:{2:D10}" & vbCrLf & "EndFragment:{3:D10}" & vbCrLf
+        Dim pre As String = "<html><body><!--StartFragment-->"
+        Dim post As String = "<!--EndFragment--></body></html>"
+        Dim enc As System.Text.Encoding = System.Text.Encoding.UTF8
+        Dim headerLen As Integer = String.Format(Header, 0, 0, 0, 0).Length
+        Dim startFrag As Integer = headerLen + enc.GetByteCount(pre)
+        Dim endFrag As Integer = startFrag + enc.GetByteCount(fragment)
+        Dim endHtml As Integer = endFrag + enc.GetByteCount(post)
+        Return String.Format(Header, headerLen, endHtml, startFrag, endFrag) & pre & fragment & post
+    End Function
 
     Private Sub PasteClipboardToWindow()
         Dim sRtf As Object

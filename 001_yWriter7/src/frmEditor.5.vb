@@ -107,8 +107,8 @@ Partial Friend Class frmEditor
                     cLog.Add("Adding split scene " & CStr(i) & " with " & CStr(NewScene.Wordcount) & " words.")
                     If Not cProject.AddSceneToProjectAndChapter(NewScene, ChID, SceneIndex + 1) Then
                         cLog.AddAction("Scene split - error adding scene to the chapter")
-                        MsgBox("Error adding new scene to the chapter. I will halt the split and put all the content back into the first scene.")
-                        txtMain.Rtf = SceneMarkup
+                        MsgBox("Error adding new scene to the chapter. I will halt the split and put the remaining content back into the first scene.")
+                        txtMain.Rtf = cRTF.MarkupToRTF(String.Join(SplitMarker, Parts, 0, i + 1), DefaultEditorFont, False)
                         Exit For
                     End If
                 Next
@@ -455,7 +455,7 @@ Partial Friend Class frmEditor
         ' Clicking elsewhere clears the remembered characters, so a ". " typed before the click
         ' cannot capitalise text at the new caret.
         CapPrePreChar = ""
-        CapPPChar = ""
+        CapPreChar = ""
     End Sub
     Private Sub txtMain_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles txtMain.KeyPress
         If CapitaliseFirst = True Then

@@ -79,9 +79,9 @@ Partial Friend Class frmEditor
         Return False
     End Function
     Private Sub txtMain_KeyDown(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles txtMain.KeyDown
-		' When UseRightControl is off, key events whose KeyData shares bits with RControlKey are
+		' When UseRightControl is off, key events whose KeyCode is RControlKey are
 		' skipped entirely. KeyUp applies a similar test with RMenu as well.
-		If Not UseRightControl And (eventArgs.KeyData And System.Windows.Forms.Keys.RControlKey) Then
+		If Not UseRightControl And (eventArgs.KeyCode = System.Windows.Forms.Keys.RControlKey) Then
 		Else
 
             If eventArgs.Control Then

@@ -784,12 +784,13 @@ Partial Friend Class frmEditor
 
             If SelectedList.Items.Count = 0 Then
                 tsmEditListItem.Enabled = False
+                ctxCopyObjects.Enabled = False
             Else
                 tsmEditListItem.Enabled = True
                 ctxCopyObjects.Enabled = True
             End If
 
-            If Clipboard.ContainsText Then ctxPasteObjects.Enabled = True  'If copied before
+            ctxPasteObjects.Enabled = Clipboard.ContainsText  'If copied before
 
         Catch ex As Exception
             cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod)

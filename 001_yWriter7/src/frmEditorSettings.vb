@@ -87,12 +87,12 @@ Friend Class frmEditorSettings
             optSameFile.Checked = True
         Else
             optSequential.Checked = True
-            txtFreq.Text = cSettings.sGet("SequentialFrequency", 5)
         End If
+        txtFreq.Text = cSettings.sGet("SequentialFrequency", 5)
         chkCreateTextToo.CheckState = IIf(cSettings.sGet("CreateTextToo", False) = True, CheckState.Checked, CheckState.Unchecked)
 
         ' This default string also appears in cmdDefault_Click. Keep the two identical.
-        txtPunctuationChar.Text = cSettings.sGet("PunctuationChars", "!,.:;{}[]\|~`@#$%^&*()_+-=<>?/¿¡‘’" & ChrW(&H97) & ChrW(&H96) & ChrW(&H202F))
+        txtPunctuationChar.Text = cSettings.sGet("PunctuationChars", "!,.:;{}[]\|~`@#$%^&*()_+-=<>?/¿¡‘’" & ChrW(&H2014) & ChrW(&H2013) & ChrW(&H202F))
         txtDictURL.Text = cSettings.sGet("DictionaryURL", DefaultDictionaryURL)
         txtThesURL.Text = cSettings.sGet("ThesaurusURL", DefaultThesaurusURL)
 
@@ -185,7 +185,7 @@ Friend Class frmEditorSettings
     End Sub
 
     Private Sub cmdDefault_Click(sender As Object, e As EventArgs) Handles cmdDefault.Click
-        txtPunctuationChar.Text = "!,.:;{}[]\|~`@#$%^&*()_+-=<>?/¿¡‘’" & ChrW(&H97) & ChrW(&H96) & ChrW(&H202F)
+        txtPunctuationChar.Text = "!,.:;{}[]\|~`@#$%^&*()_+-=<>?/¿¡‘’" & ChrW(&H2014) & ChrW(&H2013) & ChrW(&H202F)
     End Sub
 
     Private Sub cmdDefaultDict_Click(sender As Object, e As EventArgs) Handles cmdDefaultDict.Click

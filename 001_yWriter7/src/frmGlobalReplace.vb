@@ -60,6 +60,8 @@ Friend Class frmGlobalReplace
             Exit Sub
         End If
 
+        If String.IsNullOrEmpty(LookFor) Then Exit Sub
+
         If MsgBox("Go ahead and replace " & LookFor & " with " & ReplaceWith & " throughout your entire project? (No undo!)", MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
 
         ' The inline (?i) or (?-i) flag sets case sensitivity in the pattern itself, so every

@@ -72,7 +72,7 @@ Public Class frmImportOutline
 
                 If line.ToLower.StartsWith("[chapter]") Then
 
-                    lfchp = lfc.Nodes.Add(Replace(line, "[chapter]", "").Trim)
+                    lfchp = lfc.Nodes.Add(Replace(line, "[chapter]", "", Compare:=CompareMethod.Text).Trim)
                     lfchp.Tag = ""
                     lfscn = lfchp
                     lfLastHasScenes = True
@@ -84,7 +84,7 @@ Public Class frmImportOutline
                         listErrors.Items.Add("[scene] appeared before first chapter")
                         Continue For
                     End If
-                    lfchp = lfscn.Nodes.Add(Replace(line, "[scene]", "").Trim)
+                    lfchp = lfscn.Nodes.Add(Replace(line, "[scene]", "", Compare:=CompareMethod.Text).Trim)
                     lfchp.Tag = ""
 
                 ElseIf line.ToLower.StartsWith("[desc]") Then
@@ -93,7 +93,7 @@ Public Class frmImportOutline
                         ' lfchp is Nothing until the first chapter, so an early [desc] throws here
                         ' and is reported as an error. Later it attaches to the most recent
                         ' chapter or scene.
-                        lfchp.Tag = Replace(line, "[desc]", "").Trim
+                        lfchp.Tag = Replace(line, "[desc]", "", Compare:=CompareMethod.Text).Trim
                         Continue For
                     Catch ex As Exception
                         listErrors.Items.Add("[desc] line appeared before first chapter")
@@ -101,14 +101,13 @@ Public Class frmImportOutline
                     End Try
 
                 Else
-                    listErrors.Items.Add("Line does not start with [chapter] or [scene] or [desc]:")
-                    listErrors.Items.Add(line)
+                    listErrors.Items.Add("Line does not start with [chapter] or [scene] or [desc]: " & line)
                 End If
 
             Next
 
-            ' An unrecognised line adds two entries (message plus the line), so one bad line
-            ' reports "2 error(s)".
+            ' An unrecognised line adds one entry (message plus the line), so one bad line
+            ' reports "1 error(s)".
             If listErrors.Items.Count > 0 Then
                 MsgBox(listErrors.Items.Count & " error(s) in your outline. See the Errors tab for details.")
             Else

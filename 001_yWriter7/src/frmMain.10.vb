@@ -34,8 +34,8 @@ Partial Friend Class frmMain
             ' With nothing selected, no save happens and the list is not flagged for refill.
             If IDs.Count() > 0 Then
                 For Each ID As Integer In IDs
-                    cProject.DeleteChapterANDScenesByID(ID)
                     cLog.AddAction("Removed chapter " & cProject.ChapterByID(ID).Title)
+                    cProject.DeleteChapterANDScenesByID(ID)
 
                 Next
                 SaveProject(False)
@@ -126,6 +126,7 @@ Partial Friend Class frmMain
 
         Dim fSetup As New frmEditorSettings
         fSetup.ShowDialog()
+        fSetup.Dispose()
     End Sub
     Public Sub mnuStatus_Click(eventSender As System.Object, eventArgs As System.EventArgs)
         Try
@@ -394,6 +395,7 @@ Partial Friend Class frmMain
                                 tssBackupButton.ForeColor = Drawing.Color.Red
                             ElseIf cProject.LastFullBackup.Date <= Date.Now.Date.AddDays(-4) Then
                                 tssBackupButton.Visible = True
+                                tssBackupButton.ResetForeColor()
                             Else
                                 tssBackupButton.Visible = False
                             End If
@@ -472,7 +474,7 @@ Partial Friend Class frmMain
             'If a project is open, save it and unlock it
             If Not cProject.IsEmpty Then
                 Try
-                    SaveProject(True)
+                    If Not SaveProject(True) Then Throw New Exception("The project could not be saved")
                     If Not GenWithNoUI And Not GenEbookAndQuit And Not GenPresetAndQuit Then
                         Try
                             MakeAltBackup()

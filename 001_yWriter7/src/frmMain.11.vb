@@ -52,6 +52,10 @@ Partial Friend Class frmMain
 
 		Catch ex As Exception
 
+			IgnoreFocusChange = False
+
+			cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod)
+
 		End Try
 
 	End Sub

@@ -360,6 +360,8 @@ Partial Class frmMain
                 IgnoreFocusChange = False
             End If
         Catch ex As Exception
+            IgnoreFocusChange = False
+            cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod)
         End Try
     End Sub
 
@@ -492,7 +494,7 @@ Partial Class frmMain
             ' Deletion is done in a second pass, after every comparison, so no scene is removed
             ' from the collection while it is still being compared.
             For Each C In cProject.Chapters
-                For SIndex = 1 To C.SceneCount
+                For SIndex = C.SceneCount To 1 Step -1
                     ScID = cProject.SceneByChIDAndIndex(C.ID, SIndex).ID
                     S = cProject.SceneByID(ScID)
                     If S.Markup = "Delete" Then
@@ -531,7 +533,7 @@ Partial Class frmMain
                     cLog.AddDebug("Could not update scene " & ScID & " in listview")
                 End If
                 ' If the updated row is the focused one, its detail pane is flagged to be redrawn.
-                UpdateCurrent = SJLScenes.FocusedRow.Equals(listitem)
+                UpdateCurrent = SJLScenes.FocusedRow IsNot Nothing AndAlso SJLScenes.FocusedRow.Equals(listitem)
                 If UpdateCurrent Then CurrentSceneNeedsRefresh = True
                 SJLScenes.EndUpdate()
             End If

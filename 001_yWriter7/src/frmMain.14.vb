@@ -489,10 +489,10 @@ Partial Class frmMain
         Try
             If cProject.WordTarget > 0 Then
                 ' The daily target item is enabled only when a word target is set and both target
-                ' dates have a day greater than zero. The tooltip explains the case where the
+                ' dates have been set. The tooltip explains the case where the
                 ' start date is missing.
-                If cProject.WordTargetEndDate.Day > 0 Then
-                    If cProject.WordTargetStartDate.Day > 0 Then
+                If cProject.WordTargetEndDate > Date.MinValue Then
+                    If cProject.WordTargetStartDate > Date.MinValue Then
                         mnuDailyWritingTargetToolStripMenuItem.Enabled = True
                         mnuDailyWritingTargetToolStripMenuItem.ToolTipText = ""
                     Else

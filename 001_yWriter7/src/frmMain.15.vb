@@ -234,11 +234,12 @@ Partial Class frmMain
             Dim PickOpts As New clsPickOpts
 
             Try
-                ' If this conversion throws, the Catch swallows it, TotalWords keeps its
-                ' earlier value, and the worksheet still goes ahead. A value of 0 cancels.
+                ' If this conversion throws (for example when the prompt is cancelled), the
+                ' worksheet is not produced. A value of 0 also cancels.
                 PickOpts.TotalWords = InputBox("How many words do you want to write today?", Default:="3000")
                 If PickOpts.TotalWords = 0 Then Return
             Catch ex As Exception
+                Return
             End Try
 
             Try
@@ -331,10 +332,15 @@ Partial Class frmMain
         cFile.MkMissingDir(outputFolder)
 
         ' Seeds from the current time, so the suffix in the file name below changes between
-        ' runs. It is Int(Rnd * 100) formatted "000", giving names from ExportedScenes_000 to
-        ' ExportedScenes_099.
+        ' runs. It starts at Int(Rnd * 100) formatted "000" and counts up past any file that
+        ' already exists in the export folder.
         Randomize(Now.ToOADate)
-        Dim filename As String = Path.Combine(outputFolder, "ExportedScenes_" & Format(Int(Rnd() * 100), "000") & ".yw7")
+        Dim fileSuffix As Integer = CInt(Int(Rnd() * 100))
+        Dim filename As String = Path.Combine(outputFolder, "ExportedScenes_" & Format(fileSuffix, "000") & ".yw7")
+        Do While File.Exists(filename)
+            fileSuffix += 1
+            filename = Path.Combine(outputFolder, "ExportedScenes_" & Format(fileSuffix, "000") & ".yw7")
+        Loop
         Dim locationsUsed As New clsCollection(Of Integer)()
         Dim itemsUsed As New clsCollection(Of Integer)()
         Dim charactersUsed As New clsCollection(Of Integer)()

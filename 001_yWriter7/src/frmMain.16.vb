@@ -163,6 +163,7 @@ Partial Friend Class frmMain
                         ' chapter ID.
                         If NewScene.BelongsToChID = ExistingChapter.ID Then
                             NewScene.BelongsToChID = CInt(ExistingChapter.Tags)
+                            Exit For
                         End If
                     Next
                 End If

@@ -48,8 +48,8 @@ Partial Friend Class frmMain
             intStep = 1
         End If
         cLog.AddIfTrue(EXTRALOGGING, "DoFind Stepping = " & intStep.ToString)
-        ' Taken before -1 is turned into 0 below. Only a scene at the index the search resumed
-        ' from calls Find(False); every other scene calls Find(True).
+        ' Taken before -1 is turned into 0 below. Only the scene the search resumed from (in the
+        ' chapter it resumed from) calls Find(False); every other scene calls Find(True).
         Dim intStartingSceneIndex As Integer = Me.SearchSceneIndex
         ' Only set again on a match, so a failed search never leaves a stale ID behind.
         Me.SearchSceneID = -1
@@ -111,7 +111,7 @@ Partial Friend Class frmMain
                     If strSceneText.Length > 0 Then
                         cFind.SetText(strSceneText)
 
-                        If Me.SearchSceneIndex = intStartingSceneIndex Then
+                        If n = Me.SearchChapterIndex AndAlso i = Me.SearchSceneIndex AndAlso Me.SearchSceneIndex = intStartingSceneIndex Then
                             intMatchIndex = Me.cFind.Find(False)
                         Else
                             intMatchIndex = Me.cFind.Find(True)
@@ -402,7 +402,9 @@ Partial Friend Class frmMain
                         End If
                         rtfHeader.SelectAll()
                         rtfHeader.SelectionAlignment = HorizontalAlignment.Center
-                        rtfHeader.SelectionFont = New Font(FontName, FontSize + 2, FontStyle.Bold)
+                        Using fntHeader As New Font(FontName, FontSize + 2, FontStyle.Bold)
+                            rtfHeader.SelectionFont = fntHeader
+                        End Using
 
                         ' Places the caret just before the last character, so the next insert goes
                         ' there rather than after it.
@@ -429,7 +431,9 @@ Partial Friend Class frmMain
                                             rtfHeader.Text = vbCrLf & "* * *" & vbCrLf & vbCrLf
                                             rtfHeader.SelectAll()
                                             rtfHeader.SelectionAlignment = HorizontalAlignment.Center
-                                            rtfHeader.SelectionFont = New Font(FontName, FontSize)
+                                            Using fntSep As New Font(FontName, FontSize)
+                                                rtfHeader.SelectionFont = fntSep
+                                            End Using
                                         End If
                                         rtfTempText.SelectedRtf = rtfHeader.Rtf
                                     End If
@@ -461,6 +465,8 @@ Partial Friend Class frmMain
                 cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod)
             End Try
         End If
+        rtfTempText.Dispose()
+        rtfHeader.Dispose()
     End Sub
 #End Region
 

@@ -35,7 +35,7 @@ Partial Friend Class frmMain
         cscn.Save()
       Next
     Catch ex As Exception
-      cLog.AddAction(ex, System.Reflection.MethodInfo.GetCurrentMethod)
+      modShowError.LogAndShow(ex, System.Reflection.MethodInfo.GetCurrentMethod)
     End Try
     cSubs.NormalMouse()
   End Sub
@@ -75,6 +75,7 @@ Partial Friend Class frmMain
     Dim frmNewWordLog As New frmWordLog
     frmNewWordLog.DataToForm(cProject)
     frmNewWordLog.ShowDialog()
+    frmNewWordLog.Dispose()
     Try
       SaveProject(False)
     Catch ex As Exception
@@ -133,6 +134,10 @@ Partial Friend Class frmMain
         Dim scMain As clsScene, sc As clsScene
         Dim strMemo As New StringBuilder
         Dim colChaps As clsCollection(Of Integer) = GetSelectedSceneIDs(Me)
+        If colChaps.Count() = 0 Then
+            MsgBox("Select one or more scenes first")
+            Exit Sub
+        End If
         ' Every selected scene is checked for a lock before anything is changed, so a lock never
         ' leaves a half-finished merge.
         For Each id As Integer In colChaps
@@ -205,7 +210,7 @@ Partial Friend Class frmMain
       strHelpFile = System.IO.Path.Combine(strHelpFile, "index_ger.htm")
       cHelp.ShowHelp(strHelpFile)
     Catch ex As Exception
-
+      modShowError.LogAndShow(ex, System.Reflection.MethodInfo.GetCurrentMethod)
     End Try
   End Sub
 
@@ -357,7 +362,9 @@ Partial Friend Class frmMain
       Dim cPickoptions As New clsPickOpts
       cPickoptions.EnableLatexSelect = True
       Dim frmSel As New frmPickChapters(cProject, cPickoptions)
-      If frmSel.ShowDialog = DialogResult.OK Then
+      Dim dlgResult As DialogResult = frmSel.ShowDialog
+      frmSel.Dispose()
+      If dlgResult = DialogResult.OK Then
         Dim cExp As New clsExportToLaTeX
         Dim strFile As String = cExp.Export(cProject, cPickoptions)
         If strFile <> "" Then cFile.RunFile(strFile)

@@ -83,7 +83,7 @@ Partial Friend Class frmMain
 
             If lngLength > 0 Then
                 Dim strNewText As String
-                strNewText = Microsoft.VisualBasic.Left$(oScene.PlainText(), lngLength)
+                strNewText = Microsoft.VisualBasic.Left$(strBody, lngLength)
                 strNewText = Replace(strNewText, "/*", "")
                 strNewText = strNewText.Trim
 

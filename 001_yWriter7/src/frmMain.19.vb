@@ -334,11 +334,11 @@ Partial Friend Class frmMain
   Private Sub ToEbookToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ToEbookToolStripMenuItem.Click
     Try
       Dim cSettings As New clsEbookExportSettings()
+      tssPrintProgress.Text = ""
       Call ExportToEbook(cSettings, "")
-      ' The progress bar is hidden and the status set only when the export returns without
-      ' throwing. DoEvents lets the status text repaint straight away.
+      ' The progress bar is hidden when the export returns without throwing; ExportToEbook sets
+      ' "Export Done" itself only when it exported. DoEvents lets the status text repaint.
       tssProgress.Visible = False
-      tssPrintProgress.Text = "Export Done"
       cDelay.DoEvents()
     Catch ex As Exception
       tssPrintProgress.Text = "Export Failed"

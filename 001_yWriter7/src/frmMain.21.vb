@@ -144,9 +144,9 @@ Partial Class frmMain
             Dim cSettings As New clsEbookExportSettings
             cSettings.ToSingleFiles = True
             cSettings.BodyOnly = True
+            tssPrintProgress.Text = ""
             ExportToEbook(cSettings)
             tssProgress.Visible = False
-            tssPrintProgress.Text = "Export Done"
             cDelay.DoEvents()
         Catch ex As Exception
             tssPrintProgress.Text = "Export Failed"
@@ -338,13 +338,13 @@ Partial Class frmMain
             ' Both files are written to the project's temp folder, and then that folder is opened.
             Dim strDir As String = cProject.TempFolder
             Dim strFile As String = Path.Combine(strDir, "ContentBox.rtf")
-            cFile.WriteAsciiForced(strFile, txtBody.Rtf)
+            If Not cFile.WriteAsciiForced(strFile, txtBody.Rtf) Then Throw New System.IO.IOException("Unable to write " & strFile)
 
             strFile = Path.Combine(strDir, "ContentBox.txt")
-            cFile.WriteAsciiForced(strFile, txtBody.Rtf)
+            If Not cFile.WriteAsciiForced(strFile, txtBody.Text) Then Throw New System.IO.IOException("Unable to write " & strFile)
             cFile.RunFile(strDir)
         Catch ex As Exception
-
+            LogAndShow(ex, System.Reflection.MethodBase.GetCurrentMethod)
         End Try
 
     End Sub
@@ -440,16 +440,19 @@ Partial Class frmMain
             txtBody.BackColor = cTheme.Colour(ColourNames.EditorBG)
 
             Dim strRTF As String = ""
+            Dim exRTF As Exception = Nothing
             Try
-                ' If the RTF conversion fails, strRTF stays empty.
+                ' If the RTF conversion fails, strRTF stays empty and the error is kept.
                 strRTF = cProject.SceneContentAsRTF(Scene.ID, CurrentEditorFont)
             Catch ex As Exception
-
+                cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod)
+                exRTF = ex
             End Try
 
             Try
                 ' A scene with empty markup shows a blank box without using the RTF.
                 If Scene.Markup.Length > 0 Then
+                    If exRTF IsNot Nothing Then Throw exRTF
                     txtBody.Rtf = strRTF
                 Else
                     txtBody.Text = ""

@@ -23,6 +23,7 @@ Partial Class frmMain
                 Exit Sub
             End If
             Dim vp As Boolean
+            Dim removedIDs As New System.Collections.Generic.List(Of Integer)
             Dim sj As SJList = WhichSJListClicked(sender)
             ' Walk backwards because character rows are deleted from sj as we go, and deleting
             ' from the end keeps the lower selection indexes valid.
@@ -35,21 +36,26 @@ Partial Class frmMain
                 ElseIf sj.Equals(SJLCharAll) Or sj.Equals(SJLCharUsed) Then
                     If cProject.SceneByID(sceneID).ViewPointID() = idRemove Then vp = True
                     cProject.SceneByID(sceneID).RemoveCharByID(idRemove)
-                    sj.DeleteRow(i)
+                    removedIDs.Add(idRemove)
+                    sj.DeleteRow(sj.SelectedItems(i).Index)
                 ElseIf sj.Equals(SJLLocAll) Or sj.Equals(SJLLocUsed) Then
                     cProject.SceneByID(sceneID).RemoveLocationByID(idRemove)
                 End If
             Next i
 
-            ' When the removed character was the viewpoint, the first row of SJLCharUsed becomes
-            ' viewpoint if sj still has rows; otherwise 0 leaves the scene without one.
+            ' When the removed character was the viewpoint, the first row of SJLCharUsed that was
+            ' not removed becomes viewpoint; otherwise 0 leaves the scene without one.
             If vp Then ' Viewpoint Has Been Deleted - need to redefine it
                 ' Note the second character becomes viewpoint, could be alphabetical.
-                If sj.Items.Count() > 0 Then
-                    cProject.SceneByID(sceneID).SetViewpointByID(CInt(Val(SJLCharUsed.Items(0).Tag)))
-                Else
-                    cProject.SceneByID(sceneID).SetViewpointByID(0)
-                End If
+                Dim newVP As Integer = 0
+                For k As Integer = 0 To SJLCharUsed.Items.Count() - 1
+                    Dim cid As Integer = CInt(Val(SJLCharUsed.Items(k).Tag))
+                    If Not removedIDs.Contains(cid) Then
+                        newVP = cid
+                        Exit For
+                    End If
+                Next k
+                cProject.SceneByID(sceneID).SetViewpointByID(newVP)
             End If
 
             ' Saved once after all removals rather than per item.
@@ -175,6 +181,8 @@ Partial Class frmMain
                 If Not modPaste.Paste(cProject, eRecord.locations, sXML) Then failed = True
             ElseIf sj.Equals(SJLProjectNotes) Then
                 If Not modPaste.Paste(cProject, eRecord.notes, sXML) Then failed = True
+            Else
+                failed = True
             End If
 
             If failed Then

@@ -1396,7 +1396,7 @@ Partial Class frmMain
         Me.cmdSaveGoals.Anchor = CType((AnchorStyles.Bottom Or AnchorStyles.Right), AnchorStyles)
         Me.cmdSaveGoals.AutoSize = True
         Me.cmdSaveGoals.FlatStyle = FlatStyle.System
-        Me.cmdSaveGoals.Location = New Point(658, 631)
+        Me.cmdSaveGoals.Location = New Point(658, 114)
         Me.cmdSaveGoals.Margin = New Padding(2, 1, 2, 1)
         Me.cmdSaveGoals.Name = "cmdSaveGoals"
         Me.cmdSaveGoals.Size = New Size(119, 30)

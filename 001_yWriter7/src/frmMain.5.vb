@@ -1,4 +1,5 @@
 Imports System.Reflection
+Imports System.Text.RegularExpressions
 Imports System.Windows.Forms
 Imports LibSpacejock.SJFind
 Imports LibSpacejockWin
@@ -144,11 +145,11 @@ Partial Friend Class frmMain
                             cLang.TransMsgBox("You must close the scene window first")
                             Exit Sub
                         End If
-                        ' String.Replace changes every occurrence of the search text in the whole
+                        ' This changes every whole-word occurrence of the search text in the whole
                         ' scene markup, not just the match that was found, and it is
-                        ' case-sensitive. For example, replacing "very" also changes the "very"
-                        ' inside "every".
-                        .Markup = .Markup.Replace(CurrentFind.SearchStringParsed, ProblemWordReplacement)
+                        ' case-sensitive. For example, replacing "very" leaves the "very"
+                        ' inside "every" alone.
+                        .Markup = Regex.Replace(.Markup, "\b(?:" & Regex.Escape(CurrentFind.SearchStringParsed) & ")\b", Function(m As Match) ProblemWordReplacement)
                         ' The scene tab is redrawn only when it shows the edited scene.
                         ' CurrentSceneNeedsRefresh forces the reload even though the ID has not
                         ' changed.

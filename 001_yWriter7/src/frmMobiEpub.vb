@@ -346,7 +346,7 @@ Public Class frmMobiEpub
 
         'See if the item is already in the list, if not then add it
 
-        If ListActiveTags.FindStringExact(dragString) < 0 Then
+        If dragString IsNot Nothing AndAlso ListActiveTags.FindStringExact(dragString) < 0 Then
             ListActiveTags.Items.Add(dragString)
         End If
     End Sub

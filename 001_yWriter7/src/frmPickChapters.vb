@@ -196,7 +196,7 @@ Friend Class frmPickChapters
         If cPickOpts.EnableComments Then
             EnableComments()
         Else
-            EnableComments()
+            DisableComments()
         End If
 
     End Sub
@@ -617,6 +617,7 @@ Friend Class frmPickChapters
             If frm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                 yWriter7.YWSubs.modSubs.FillEbookExporterCombo(cProject, cmbEbookExporters)
             End If
+            frm.Dispose()
 
         Catch ex As Exception
             LibSpacejockWin.modShowError.LogAndShow(ex, System.Reflection.MethodBase.GetCurrentMethod)

@@ -284,11 +284,12 @@ Public Class frmPresets
 
     Private Sub cmdEditMobiEpub_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdEditMobiEpub.Click
         Try
-            Dim frmMobiEpub As New frmMobiEpub(cProject, cmbEbookExporters.Text)
-            If frmMobiEpub.ShowDialog = DialogResult.OK Then
-                cProject.PreviousExporterName = frmMobiEpub.txtExportName.Text
-                FillEbookExporters()
-            End If
+            Using frmMobiEpub As New frmMobiEpub(cProject, cmbEbookExporters.Text)
+                If frmMobiEpub.ShowDialog = DialogResult.OK Then
+                    cProject.PreviousExporterName = frmMobiEpub.txtExportName.Text
+                    FillEbookExporters()
+                End If
+            End Using
         Catch ex As Exception
             cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod())
         End Try

@@ -40,6 +40,7 @@ Friend Class frmProblemWords
 
 			' Settings change only at the next SaveWords call.
 			ListView1.FocusedItem.Remove()
+			SaveWords()
 		Catch ex As Exception
             cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod)
 		End Try

@@ -153,6 +153,7 @@ Public Class frmSceneGrid
 
             Return objRow
         Catch ex As Exception
+            cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod)
         End Try
     End Function
 
@@ -181,6 +182,7 @@ Public Class frmSceneGrid
     ''' Also saved when the project closes, because that path hides the form without closing it.
     ''' </summary>
     Private Sub frmSceneGrid_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        DeleteHandlers()
         SaveFormSettings()
     End Sub
 

@@ -71,6 +71,9 @@ Friend Class frmStoryBoard
     Private MouseRow As Int32
     Private DraggingCard As Boolean
     Private DraggingID As Int32
+    Private DragCursor As Cursor
+    Private DragIcon As IntPtr
+    Private Declare Function DestroyIcon Lib "user32" (ByVal hIcon As IntPtr) As Boolean
 #End Region
 #Region "Form creation and display"
     Public Sub New(ByVal ProjectClass As clsProject)
@@ -126,7 +129,9 @@ Friend Class frmStoryBoard
                 Me.LeftCol = 1
             End If
             DrawStoryboard(B, G, Me.RowsVisible, Me.ColsVisible, Me.TopRow, Me.LeftCol, CardSize)
+            Dim OldImage As Image = picStoryBoard.Image
             picStoryBoard.Image = B
+            If OldImage IsNot Nothing Then OldImage.Dispose()
             G.Dispose()
             cDelay.DoEvents()
         Catch ex As Exception
@@ -242,12 +247,13 @@ Friend Class frmStoryBoard
                     ' row of 0 or less and are drawn at a negative Y, outside the bitmap.
                     CardRow = CInt(Me.colRows(CStr(Scene.ViewPointID()))) - TopRow + 1
                 Else
-                    CardRow = 1
+                    CardRow = 1 - TopRow + 1
                 End If
                 X = (ColCount - 1) * Me.ColWidth + Me.ColGap + Me.LeftMargin
                 Y = (CardRow - 1) * Me.RowHeight + Me.RowGap + Me.TopMargin
                 DrawCard(G, CInt(X), CInt(Y), Scene)
             Next
+            VBPen.Dispose()
         Catch ex As Exception
             cLog.AddAction(ex, Reflection.MethodBase.GetCurrentMethod)
         End Try
@@ -317,6 +323,9 @@ Friend Class frmStoryBoard
             ' The offset of 1 keeps the text bitmap inside the 1 px frame.
             G.DrawImage(bmp, X + 1, Y + 1)
             g2.Dispose()
+            bmp.Dispose()
+            CardFormat.Dispose()
+            If CardPen IsNot Pens.Black Then CardPen.Dispose()
         Catch ex As Exception
             cLog.AddAction(ex, Reflection.MethodBase.GetCurrentMethod)
         End Try
@@ -387,7 +396,7 @@ Friend Class frmStoryBoard
     Private Sub CharacterEvent(ByVal Update As IProjectUpdate)
         With Update
             Select Case .DidWhat
-                Case eDidWhat.Saved
+                Case eDidWhat.Saved, eDidWhat.Deleted
                     SavedChar(Update.ID)
                 Case eDidWhat.AddedNew, eDidWhat.DataChanged
                     UpdatedChar(Update.ID)
@@ -605,9 +614,12 @@ Friend Class frmStoryBoard
                 Dim cBitmap As Bitmap = New Bitmap(CardWidth + 4, CardHeight + 4)
                 Dim g As Graphics = Graphics.FromImage(cBitmap)
                 DrawCard(g, 0, 0, cProject.SceneByID(DraggingID))
-                Dim Cr As New Cursor(cBitmap.GetHicon)
+                DragIcon = cBitmap.GetHicon
+                Dim Cr As New Cursor(DragIcon)
+                DragCursor = Cr
                 picStoryBoard.Cursor = Cr
                 g.Dispose()
+                cBitmap.Dispose()
 
                 ' The shaded area drawn over the card's old slot marks where the drag started,
                 ' until the next redraw.
@@ -728,6 +740,11 @@ Friend Class frmStoryBoard
             If Not DraggingCard Then Exit Sub
             DraggingCard = False
             picStoryBoard.Cursor = Cursors.Default
+            If DragCursor IsNot Nothing Then DragCursor.Dispose()
+            DragCursor = Nothing
+            ' Only Windows has user32; elsewhere the call cannot be found and would end the drop.
+            If DragIcon <> IntPtr.Zero AndAlso Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(DragIcon)
+            DragIcon = IntPtr.Zero
             Dim NewRow As Int32 = MouseRow + TopRow - 1
             Dim NewCol As Int32 = MouseCol + LeftCol - 1
             ' NewRow and NewCol come from the last MouseMove, not from this event's coordinates. A
@@ -757,13 +774,14 @@ Friend Class frmStoryBoard
             Else
                 ChID = cScene.BelongsToChID
                 NewChID = cProject.SceneByID(TargetPositionSceneID).BelongsToChID
-                ' The insert index is read before the dragged scene is removed. The dragged scene
-                ' goes in before the scene it was dropped on.
+                ' The insert index is checked before the dragged scene is removed and read again
+                ' after it. The dragged scene goes in before the scene it was dropped on.
                 Dim Index As Int32 = cProject.ChapterByID(NewChID).SceneIndex(TargetPositionSceneID)
                 ' An index of 0 or less means the target scene was not found in its own chapter,
                 ' so nothing is moved.
                 If Index > 0 Then
                     modChapterScenes.RemoveSceneFromChapterSKIPTRASH(cProject, ChID, DraggingID)
+                    Index = cProject.ChapterByID(NewChID).SceneIndex(TargetPositionSceneID)
                     cScene.BelongsToChID = NewChID
                     modChapterScenes.InsertSceneIDBeforeIndex(cProject, NewChID, DraggingID, Index)
                     ' When a scene changes chapter, both chapters raise a save event, and the new

@@ -117,7 +117,7 @@ Public Class frmWordLog
         Dim intPreviousWordCount As Integer = 0
         Dim intPreviousPCount As Integer = 0
         ' Tab-separated so a paste into a spreadsheet fills separate columns.
-        strText.AppendLine("Date" & Chr(9) & "Progressive" & Chr(9) & "Count" & Chr(9) & "With Unused" & Chr(9) & "With Unused")
+        strText.AppendLine("Date" & Chr(9) & "Progressive" & Chr(9) & "Count" & Chr(9) & "With Unused" & Chr(9) & "Daily")
 
         For Each wordlog As LibYW7.clsWordLog In cProjectLocal.WordLogs
             strText.Append(Format(wordlog.LogDate, "yyyy-MM-dd") & Chr(9))

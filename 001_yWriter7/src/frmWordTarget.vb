@@ -165,7 +165,7 @@ Friend Class frmWordTarget
             ProgressBar1.Minimum = 0
             ProgressBar1.Maximum = iTarget
 
-            ProgressBar1.Value = iWordsAlreadyWritten
+            ProgressBar1.Value = Math.Max(ProgressBar1.Minimum, Math.Min(ProgressBar1.Maximum, iWordsAlreadyWritten))
 
             ' and the balance line
             lblStatus.Text = "You need to write " & (iTarget - iWordsAlreadyWritten).ToString & " more words"

@@ -109,7 +109,7 @@ Public Class frmYWColours
     End Sub
 
     Private Sub cmdSelectColour_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSelectColour.Click
-        Dim dlg As New ColorDialog
+        Using dlg As New ColorDialog
 
         Dim What As ThemeItem = cTheme.colColours.ByKey(CurrentThemeItem.Name) 'Pull the object directly
         dlg.Color = What.Color
@@ -130,6 +130,7 @@ Public Class frmYWColours
             ' untouched.
             What.Color = Object_Colour
         End If
+        End Using
     End Sub
 
     Private Sub lblWhat_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblWhat.Click
@@ -167,13 +168,13 @@ Public Class frmYWColours
             Try
                 ' Reset writes the defaults to THEMEFILE at once, without waiting for OK.
                 cTheme.SetToDefault()
-                cTheme.SaveTheme(THEMEFILE)
 
                 ' ApplyTheme lets the owner restyle itself, and SetTheme restyles this form.
                 RaiseEvent ApplyTheme()
                 cTheme.SetTheme(Me)
+                cTheme.SaveTheme(THEMEFILE)
             Catch ex As Exception
-                'We don't care
+                MsgBox(ex.Message)
             End Try
         End If
     End Sub

@@ -69,8 +69,9 @@ Public Module EditorBackups
                     strFile &= "] " & sNow & " " & strTitle & ".rtf"
                     ' If the write fails, it is retried once without the title in the file name.
                     If cFile.WriteAsciiForced(strFile, strRTF) = False Then
+                        If strTitle = "" Then Return False
                         strFile = CompatStd.Replace(strFile, " " & strTitle, "")
-                        cFile.WriteAsciiForced(strFile, strRTF)
+                        If cFile.WriteAsciiForced(strFile, strRTF) = False Then Return False
                     End If
                     MakeBackup = True
                     FirstBackup = False
@@ -80,8 +81,9 @@ Public Module EditorBackups
                 ' Non-sequential mode reuses one name per scene, so each save overwrites the last.
                 strFile = IO.Path.Combine(strFolder, sSCID & " " & strTitle & ".rtf")
                 If cFile.WriteAsciiForced(strFile, strRTF) = False Then
+                    If strTitle = "" Then Return False
                     strFile = CompatStd.Replace(strFile, " " & strTitle, "")
-                    cFile.WriteAsciiForced(strFile, strRTF)
+                    If cFile.WriteAsciiForced(strFile, strRTF) = False Then Return False
                 End If
                 MakeBackup = True
             End If

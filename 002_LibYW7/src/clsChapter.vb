@@ -298,7 +298,8 @@ Public Class clsChapter
 
     ''' <summary>
     ''' Clears first, so nothing from earlier content survives. Gives False, leaving the chapter
-    ''' cleared, when the base data does not parse or any error occurs.
+    ''' cleared, when the base data does not parse. An error partway is logged and gives False,
+    ''' keeping what was read before it, since the caller adds the chapter either way.
     ''' </summary>
     Public Function CreateFromXML(ByVal XMLData As String) As Boolean
 
@@ -349,6 +350,7 @@ Public Class clsChapter
             End If
 
         Catch ex As Exception
+            cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod())
         End Try
 
     End Function

@@ -147,6 +147,11 @@ Public Class clsChapters
 
         Try
 
+            For Each Chapter As clsChapter In colObjects
+                RemoveHandler Chapter.Saved, AddressOf Handle_Saved
+                RemoveHandler Chapter.DidSomething, AddressOf Handle_DidSomething
+            Next
+
             Clear()
             Return UpdateFromXML(XMLData)
 

@@ -125,8 +125,6 @@ Public Class clsExportToDocX
                                 sbAll.AppendLine("[l]")
                                 sbAll.AppendLine("[i]" & sc.Title & "[/i]")
                                 sbAll.AppendLine("")
-                                sbAll.AppendLine("[b]Desc:[/b] " & sc.DescText.TrimEnd(vbCrLf.ToCharArray) & vbCrLf)
-                                sbAll.AppendLine("")
                                 If sc.Notes.Trim.Length > 0 Then
                                     sbAll.AppendLine("[b]Notes:[/b] [i]" & sc.Notes.TrimEnd(vbCrLf.ToCharArray) & "[/i]")
                                     sbAll.AppendLine("")
@@ -154,11 +152,16 @@ Public Class clsExportToDocX
                                 sbAll.Append(strParsed)
                             End If
                         End If
-                        ' A divider goes before the next scene only if that scene passes the
-                        ' filters and does not join onto this one. Nothing follows the last scene.
-                        If intScene < ch.SceneCount AndAlso intScene < ch.SceneCount Then
+                        ' A divider follows a written scene only if a later scene of the chapter
+                        ' is written and does not join onto this one. Nothing follows the last scene.
+                        If intScene < ch.SceneCount AndAlso PassesExportFilters(sc, cOpt.ByChapter) Then
                             scNext = cProject.SceneByChIDAndIndex(ch.ID, intScene + 1)
-                            If Not scNext.Unused And PassesExportFilters(scNext, cOpt.ByChapter) Then
+                            Dim intNext As Integer = intScene + 1
+                            Do While intNext < ch.SceneCount AndAlso Not ((SaveUnused OrElse Not scNext.Unused) AndAlso PassesExportFilters(scNext, cOpt.ByChapter))
+                                intNext += 1
+                                scNext = cProject.SceneByChIDAndIndex(ch.ID, intNext)
+                            Loop
+                            If (SaveUnused OrElse Not scNext.Unused) AndAlso PassesExportFilters(scNext, cOpt.ByChapter) Then
                                 If scNext.AppendToPrevious = False Then
                                     sbAll.AppendLine()
                                     sbAll.AppendLine(strBreak)
@@ -172,7 +175,7 @@ Public Class clsExportToDocX
             ' Single-file mode separates chapters with [PB]. By-chapter mode writes each non-empty
             ' buffer to its own file and clears it for the next chapter.
             If cOpt.ByChapter = False Then
-                sbAll.AppendLine("[PB]")
+                If ch.RegularChapter Or SaveUnused Then sbAll.AppendLine("[PB]")
             Else
                 If sbAll.Length > 0 Then
                     ' The file name comes from the cleaned title, so two chapters whose titles

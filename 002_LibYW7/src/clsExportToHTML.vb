@@ -120,8 +120,8 @@ Public Class clsExportToHTML
                                     End If
                                     ' Removes markup meant only for TeX, EPUB and MOBI targets.
                                     strHTML = cXML.StripBetweenTagsF(strHTML, "&lt;TEX ", " /TEX&gt;")
-                                    strHTML = cXML.StripBetweenTagsF(strHTML, "&lt;epub", "/epub&lt;")
-                                    strHTML = cXML.StripBetweenTagsF(strHTML, "&lt;mobi", "/mobi&lt;")
+                                    strHTML = cXML.StripBetweenTagsF(strHTML, "&lt;epub", "/epub&gt;")
+                                    strHTML = cXML.StripBetweenTagsF(strHTML, "&lt;mobi", "/mobi&gt;")
                                     strHTML = cXML.StripBetweenTagsF(strHTML, "[epub_", "]")
                                     strHTML = cXML.StripBetweenTagsF(strHTML, "[mobi_", "]")
                                     If Not cOpt.SaveComments Then strHTML = cXML.StripBetweenTagsF(strHTML, "/*", "*/")
@@ -140,11 +140,16 @@ Public Class clsExportToHTML
                                     End If
                                     s.AppendLine(strHTML)
                                     s.AppendLine("")
-                                    ' A divider follows a scene only when the next scene passes
-                                    ' the same export test. A skipped next scene therefore leaves
-                                    ' no divider, even before a later exported scene.
+                                    ' A divider follows a scene only when a later scene of the
+                                    ' chapter passes the same export test. Skipped scenes between
+                                    ' them are passed over.
                                     If i < myCh.SceneCount Then
                                         myNextScene = cProject.SceneByID(myCh(i + 1))
+                                        Dim NextIndex As Integer = i + 1
+                                        Do While NextIndex < myCh.SceneCount AndAlso Not ((myNextScene.Unused = False Or cOpt.WithUnused = True) AndAlso (myNextScene.ExportCondSpecific = False Or myNextScene.ExportWhenHTML = True))
+                                            NextIndex += 1
+                                            myNextScene = cProject.SceneByID(myCh(NextIndex))
+                                        Loop
                                         If (myNextScene.Unused = False Or cOpt.WithUnused = True) AndAlso (myNextScene.ExportCondSpecific = False Or myNextScene.ExportWhenHTML = True) Then
                                             s.AppendLine(strSceneDivider)
                                             s.AppendLine("")

@@ -88,8 +88,8 @@ Public Class clsExportToLaTeX
             Next
 
             If cProject.LatexSuppressAuthorAndTitle = False Then
-                Text.AppendLine("\author{" & cProject.AuthorName & "}")
-                Text.AppendLine("\title{" & cProject.Title & "}")
+                Text.AppendLine("\author{" & EscapeLatexText(cProject.AuthorName) & "}")
+                Text.AppendLine("\title{" & EscapeLatexText(cProject.Title) & "}")
             End If
 
             Text.AppendLine("\begin{document}")
@@ -104,9 +104,10 @@ Public Class clsExportToLaTeX
             Dim BackmatterStarted As Boolean = False
 
             For Each cCh As clsChapter In cProject.Chapters
-                ' With no end-of-front-matter chapter, page-number suppression for front matter
-                ' never applies.
-                If cProject.EndFrontMatterChID <= 0 Then _
+                ' With no end-of-front-matter chapter, or one whose ID is not used, page-number
+                ' suppression for front matter never applies.
+                If cProject.EndFrontMatterChID <= 0 Or _
+                    cProject.Chapters.IDUsed(cProject.EndFrontMatterChID) = False Then _
                     BeforeEndFrontmatter = False
 
                 If cCh.ID = cProject.EndFrontMatterChID Then _
@@ -148,14 +149,14 @@ Public Class clsExportToLaTeX
                                     Else
                                         If cCh.UseLatexChapterTitle Then
                                             Dim LatexChtitle As String = cCh.LatexChapterTitle
-                                            LatexChtitle = Replace(LatexChtitle, "[Title]", cCh.Title)
+                                            LatexChtitle = Replace(LatexChtitle, "[Title]", EscapeLatexText(cCh.Title))
                                             LatexChtitle = cText.ReplaceAlternatingMarkers(LatexChtitle, _
                                                 ascii_DblQuote, Chr(96) & Chr(96), _
                                                 Chr(39) & Chr(39))
                                             Text.AppendLine("\chapter{" & LatexChtitle & "}")
                                         Else
                                             Dim ChTitle As String = cCh.Title
-                                            ChTitle = cText.ReplaceAlternatingMarkers(cCh.Title, _
+                                            ChTitle = cText.ReplaceAlternatingMarkers(EscapeLatexText(cCh.Title), _
                                                 ascii_DblQuote, Chr(96) & Chr(96), _
                                                 Chr(39) & Chr(39))
                                             Text.AppendLine("\chapter{" & ChTitle & "}")
@@ -244,9 +245,10 @@ Public Class clsExportToLaTeX
                                                     End If
                                                     ' Splitting on LF leaves the CR on each paragraph,
                                                     ' so the marker test includes vbCr. Marked lines
-                                                    ' come from inline TeX and must not get "\par".
+                                                    ' come from inline TeX and must not get "\par";
+                                                    ' the marker goes with its CR.
                                                     If Parag.EndsWith(EOLMarker & vbCr) Then
-                                                        Text.AppendLine(Replace(Parag, EOLMarker, ""))
+                                                        Text.AppendLine(Replace(Parag, EOLMarker & vbCr, ""))
                                                     Else
                                                         Text.AppendLine(Parag & "\par")
                                                     End If
@@ -417,6 +419,13 @@ Public Class clsExportToLaTeX
             "\subsection*{}" & _
             "\begin{center}" & cSceneSeparator & "\end{center}"
         Return strSceneSepLatex
+    End Function
+    Private Function EscapeLatexText(ByVal Value As String) As String
+        For Each c As Char In "&%#_"
+            Value = Replace(Value, CStr(c), "\" & c)
+            Value = Replace(Value, "\\" & c, "\" & c)
+        Next
+        Return Value
     End Function
     Private Function MarkupToLatex(ByVal Markup As String) As String
         If String.IsNullOrEmpty(CStr(Markup.Length)) Then Return ""
@@ -650,7 +659,7 @@ Public Class clsExportToLaTeX
                     ' Each line of inline TeX ends in EOLMarker plus CRLF. Export later splits on
                     ' LF, sees the marker before the trailing CR and writes the line without
                     ' "\par".
-                    cTex = Replace(cTex, vbLf, EOLMarker & vbCrLf)
+                    cTex = Replace(Replace(cTex, vbCrLf, vbLf), vbLf, EOLMarker & vbCrLf)
                     colTex.Add(cTex)
 
                     ' The placeholder holds only letters, digits, "<", "!" and ">", none of which

@@ -138,11 +138,16 @@ Public Class clsExportToRTFNew
                         End If
 
                         'determine whether or not to add the scene separator
-                        If SceneIndex < ParentChapter.SceneCount Then
-                            'check if the next scene is exported or not. If it is, and if it is not appended to the current one, then add the scene divider
+                        If SceneIndex < ParentChapter.SceneCount And PassesExportFilters(ParentScene, cOpt.ByChapter) = True Then
+                            'check whether a later scene is exported. If one is, and if it is not appended to the current one, then add the scene divider
                             ' otherwise, do not add it.
                             NextScene = cProject.SceneByChIDAndIndex(ParentChapter.ID, SceneIndex + 1)
-                            If NextScene.Unused = False And PassesExportFilters(NextScene, cOpt.ByChapter) = True Then
+                            Dim NextIndex As Integer = SceneIndex + 1
+                            Do While NextIndex < ParentChapter.SceneCount AndAlso Not ((SaveUnused Or NextScene.Unused = False) And PassesExportFilters(NextScene, cOpt.ByChapter) = True)
+                                NextIndex += 1
+                                NextScene = cProject.SceneByChIDAndIndex(ParentChapter.ID, NextIndex)
+                            Loop
+                            If (SaveUnused Or NextScene.Unused = False) And PassesExportFilters(NextScene, cOpt.ByChapter) = True Then
                                 'Exporting a next scene and if this next scene is not appended to the current, then we add the scene separator now
 
                                 If NextScene.AppendToPrevious = False Then
@@ -157,9 +162,9 @@ Public Class clsExportToRTFNew
                     End If
                 Next
             End If
-            ' This sits outside the chapter check, so in whole-file mode every picked chapter adds
-            ' a page break, even one skipped above.
-            If cOpt.ByChapter = False Then sContent.AppendLine("[pb]")
+            ' In whole-file mode every chapter written above ends with a page break; a skipped
+            ' chapter adds none.
+            If cOpt.ByChapter = False And (ParentChapter.RegularChapter Or SaveUnused) Then sContent.AppendLine("[pb]")
             If cOpt.ByChapter = True Then
                 ' A chapter that was included always has text here, because of the blank lines. A
                 ' skipped chapter leaves the buffer empty, since the buffer is cleared after every

@@ -141,6 +141,9 @@ Public Class clsImportWorkInProgress
                             If beginning > 10 Then
                                 beginning = 10
                             End If
+                            If beginning > strContent.Length Then
+                                beginning = strContent.Length
+                            End If
                             Dim ending As String = strContent.Substring(strContent.Length - beginning)
                             Dim dne As String = ending
                             dne = System.Text.RegularExpressions.Regex.Replace(dne, "\[[a-z]+[0-9]?\]", "")

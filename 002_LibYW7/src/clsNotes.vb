@@ -75,7 +75,11 @@ Public Class clsNotes
 			For i = 0 To Data.Length - 1
 				If Instr(1, Data(i), "<PROJECTNOTE>", CompareMethod.Text) > 0 Then
 					Dim note As New clsNote
-					note.CreateFromXML(Data(i))
+					If Not note.CreateFromXML(Data(i)) Then
+						okay = False
+						cLog.AddAction("Unable to read note " & i & " from project data.")
+						Continue For
+					End If
 					' A SortOrder of 0 is replaced by the note's position plus one, so Data(2)
 					' gets 3.
 					If note.SortOrder = 0 Then

@@ -189,8 +189,8 @@ Public Class clsParseScene
 
         '  strips all formatting tags, not text content
 
-        strMarkup = Regex.Replace(strMarkup, "\[?/h[0-9]\]", "")
-        strMarkup = Regex.Replace(strMarkup, "\[?/[i|b|u|s|c|l|r][0-9]\]", "")
+        strMarkup = Regex.Replace(strMarkup, "\[/?h[0-9]\]", "")
+        strMarkup = Regex.Replace(strMarkup, "\[/?[ibusclr][0-9]?\]", "")
 
         Return strMarkup
     End Function
@@ -338,7 +338,7 @@ Public Class clsParseScene
                     If cFile.FileExists(fPath) Then ToAdd = fPath
                 End If
 
-            ElseIf Not ToAdd.Contains(":\") Or Not ToAdd.StartsWith("/") Then
+            ElseIf Not ToAdd.Contains(":\") AndAlso Not ToAdd.StartsWith("/") Then
                 Dim tmpfile As String = cFile.ConvertSlashes(ToAdd)
                 tmpfile = System.IO.Path.Combine(ProjectPath, tmpfile)
                 If cFile.FileExists(tmpfile) Then
@@ -349,7 +349,7 @@ Public Class clsParseScene
                     If cFile.FileExists(tmpfile) Then ToAdd = tmpfile
                 End If
 
-            ElseIf SEPCHAR = "/" Then
+            ElseIf SEPCHAR = "/" AndAlso ToAdd.Contains(":\") Then
                 cLog.AddAction("Include file path seems to be Windows-specific, cannot convert to unix-style path", System.Reflection.MethodInfo.GetCurrentMethod)
             End If
 

@@ -158,7 +158,7 @@ Public Class clsPreserveHTM
 
         Markup = RestoreHTML(Markup)
 
-        Markup = Replace(Markup, "*lt;TEX*gt;", "<TEX>", 1, 1, CompareMethod.Binary)
+        Markup = Replace(Markup, "*lt;TEX*gt;", "<TEX>", 1, -1, CompareMethod.Binary)
 
         Markup = Replace(Markup, "*lt;HTML*gt;", "<html>", 1, -1, CompareMethod.Text)
 

@@ -64,6 +64,7 @@ Public Class clsPrintChapter
 
     Private Sub LocalPrintChapter(Report As clsReport, ChID As Integer, cOpts As clsPickOpts)
         'This adds a chapter to the
+        Dim TableOpen As Boolean = False
         Try
             Dim cChap = cProject.ChapterByID(ChID)
 
@@ -75,6 +76,7 @@ Public Class clsPrintChapter
             Report.OpenTable()
             Report.OpenRow()
             Report.OpenCell("")
+            TableOpen = True
 
             'Now the scenes
             Dim First As Boolean
@@ -119,9 +121,15 @@ Public Class clsPrintChapter
             Next
             Report.CloseCell()
             Report.CloseRow()
+            TableOpen = False
             Report.CloseTable()
         Catch ex As Exception
             cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod())
+            If TableOpen Then
+                Report.CloseCell()
+                Report.CloseRow()
+                Report.CloseTable()
+            End If
         End Try
 
     End Sub

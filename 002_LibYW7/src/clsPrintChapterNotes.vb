@@ -73,6 +73,7 @@ Public Class clsPrintChapterNotes
 
             Exit Sub
         Catch ex As Exception
+            Compat.cSubs.NormalMouse()
             Throw ex
         End Try
 #Enable Warning BC42105 ' Function doesn't return a value on all code paths.

@@ -82,6 +82,7 @@ Public Class clsPrintCharList
             RaiseEvent PrintProgress("Printing Complete")
             Compat.cSubs.NormalMouse()
         Catch ex As Exception
+            Compat.cSubs.NormalMouse()
             Throw ex
         End Try
     End Sub

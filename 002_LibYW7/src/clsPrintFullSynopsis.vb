@@ -97,14 +97,14 @@ Public Class clsPrintFullSynopsis : Implements IReport
                                     cVP = cProject.CharByID(cScene.ViewPointID)
                                     ' The heading is written only before the first passing scene,
                                     ' so a chapter whose scenes are all filtered out has no
-                                    ' heading. Chapters are compared by title, so consecutive
-                                    ' chapters with equal titles share one heading.
-                                    If currentChapter <> cChapter.Title Then ' New chapter
+                                    ' heading. Chapters are compared by ID, so consecutive
+                                    ' chapters with equal titles each get a heading.
+                                    If currentChapter <> CStr(cChapter.ID) Then ' New chapter
                                         cReport.OpenRow("")
                                         cReport.AddCell(cChapter.ShortTitle, "")
                                         cReport.AddCell(ChapterWordcount(cProject, cChapter.ID, False) & " words<br />" & cChapter.Notes, "")
                                         cReport.AddCell("", "")
-                                        currentChapter = cChapter.Title
+                                        currentChapter = CStr(cChapter.ID)
                                         cReport.CloseRow()
                                     End If
 
@@ -149,6 +149,7 @@ Public Class clsPrintFullSynopsis : Implements IReport
             Compat.cSubs.NormalMouse()
 
         Catch ex As Exception
+            Compat.cSubs.NormalMouse()
             Throw ex
         End Try
 

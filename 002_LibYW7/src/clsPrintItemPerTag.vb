@@ -74,10 +74,10 @@ Public Class clsPrintItemPerTag : Implements IReport
 
             RaiseEvent PrintProgress("Printing Complete")
 
-            Compat.cSubs.NormalMouse()
-
         Catch ex As Exception
             Throw ex
+        Finally
+            Compat.cSubs.NormalMouse()
         End Try
     End Sub
 End Class

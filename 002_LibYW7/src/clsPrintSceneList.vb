@@ -35,6 +35,7 @@ Public Property ReportName As String = "yWriter Report" Implements IReport.Repor
         If cProject.ChapterCount = 0 Then Exit Sub
 
         cSubs.BusyMouse()
+        Try
         Dim cChapter As clsChapter
         Dim sChapterTitle As String
         Dim cScene As clsScene
@@ -112,8 +113,6 @@ Public Property ReportName As String = "yWriter Report" Implements IReport.Repor
                 End With 'filteredScenes
             End If 'cChapter.Unused = False
         Next 'I
-        cReport.CloseCell()
-        cReport.CloseRow()
         cReport.CloseTable()
         cReport.AddFooter(App.Title)
         If bBreakCell Then
@@ -122,7 +121,9 @@ Public Property ReportName As String = "yWriter Report" Implements IReport.Repor
         Else
             Throw New Exception("There are no scenes to print")
         End If
-        cSubs.NormalMouse()
+        Finally
+            cSubs.NormalMouse()
+        End Try
     End Sub
 #End Region
 End Class

@@ -97,14 +97,13 @@ Public Property ReportName As String = "yWriter Report" Implements IReport.Repor
                 Next 'J
             End If 'cChapter.Unused = False
         Next 'I
-        cReport.CloseCell()
-        cReport.CloseRow()
         cReport.CloseTable()
         cReport.AddFooter(App.Title)
         If bBreakCell Then
             cReport.CreateAndShow(sReportFilename)
             RaiseEvent PrintProgress("Printing Complete")
         Else
+            cSubs.NormalMouse()
             Throw New Exception("There are no scene notes to print")
         End If
         cSubs.NormalMouse()

@@ -81,8 +81,10 @@ Public Property ReportName As String = "yWriter Report" Implements IReport.Repor
             RaiseEvent PrintProgress("Printing Complete")
             cSubs.NormalMouse()
         Catch ex As Exception
-            ' Failures are logged, not passed to the caller, and PrintProgress is not raised.
+            ' Failures are logged and passed to the caller, and PrintProgress is not raised.
             cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod())
+            cSubs.NormalMouse()
+            Throw
         End Try
     End Sub
 End Class

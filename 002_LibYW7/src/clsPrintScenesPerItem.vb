@@ -77,8 +77,10 @@ Public Property ReportName As String = "yWriter Report" Implements IReport.Repor
             RaiseEvent PrintProgress("Printing Complete")
             cSubs.NormalMouse()
         Catch ex As Exception
-            ' Failures are logged here and never reach the caller, and no PrintProgress is raised.
+            ' Failures are logged here and passed to the caller, and PrintProgress is not raised.
             cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod())
+            cSubs.NormalMouse()
+            Throw
         End Try
     End Sub
 #End Region

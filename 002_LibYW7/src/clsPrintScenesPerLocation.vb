@@ -77,9 +77,10 @@ Public Property ReportName As String = "yWriter Report" Implements IReport.Repor
             RaiseEvent PrintProgress("Printing Complete")
             cSubs.NormalMouse()
         Catch ex As Exception
-            ' Errors are only logged, so the caller sees neither an exception nor a PrintProgress
-            ' message.
+            ' Errors are logged and passed to the caller, and PrintProgress is not raised.
             cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod())
+            cSubs.NormalMouse()
+            Throw
         End Try
     End Sub
 

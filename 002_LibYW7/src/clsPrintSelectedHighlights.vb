@@ -68,6 +68,10 @@ Public Class clsPrintSelectedHighlights : Implements IReport
 
                 cChapter = cProject.Chapters.ChapterByID(strChID)
 
+                If cOpts.WithUnused = False And cChapter.Unused = True Then
+                    Continue For
+                End If
+
                 '-- No scenes yet, put a filler row
                 If cChapter.SceneCount = 0 Then
                     ' Filler row for an empty chapter. The scene loop below then runs zero times.
@@ -95,15 +99,15 @@ Public Class clsPrintSelectedHighlights : Implements IReport
 
                                 r.OpenRow("")
 
-                                ' Chapters are tracked by title. The chapter cell is blanked for
+                                ' Chapters are tracked by ID. The chapter cell is blanked for
                                 ' every scene after the first shown one.
-                                If currentChapter = cChapter.Title Then
+                                If currentChapter = CStr(cChapter.ID) Then
                                     '-- chapter repeats, blank out
                                     r.AddCell("&nbsp;", "")
                                 Else
                                     '-- Show chapter title
                                     r.AddGreyCell(cChapter.Title, "")
-                                    currentChapter = cChapter.Title
+                                    currentChapter = CStr(cChapter.ID)
                                 End If
 
                                 ' i counts skipped scenes too, so scene numbers can have gaps.
@@ -164,6 +168,7 @@ Public Class clsPrintSelectedHighlights : Implements IReport
         Catch ex As Exception
             ' The failure is logged with the method before being rethrown.
             cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod())
+            Compat.cSubs.NormalMouse()
             Throw ex
         End Try
     End Sub

@@ -146,9 +146,10 @@ Public Class clsPrintSummary
 
             RaiseEvent PrintProgress("Printing Complete")
         Catch ex As Exception
-            ' Errors are logged and not rethrown, so the caller gets neither an exception nor
-            ' "Printing Complete".
+            ' Errors are logged, the cursor is restored and the error is passed to the caller.
+            NormalMouse()
             cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod)
+            Throw
         End Try
     End Sub
 

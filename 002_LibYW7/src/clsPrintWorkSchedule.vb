@@ -102,13 +102,16 @@ Public Class clsPrintWorkSchedule
             Next
 
             Dim strInfo As String = "To complete at each level: "
+            ' Follows the running start date that the listing loop uses for each level.
+            Dim dteRunStart As Date = dteStart
 
             ' These arrays count scenes, not words. Example: 10 scenes over 4 days gives 2 per day
             ' with a remainder of 2.
             For intCount As Integer = 1 To 5
                 Dim intDaysTo As Integer
 
-                intDaysTo = NumberDaysLeft(cProject, intCount, dteStart)
+                intDaysTo = NumberDaysLeft(cProject, intCount, dteRunStart)
+                If intCount >= intFromStatus AndAlso cProject.CompletionDate(intCount) >= dteRunStart Then dteRunStart = cProject.CompletionDate(intCount)
 
                 intExtraWordCount(intCount) = 0
                 ' Zero days left puts every scene on one day. When there are more days than
@@ -237,7 +240,9 @@ Public Class clsPrintWorkSchedule
 
 
         Catch ex As Exception
+            NormalMouse()
             cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod)
+            Throw
         End Try
     End Sub
 

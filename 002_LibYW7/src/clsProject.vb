@@ -1350,7 +1350,7 @@ Public Class clsProject
                 SaveProject = False
                 mvarSaving = False
             End Try
-            SaveTokens.Clear()
+            If SaveProject Then SaveTokens.Clear()
             SaveTimer.Start()
             Try
                 cLog.WriteActionsToLog()
@@ -2103,7 +2103,7 @@ Public Class clsProject
                 ScID = AddNewScene(ChID)
                 If ScID > -1 Then
                     SceneByID(ScID).Title = "New Scene " & n
-                    If AddSceneToChapter(Me, cChapter, ScID) Then
+                    If cChapter.ContainsSceneID(ScID) Then
                         RaiseSaved(eRecord.eScene, ScID)
                     End If
                 End If
@@ -2434,7 +2434,11 @@ Public Class clsProject
     Public Function NextSceneWithSameViewpoint(ByVal ScID As Integer) As Integer
         Dim ChID As Integer = Me.ChapterIndex(SceneByID(ScID).BelongsToChID)
         Dim cChap As clsChapter
-        Dim SCIDX As Integer = ChapterByIndex(ChID).SceneIndex(ScID) + 1
+        Dim SCIDX As Integer = 1
+        For Each UsedScID As Integer In ChapterByIndex(ChID).SceneIDs
+            If SceneByID(UsedScID).Unused = False Then SCIDX += 1
+            If UsedScID = ScID Then Exit For
+        Next
         Dim CurrSc As clsScene = SceneByID(ScID)
         Dim CurrSceneViewpointID As Integer = CurrSc.ViewPointID
         Dim ResultScID As Integer = -1
@@ -2461,8 +2465,11 @@ Public Class clsProject
         Dim cChap As clsChapter
         Dim CurrSc As clsScene = SceneByID(ScID)
         Dim CurrSceneViewpointID As Integer = CurrSc.ViewPointID
-        Dim SCIDX As Integer = ChapterByIndex(ChID).SceneIndex(ScID) - 1
-        If SCIDX = 0 Then SCIDX = -1
+        Dim SCIDX As Integer = 0
+        For Each UsedScID As Integer In ChapterByIndex(ChID).SceneIDs
+            If UsedScID = ScID Then Exit For
+            If SceneByID(UsedScID).Unused = False Then SCIDX += 1
+        Next
         'Find this scene in this chapter
         Dim ResultScID As Integer = -1
 

@@ -153,7 +153,7 @@ Public Class clsReport
 
 	Public Sub CloseDiv()
 		SB.AppendLine("</div>")
-		mvarDivOpenCount += 1
+		mvarDivOpenCount -= 1
 	End Sub
 
 	Public Sub OpenTable(Optional ByVal TableOptions As String = "")
@@ -237,6 +237,7 @@ Public Class clsReport
 		Call OpenCell(TDOptions)
 		SB.Append("<font color=gray>")
 		Call AddText(CellText)
+		SB.Append("</font>")
 		Call CloseCell()
 	End Sub
 

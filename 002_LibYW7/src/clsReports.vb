@@ -124,8 +124,8 @@ Public Class clsPrintOneDayWorksheet
 
             sTime = cOpts.StartTime
 
-            ' Runs at least once and ends only when the running target reaches TotalWords, so
-            ' PerHour must be above zero. With a start of 09:00, PerHour 500 and TotalWords 1800,
+            ' Runs at least once and ends when the running target reaches TotalWords, or after one
+            ' row when PerHour is not above zero. With a start of 09:00, PerHour 500 and TotalWords 1800,
             ' the rows are 10:00/500, 11:00/1000, 12:00/1500 and 13:00/2000, so the last row may
             ' pass the total.
             Do
@@ -141,7 +141,7 @@ Public Class clsPrintOneDayWorksheet
                 cReport.AddCell(CStr(d), "")
                 cReport.AddCell("", "")
                 cReport.CloseRow()
-            Loop Until d >= CInt(cOpts.TotalWords)
+            Loop Until d >= CInt(cOpts.TotalWords) Or cOpts.PerHour <= 0
 
             cReport.CloseTable()
 
@@ -243,6 +243,8 @@ Public Class clsPrintLocationList
             cSubs.NormalMouse()
         Catch ex As Exception
             Throw (ex)
+        Finally
+            cSubs.NormalMouse()
         End Try
     End Sub
 End Class
@@ -323,6 +325,8 @@ Public Class clsPrintLocPerTag
             cSubs.NormalMouse()
         Catch ex As Exception
             Throw (ex)
+        Finally
+            cSubs.NormalMouse()
         End Try
     End Sub
 
@@ -372,7 +376,7 @@ Public Class clsPrintNotes
     End Sub
 
     ''' <summary>
-    ''' Failures here are logged and not rethrown, unlike the other reports, which rethrow. IDs for
+    ''' Failures here are logged and rethrown, like the other reports. IDs for
     ''' which NoteByID returns Nothing are skipped without any message.
     ''' </summary>
     Public Sub PrintNotes(ByVal NoteIDs As clsCollection(Of Integer), _
@@ -423,6 +427,8 @@ Public Class clsPrintNotes
             cSubs.NormalMouse()
         Catch ex As Exception
             cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod)
+            cSubs.NormalMouse()
+            Throw
         End Try
     End Sub
 End Class

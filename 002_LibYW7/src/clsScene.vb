@@ -83,7 +83,7 @@ Public Class clsScene
         End Get
         Set(ByVal Value As String)
             strMarkup = Value
-            LastChangedContent = Date.Now()
+            MarkContentChanged()
             RTFNeedsSaving = True
             UpdateCount = True
         End Set
@@ -203,7 +203,7 @@ Public Class clsScene
     End Sub
     Public ReadOnly Property StartDate() As Date
         Get
-            Return New Date(0, 0, Day_Renamed, Hour_Renamed, Minute_Renamed, 0)
+            Return Date.MinValue.AddDays(Day_Renamed).AddHours(Hour_Renamed).AddMinutes(Minute_Renamed)
         End Get
     End Property
     Public Property ExportWhenRTF As Boolean
@@ -480,6 +480,11 @@ Public Class clsScene
         UpdateCount = True
         Return Wordcount
     End Function
+    Private Sub MarkContentChanged()
+        Dim dtNow As Date = Date.Now()
+        If dtNow <= LastChangedContent Then dtNow = LastChangedContent.AddTicks(1)
+        LastChangedContent = dtNow
+    End Sub
     ''' <summary>
     ''' Plain text is cached and reconverted only when the content timestamp differs from the one
     ''' recorded at the last conversion. While both timestamps still hold their defaults, the cache
@@ -545,6 +550,7 @@ Public Class clsScene
         mvarLocIDs.Clear()
         mvarItemIDs.Clear()
         mvarPlainText = ""
+        MarkContentChanged()
         mvarRTFFile = ""
         RTFNeedsSaving = False
         ExportWhen.Clear()
@@ -578,7 +584,7 @@ Public Class clsScene
                 If NewViewpointID > 0 Then
                     mvarCharIDs.Add(NewViewpointID, CStr(NewViewpointID), Nothing, Nothing)
                 End If
-            Else
+            ElseIf NewViewpointID > 0 Then
                 mvarCharIDs.Add(NewViewpointID, CStr(NewViewpointID), 1, Nothing)
             End If
             TriggerSaveEvent()
@@ -892,7 +898,7 @@ Public Class clsScene
                 ' the RTF for saving or change UpdateCount. The new timestamp makes the next
                 ' PlainText or DoCount reconvert.
                 strMarkup = cXML.ExtractCData(XMLData, "SceneContent")
-                LastChangedContent = Date.Now()
+                MarkContentChanged()
 
                 Return True
             End If
@@ -934,6 +940,7 @@ Public Class clsScene
         Try
             strData = DataAsXML(ProjectVer, ProjectPath)
             NewScene.CreateFromXML(strData, ProjectVer)
+            If ProjectVer = 5 Then NewScene.Markup = strMarkup
             NewScene.ID = 0
             NewScene.ClearRTFFilename()
             NewScene.RTFNeedsSaving = True

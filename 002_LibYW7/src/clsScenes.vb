@@ -138,6 +138,9 @@ Public Class clsScenes
       ByVal ProjectPath As String) As Boolean
 
     ' Clearing first makes the XML replace the current scenes rather than add to them.
+    For Each Scene As clsScene In colObjects
+      RemoveHandlers(Scene)
+    Next
     Clear()
     Try
       CreateFromXML = UpdateFromXML(XMLData, UsingYWVersion, ProjectPath)
@@ -249,6 +252,7 @@ Public Class clsScenes
           End If
         Catch Excep As Exception
           cLog.AddAction(Excep, System.Reflection.MethodBase.GetCurrentMethod)
+          SaveScenesRTFV5 = False
         End Try
       Next Scene
     Catch Excep As Exception

@@ -85,8 +85,10 @@ Public Class clsVars
       For Idx = 0 To sArray.Length - 1
         If Instr(1, sArray(Idx), clsVar.OpenTag, CompareMethod.Text) > 0 Then
           Var = New clsVar
-          Var.CreateFromXML(sArray(Idx))
-          If Not Added(Var) Then
+          If Not Var.CreateFromXML(sArray(Idx)) Then
+            cLog.AddAction("Unable to load variable " & Var.Title & " for project.")
+            UpdateFromXML = False
+          ElseIf Not Added(Var) Then
             cLog.AddAction("Unable to add variable " & Var.Title & " to project.")
             UpdateFromXML = False
           End If

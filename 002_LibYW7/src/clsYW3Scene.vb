@@ -148,7 +148,7 @@ Public Class clsYW3Scene
     End Property
     Public ReadOnly Property StartDate() As Date
         Get
-            StartDate = New Date(0, 0, Day, Hour, Minute, 0)
+            StartDate = Date.MinValue.AddDays(Day).AddHours(Hour).AddMinutes(Minute)
         End Get
     End Property
     Public Property Minute() As Integer

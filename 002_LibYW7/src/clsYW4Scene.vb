@@ -130,7 +130,7 @@ Public Class clsYW4Scene
 
     Public ReadOnly Property StartDate() As Date
         Get
-            StartDate = New Date(0, 0, Day_Renamed, Hour_Renamed, Minute_Renamed, 0)
+            StartDate = Date.MinValue.AddDays(Day_Renamed).AddHours(Hour_Renamed).AddMinutes(Minute_Renamed)
         End Get
     End Property
 
@@ -466,7 +466,7 @@ Public Class clsYW4Scene
 
             RTFText = cXML.ExtractBetweenTags(XMLData, "<SCENERTF>", "</SCENERTF>")
             If RTFText <> "" Then
-                RTFText = cXML.ExtractBetweenTags(XMLData, "<![CDATA[", "]]>")
+                RTFText = cXML.ExtractBetweenTags(RTFText, "<![CDATA[", "]]>")
                 ' The CDATA payload is Base64, and the decoded bytes are read as ASCII text.
                 TheseBytes = cXML.DecodeMime64String(RTFText)
                 ' Assigned through the property rather than the field, so the scene is marked as

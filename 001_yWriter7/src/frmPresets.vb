@@ -49,7 +49,13 @@ Public Class frmPresets
 
         cExp.ChIDsSemiColonSeparated = strExps
 
-        AddExport(cProject, cExp)
+        Try
+            AddExport(cProject, cExp)
+        Catch ex As Exception
+            cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod())
+            MsgBox("Unable to save the preset: " & ex.Message)
+            Exit Sub
+        End Try
 
         ' FillCombo clears the selection. Reselecting the saved name fires SelectedIndexChanged,
         ' which reloads the fields from the stored preset.

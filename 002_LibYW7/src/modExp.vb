@@ -64,7 +64,7 @@ Public Module modExp
             P.cExports.Added(cExp)
             P.QuickSave()
         Catch excp As Exception
-
+            Throw excp
         End Try
 
     End Sub

@@ -31,7 +31,9 @@ Public Module modExportOutline
             ' Write or open errors are logged in full, then replaced by a general message for the
             ' caller.
             Try
-                cFile.WriteUnicodeForced(sTextFile, sText.ToString) ' and save  
+                If Not cFile.WriteUnicodeForced(sTextFile, sText.ToString) Then ' and save  
+                    Throw New Exception("Unable to save output file")
+                End If
                 cFile.RunFile(sTextFile)
             Catch ex As Exception
                 cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod())

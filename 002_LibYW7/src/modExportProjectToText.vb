@@ -44,6 +44,7 @@ Public Module modExportProjectToText
                     sb.AppendLine("")
                     sb.AppendLine("")
 
+                    Dim blnWritten As Boolean = False
                     For i As Integer = 1 To ch.SceneCount
                         Dim lngID As Integer = ch(i)
                         Dim s As clsScene = P.SceneByID(lngID)
@@ -54,6 +55,13 @@ Public Module modExportProjectToText
                             'don't save scene
                         Else
                             If cOpt.WithUnused Or Not s.Unused Then
+                                ' The [c]* * * separator goes between two scenes written out, so none follows
+                                ' the final one and none comes before a scene left out.
+                                If blnWritten Then
+                                    sb.AppendLine("[c]* * *")
+                                    sb.AppendLine("")
+                                End If
+                                blnWritten = True
                                 If cOpt.SaveSummaries Then
                                     sb.AppendLine(s.Title)
                                     sb.AppendLine("")
@@ -68,18 +76,6 @@ Public Module modExportProjectToText
                                 End If
                                 sb.AppendLine(strText)
                                 sb.AppendLine("")
-
-                                'no separator after the final scene
-                                If i < ch.SceneCount Then
-                                    ' The [c]* * * separator is written only when another
-                                    ' scene follows in this chapter and that scene is not
-                                    ' marked unused.
-                                    If Not P.SceneByChIDAndIndex(ch.ID, i + 1).Unused Then
-                                        sb.AppendLine("[c]* * *")
-                                        sb.AppendLine("")
-                                    End If
-
-                                End If
 
                             End If 'checkbox
                         End If

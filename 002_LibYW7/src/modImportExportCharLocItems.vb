@@ -57,6 +57,7 @@ Public Module modImportExportCharLocItems
             For i As Integer = IDOrig + 1 To P.cChars.Count
                 P.RaiseAdded(eRecord.eCharacter, P.cChars.IDFromIndex(i))
             Next
+            blnOK = True
 
         Catch excp As Exception
             blnOK = False
@@ -77,6 +78,7 @@ Public Module modImportExportCharLocItems
             For i As Integer = IDOrig + 1 To P.cLocations.Count
                 P.RaiseAdded(eRecord.eLocation, P.cLocations.IDFromIndex(i))
             Next
+            blnOK = True
 
         Catch excp As Exception
             Throw excp
@@ -95,6 +97,7 @@ Public Module modImportExportCharLocItems
             For i As Integer = IDOrig + 1 To P.cItems.Count
                 P.RaiseAdded(eRecord.eItem, P.cItems.IDFromIndex(i))
             Next
+            blnOK = True
 
         Catch excp As Exception
             Throw excp

@@ -55,7 +55,7 @@ Public Module modImportOutlineToScenes
                         ' ends at whichever of "." or "!" comes first, including that character.
                         ' For example, "Bob runs! He falls." gives "Bob runs!".
                         iTerm = InStr(strLines(iIndex), ".", CompatStd.CompareMethod.Text)
-                        If InStr(strLines(iIndex), "!", CompatStd.CompareMethod.Text) < iTerm And InStr(strLines(iIndex), "!", CompatStd.CompareMethod.Text) <> 0 Then
+                        If (iTerm = 0 OrElse InStr(strLines(iIndex), "!", CompatStd.CompareMethod.Text) < iTerm) AndAlso InStr(strLines(iIndex), "!", CompatStd.CompareMethod.Text) <> 0 Then
                             iTerm = InStr(strLines(iIndex), "!", CompatStd.CompareMethod.Text)
                         End If
 

@@ -62,7 +62,7 @@ Public Class clsYW2Text
                 I = Instr(buf, SUMMARY_SEPARATOR, CompareMethod.Text)
                 ' The marker must be present and followed by at least one character. With
                 ' "ab<@@@>cd" (length 9), I = 3 and 3 + 5 = 8 < 9, so "cd" is counted.
-                If I > 0 And I + Len(SUMMARY_SEPARATOR) < Len(buf) Then
+                If I > 0 And I + Len(SUMMARY_SEPARATOR) <= Len(buf) Then
                     buf = Mid(buf, I + Len(SUMMARY_SEPARATOR))
                     TotalWordCount = cText.Wordcount(buf)
                 End If
@@ -87,7 +87,7 @@ Public Class clsYW2Text
             If TotalWordCount = 0 Then
                 Dim I As Integer
                 I = Instr(LoadedText, SUMMARY_SEPARATOR, CompareMethod.Text)
-                If I > 0 And I + Len(SUMMARY_SEPARATOR) < Len(LoadedText) Then
+                If I > 0 And I + Len(SUMMARY_SEPARATOR) <= Len(LoadedText) Then
                     LoadedText = Mid(LoadedText, I + Len(SUMMARY_SEPARATOR))
                     TotalWordCount = cText.Wordcount(LoadedText)
                 End If
@@ -147,8 +147,7 @@ Public Class clsYW2Text
             Dim I As Integer
             Dim Scene As clsYW2Scene
             I = Instr(BodyText, SCENE_SEPARATOR, CompareMethod.Text)
-            ' With no marker the loop never runs, so this single scene gets no word count and
-            ' TotalWordCount stays 0.
+            ' With no marker the loop never runs, so this single scene is counted here.
             If I = 0 Then
                 ' No scenes!
                 Scene = New clsYW2Scene
@@ -157,6 +156,10 @@ Public Class clsYW2Text
                 Scene.Content = BodyText.Trim
                 Scene.Desc = "N/A"
                 Scene.LongDesc = "N/A"
+                If CountWords Then
+                    Scene.Wordcount = cText.Wordcount(Scene.Content)
+                    TotalWordCount = TotalWordCount + Scene.Wordcount
+                End If
                 Scenes.Add(Scene, "", Nothing, Nothing)
             End If
 
@@ -170,6 +173,14 @@ Public Class clsYW2Text
 
                 ' Remove
                 BodyText = Left(BodyText, I - 1) & Mid(BodyText, I + 7)
+
+                ' Keep the following scenes aside while this scene's tags are read
+                Dim Rest As String = ""
+                Dim NextI As Integer = Instr(I, BodyText, SCENE_SEPARATOR, CompareMethod.Text)
+                If NextI > 0 Then
+                    Rest = Mid(BodyText, NextI)
+                    BodyText = Left(BodyText, NextI - 1)
+                End If
 
                 ' Find lowest position
                 Dim Col As Integer
@@ -277,7 +288,7 @@ Public Class clsYW2Text
                 PlaceHolder = Instr(BodyText, "[F1:", CompareMethod.Text)
                 If PlaceHolder > 0 Then
                     col_end = Instr(PlaceHolder, BodyText, "]", CompareMethod.Text)
-                    Scene.Field1 = Val(Mid(BodyText, PlaceHolder + 4, col_end - (Stat + 4)))
+                    Scene.Field1 = Val(Mid(BodyText, PlaceHolder + 4, col_end - (PlaceHolder + 4)))
                     BodyText = Left(BodyText, PlaceHolder - 1) & Mid(BodyText, col_end + 1)
                 Else
                     PlaceHolder = 1
@@ -289,7 +300,7 @@ Public Class clsYW2Text
                 PlaceHolder = Instr(BodyText, "[F2:", CompareMethod.Text)
                 If PlaceHolder > 0 Then
                     col_end = Instr(PlaceHolder, BodyText, "]", CompareMethod.Text)
-                    Scene.Field2 = Val(Mid(BodyText, PlaceHolder + 4, col_end - (Stat + 4)))
+                    Scene.Field2 = Val(Mid(BodyText, PlaceHolder + 4, col_end - (PlaceHolder + 4)))
                     BodyText = Left(BodyText, PlaceHolder - 1) & Mid(BodyText, col_end + 1)
                 Else
                     PlaceHolder = 1
@@ -300,7 +311,7 @@ Public Class clsYW2Text
                 PlaceHolder = Instr(BodyText, "[F3:", CompareMethod.Text)
                 If PlaceHolder > 0 Then
                     col_end = Instr(PlaceHolder, BodyText, "]", CompareMethod.Text)
-                    Scene.Field3 = Val(Mid(BodyText, PlaceHolder + 4, col_end - (Stat + 4)))
+                    Scene.Field3 = Val(Mid(BodyText, PlaceHolder + 4, col_end - (PlaceHolder + 4)))
                     BodyText = Left(BodyText, PlaceHolder - 1) & Mid(BodyText, col_end + 1)
                 Else
                     PlaceHolder = 1
@@ -311,7 +322,7 @@ Public Class clsYW2Text
                 PlaceHolder = Instr(BodyText, "[F4:", CompareMethod.Text)
                 If PlaceHolder > 0 Then
                     col_end = Instr(PlaceHolder, BodyText, "]", CompareMethod.Text)
-                    Scene.Field4 = Val(Mid(BodyText, PlaceHolder + 4, col_end - (Stat + 4)))
+                    Scene.Field4 = Val(Mid(BodyText, PlaceHolder + 4, col_end - (PlaceHolder + 4)))
                     BodyText = Left(BodyText, PlaceHolder - 1) & Mid(BodyText, col_end + 1)
                 Else
                     PlaceHolder = 1
@@ -325,7 +336,7 @@ Public Class clsYW2Text
                 PlaceHolder = Instr(BodyText, "[DAY:", CompareMethod.Text)
                 If PlaceHolder > 0 Then
                     col_end = Instr(PlaceHolder, BodyText, "]", CompareMethod.Text)
-                    Scene.Day_Renamed = Val(Mid(BodyText, PlaceHolder + 5, col_end - (Stat + 5)))
+                    Scene.Day_Renamed = Val(Mid(BodyText, PlaceHolder + 5, col_end - (PlaceHolder + 5)))
                     BodyText = Left(BodyText, PlaceHolder - 1) & Mid(BodyText, col_end + 1)
                 Else
                     PlaceHolder = 1
@@ -334,7 +345,7 @@ Public Class clsYW2Text
                 PlaceHolder = Instr(BodyText, "[HOUR:", CompareMethod.Text)
                 If PlaceHolder > 0 Then
                     col_end = Instr(PlaceHolder, BodyText, "]", CompareMethod.Text)
-                    Scene.Hour_Renamed = Val(Mid(BodyText, PlaceHolder + 6, col_end - (Stat + 6)))
+                    Scene.Hour_Renamed = Val(Mid(BodyText, PlaceHolder + 6, col_end - (PlaceHolder + 6)))
                     BodyText = Left(BodyText, PlaceHolder - 1) & Mid(BodyText, col_end + 1)
                 Else
                     PlaceHolder = 1
@@ -343,7 +354,7 @@ Public Class clsYW2Text
                 PlaceHolder = Instr(BodyText, "[MIN:", CompareMethod.Text)
                 If PlaceHolder > 0 Then
                     col_end = Instr(PlaceHolder, BodyText, "]", CompareMethod.Text)
-                    Scene.Minute_Renamed = Val(Mid(BodyText, PlaceHolder + 5, col_end - (Stat + 5)))
+                    Scene.Minute_Renamed = Val(Mid(BodyText, PlaceHolder + 5, col_end - (PlaceHolder + 5)))
                     BodyText = Left(BodyText, PlaceHolder - 1) & Mid(BodyText, col_end + 1)
                 Else
                     PlaceHolder = 1
@@ -352,7 +363,7 @@ Public Class clsYW2Text
                 PlaceHolder = Instr(BodyText, "[LDAY:", CompareMethod.Text)
                 If PlaceHolder > 0 Then
                     col_end = Instr(PlaceHolder, BodyText, "]", CompareMethod.Text)
-                    Scene.LastsDays = Val(Mid(BodyText, PlaceHolder + 6, col_end - (Stat + 6)))
+                    Scene.LastsDays = Val(Mid(BodyText, PlaceHolder + 6, col_end - (PlaceHolder + 6)))
                     BodyText = Left(BodyText, PlaceHolder - 1) & Mid(BodyText, col_end + 1)
                 Else
                     PlaceHolder = 1
@@ -361,7 +372,7 @@ Public Class clsYW2Text
                 PlaceHolder = Instr(BodyText, "[LHOUR:", CompareMethod.Text)
                 If PlaceHolder > 0 Then
                     col_end = Instr(PlaceHolder, BodyText, "]", CompareMethod.Text)
-                    Scene.LastsHours = Val(Mid(BodyText, PlaceHolder + 7, col_end - (Stat + 7)))
+                    Scene.LastsHours = Val(Mid(BodyText, PlaceHolder + 7, col_end - (PlaceHolder + 7)))
                     BodyText = Left(BodyText, PlaceHolder - 1) & Mid(BodyText, col_end + 1)
                 Else
                     PlaceHolder = 1
@@ -370,7 +381,7 @@ Public Class clsYW2Text
                 PlaceHolder = Instr(BodyText, "[LMIN:", CompareMethod.Text)
                 If PlaceHolder > 0 Then
                     col_end = Instr(PlaceHolder, BodyText, "]", CompareMethod.Text)
-                    Scene.LastsMinutes = Val(Mid(BodyText, PlaceHolder + 6, col_end - (Stat + 6)))
+                    Scene.LastsMinutes = Val(Mid(BodyText, PlaceHolder + 6, col_end - (PlaceHolder + 6)))
                     BodyText = Left(BodyText, PlaceHolder - 1) & Mid(BodyText, col_end + 1)
                 Else
                     PlaceHolder = 1
@@ -378,6 +389,7 @@ Public Class clsYW2Text
 
                 ' Content runs up to the next marker, and BodyText is cut to start at that marker
                 ' so the next pass finds it at position 1.
+                BodyText = BodyText & Rest
                 I = Instr(BodyText, SCENE_SEPARATOR, CompareMethod.Text)
                 If I = 0 Then
                     Scene.Content = BodyText.Trim

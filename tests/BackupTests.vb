@@ -328,6 +328,15 @@ Public Class BackupTests
             Assert.Contains("Sc1 Arrival.rtf", Entries(ZipFile))
             Assert.StartsWith("Gulls cried. Anna", RtfText(New SJZip.clsUnzipToString().UnzipToString(ZipFile, "Sc1 Arrival.rtf")))
 
+            ' Switching back to sequential files keeps the stored frequency.
+            modGlobals.cSettings.sSet("SequentialFrequency", 3)
+            Answering(Sub() E.EditorSettingsToolStripMenuItem.PerformClick(),
+                      Sub(S)
+                          CType(S, yWriter7.frmEditorSettings).optSequential.Checked = True
+                          CType(S, yWriter7.frmEditorSettings).cmdOK.PerformClick()
+                      End Sub)
+            Assert.Equal("3", modGlobals.cSettings.sGet("SequentialFrequency", ""))
+
             ' Sequential files, every save: a new timestamped file is added to the zip, none is left loose.
             Answering(Sub() E.EditorSettingsToolStripMenuItem.PerformClick(),
                       Sub(S)

@@ -193,6 +193,14 @@ Public Class ChapterSceneTests
             Dim Anna As Integer = CInt(F.SJLCharAll.Items(0).Key)
             Assert.True(F.cProject.SceneByID(2).CharIDs.Contains(Anna))
             Assert.True(F.cProject.SceneByID(3).CharIDs.Contains(Anna))
+
+            ' Pasted on the chapter list, the cut scene goes to the first selected chapter, not to the one shown.
+            SelectRows(F.SJLScenes, 3)
+            F.ctxCutScenes.PerformClick()
+            SelectRows(F.SJLChapters, 2, 1)
+            F.ctxPasteChapters.PerformClick()
+            Assert.Equal({1, 3}, F.cProject.ChapterByID(1).SceneIDs.Cast(Of Integer))
+            Assert.Equal({2}, F.cProject.ChapterByID(2).SceneIDs.Cast(Of Integer))
         Finally
             F.Dispose()
         End Try

@@ -425,6 +425,11 @@ Public Class EditorTests
             Assert.Equal(FormBorderStyle.Sizable, E.FormBorderStyle)
             E.CapitaliseFirstLetterOfSentenceToolStripMenuItem.PerformClick()
             E.UseRightctrlForDBCSEntryToolStripMenuItem.PerformClick()
+            ' With Right-Ctrl kept for DBCS entry, Ctrl+S still saves the scene.
+            E.txtMain.Select(0, 0)
+            E.txtMain.SelectedText = "Dawn. "
+            Raise(E, "OnKeyDown", New KeyEventArgs(Keys.Control Or Keys.S))
+            Assert.StartsWith("Dawn. Anna", F.cProject.SceneByID(1).Markup)
             E.AllowTABInEditorWindowToolStripMenuItem.PerformClick()
             Assert.True(E.txtMain.AcceptsTab)
             Assert.True(Other.CapitaliseFirstLetterOfSentenceToolStripMenuItem.Checked)

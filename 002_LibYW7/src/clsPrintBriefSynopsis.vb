@@ -130,6 +130,7 @@ Public Class clsPrintBriefSynopsis
             Exit Sub
         Catch ex As Exception
             cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod())
+            Compat.cSubs.NormalMouse()
             Throw ex
         End Try
 

@@ -75,6 +75,7 @@ Public Class clsPrintCharPerTag : Implements IReport
             Compat.cSubs.NormalMouse()
 
         Catch ex As Exception
+            Compat.cSubs.NormalMouse()
             Throw ex
         End Try
 

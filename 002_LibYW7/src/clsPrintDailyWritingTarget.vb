@@ -103,6 +103,7 @@ Public Class clsPrintDailyWritingTarget : Implements IReport
             Compat.cSubs.NormalMouse()
 
         Catch ex As Exception
+            Compat.cSubs.NormalMouse()
             Throw ex
         End Try
 

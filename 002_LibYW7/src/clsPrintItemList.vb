@@ -83,6 +83,7 @@ Public Class clsPrintItemList : Implements IReport
             Compat.cSubs.NormalMouse()
 
         Catch ex As Exception
+            Compat.cSubs.NormalMouse()
             Throw ex
         End Try
 

@@ -92,6 +92,7 @@ Public Class clsPrintScenesPerTag
 
             NormalMouse()
         Catch ex As Exception
+            NormalMouse()
             Throw ex
         End Try
     End Sub

@@ -1,3 +1,4 @@
+Imports System.Text.RegularExpressions
 Imports LibSpacejock.Globals
 
 ''' <summary>
@@ -141,6 +142,8 @@ Public Class ReportTests
 
             H = R.Run(New clsPrintSceneNotes(R.P), New clsPickOpts, True)
             Assert.Contains("Check the tide.", H) : Assert.Contains("Anna Quill", H)
+            Assert.Equal(Regex.Matches(H, "<tr").Count, Regex.Matches(H, "</tr>").Count)
+            Assert.Equal(Regex.Matches(H, "<td").Count, Regex.Matches(H, "</td>").Count)
             O = New clsPickOpts With {.ReportFile = Path.Combine(R.Folder, "none.html")}
             O.colPickedChIDs.Add(R.Ch2)
             Assert.Equal("There are no scene notes to print", Assert.Throws(Of Exception)(Sub() Call New clsPrintSceneNotes(R.P).Print(O)).Message)
@@ -159,6 +162,8 @@ Public Class ReportTests
             L.Print(O)
             H = R.Shown(O.ReportFile)
             Assert.Contains("Arrival", H) : Assert.Contains("Storm", H) : Assert.Contains("Departure", H)
+            Assert.Equal(Regex.Matches(H, "<tr").Count, Regex.Matches(H, "</tr>").Count)
+            Assert.Equal(Regex.Matches(H, "<td").Count, Regex.Matches(H, "</td>").Count)
             File.Delete(O.ReportFile)
 
             ' frmMain.22: the same with the tag picked in frmPickTags.
@@ -205,6 +210,16 @@ Public Class ReportTests
             O.colPickedHighlights.Add(0)
             H = R.Run(New clsPrintSelectedHighlights(R.P), O, True)
             Assert.Contains("Arrival", H) : Assert.Contains("Anna lands.", H)
+            Assert.Equal(Regex.Matches(H, "<font").Count, Regex.Matches(H, "</font>").Count)
+
+            ' Two chapters with the same title: each still gets its own heading.
+            R.P.ChapterByID(R.Ch2).Title = "Chapter One"
+            H = R.Run(New clsPrintFullSynopsis(R.P), Filters(), True)
+            Assert.Equal(2, Regex.Matches(H, " words<br />").Count)
+            O = New clsPickOpts
+            O.colPickedHighlights.Add(0)
+            H = R.Run(New clsPrintSelectedHighlights(R.P), O, True)
+            Assert.Equal(2, Regex.Matches(H, "<font color=gray>Chapter One").Count)
         End Using
     End Sub
 
@@ -222,6 +237,18 @@ Public Class ReportTests
             Assert.DoesNotContain("Storm", H)
             H = R.Run(New clsPrintWorkSchedule(R.P), New clsPickOpts With {.OnlyThisStatus = 0})
             Assert.Contains("into 'Done'", H) : Assert.Contains("Storm", H)
+
+            ' Draft is due a day after the start, 1st Edit (three scenes) a day later: 1st Edit
+            ' starts when Draft is due and must end on its own date, not a day past it.
+            Dim B As Date = Date.Today.AddDays(If(Now.Hour >= 22, 1, 0))
+            For I As Integer = 1 To 5
+                R.P.DeadlineStartDate(I) = B
+            Next
+            R.P.DeadlineDate(2) = B.AddDays(1) : R.P.DeadlineDate(3) = B.AddDays(2)
+            H = R.Run(New clsPrintWorkSchedule(R.P), New clsPickOpts With {.OnlyThisStatus = 0})
+            Dim Edit1 As String = Regex.Match(H, "(?s)into '1st Edit'.*into '2nd Edit'").Value
+            Assert.Contains("Complete by " & Format(B.AddDays(2), "ddd") & " " & CStr(B.AddDays(2)), Edit1)
+            Assert.DoesNotContain("Complete by " & Format(B.AddDays(3), "ddd") & " " & CStr(B.AddDays(3)), Edit1)
 
             ' The schedule ends on the end date at the target, whether its start date has passed or not.
             R.P.WordTarget = 1000
@@ -273,6 +300,13 @@ Public Class ReportTests
             Assert.Matches("(?s)Quay Street.*Arrival.*Appears in 1 scene", H)
             H = R.Run(New clsPrintScenesPerItem(R.P), New clsPickOpts)
             Assert.Matches("(?s)Brass Lantern.*Arrival.*Appears in 1 scene", H)
+
+            ' A report that cannot be written (the file name is a folder) reaches DoReport as an error.
+            For Each Rep As IReport In {New clsPrintScenesPerCharacter(R.P), New clsPrintScenesPerLocation(R.P), New clsPrintScenesPerItem(R.P), New clsPrintSummary(R.P), New clsPrintWorkSchedule(R.P), New clsPrintNotes(R.P)}
+                Dim Opts As New clsPickOpts With {.ReportFile = R.Folder}
+                Opts.colPickedChIDs.Add(R.Ch1)
+                Assert.ThrowsAny(Of Exception)(Sub() Rep.Print(Opts))
+            Next
 
             H = R.Run(New clsPrintNotes(R.P), New clsPickOpts)
             Assert.Contains("Tide tables for March.", H) : Assert.Contains("Boats are named after saints.", H)

@@ -211,6 +211,24 @@ Public Class ExportTests
         Assert.Contains("[center]*Chapter One*", T) : Assert.Contains("[center]*Chapter Two*", T)
         Assert.Contains("The boat came in at dusk.", T) : Assert.Contains("She left early with the lantern.", T)
         Assert.DoesNotContain("[b]", T) : Assert.DoesNotContain("This was cut.", T)
+        ' With unused scenes, the unused scene closing chapter one gets its divider; a scene kept out of text
+        ' exports gets none, and the scenes either side of it keep theirs.
+        O.WithUnused = True
+        Dim One As Func(Of String) = Function()
+                                        Call New clsExportToText().ExportToText(P, O)
+                                        Dim A As String = File.ReadAllText(O.ExportFilename)
+                                        Dim From As Integer = A.IndexOf("[center]*Chapter One*")
+                                        Return A.Substring(From, A.IndexOf("[center]*Chapter Two*") - From)
+                                    End Function
+        Assert.Equal(2, Text.RegularExpressions.Regex.Matches(One(), "\[c\]\* \* \*").Count)
+        P.SceneByID(X.Sc2).ExportCondSpecific = True
+        Try
+            Dim Ch1 As String = One()
+            Assert.DoesNotContain("Rain fell", Ch1)
+            Assert.Single(Text.RegularExpressions.Regex.Matches(Ch1, "\[c\]\* \* \*"))
+        Finally
+            P.SceneByID(X.Sc2).ExportCondSpecific = False
+        End Try
 
         Call New clsExportIndividualScenesToText().ExportToText(P)
         Assert.Equal("The boat came in at dusk.", File.ReadAllText(Exported("Exp_Ch" & X.Ch1 & "_Sc" & X.Sc1 & ".txt")).Trim)

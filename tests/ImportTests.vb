@@ -89,6 +89,11 @@ Public Class ImportTests
         Finally
             F.Dispose()
         End Try
+        ' A first sentence ending in ! gives the title also when the line has no . at all.
+        Dim P As New clsProject
+        P.StopAutoSaveTimer()
+        Assert.True(ImportOutlineToScenes(P, "Waves rise! Boats sink", True))
+        Assert.Equal("Waves rise!", P.Scenes.Cast(Of clsScene).Single().Title)
     End Sub
 
     ''' <summary>Two scenes by one actor, and the Charlist naming him again: each actor becomes one character.</summary>
@@ -99,7 +104,8 @@ Public Class ImportTests
         WriteLines(Yw2, "Old Two", "AUTHOR", "Two Author", """Chapter One""", "ch1.txt", """Chapter Two""", "ch2.txt")
         WriteLines(Path.Combine(Old, "ch1.txt"), "Summary of one<@@@>[SCENE][ACTOR:Bob][DESC:Arrival][LONGDESC:Bob arrives]Bob came home.",
                    "[SCENE][ACTOR:Mary][DESC:Storm]Rain fell.")
-        WriteLines(Path.Combine(Old, "ch2.txt"), "<@@@>[SCENE][ACTOR:Bob][DESC:Departure]He left.")
+        WriteLines(Path.Combine(Old, "ch2.txt"), "<@@@>[SCENE][ACTOR:Bob][DESC:Departure]He left.",
+                   "[SCENE][ACTOR:Bob][DESC:Return][F1:3][STATUS:1][DAY:4]He came back.")
         WriteLines(Path.Combine(Old, "Characters", "BOB.txt"), "FULLNAME:Robert Brown")
         WriteLines(Path.Combine(Old, "Characters", "Charlist.dat"), "Bob", "Mary", "Zed")
         Dim NewFile As String = Path.Combine(NewFolder(), "FromTwo.yw7")
@@ -116,6 +122,11 @@ Public Class ImportTests
             Assert.Equal("Summary of one", Chapter(P, "Chapter One").DescText)
             Assert.Equal(Bob.ID, SceneTitled(P, "Departure").ViewPointID)
             Assert.Equal("He left.", SceneTitled(P, "Departure").Markup)
+            ' Each scene keeps its own tags, a field tag before the status tag included.
+            Assert.Equal(0, SceneTitled(P, "Departure").Day_Renamed)
+            Assert.Equal(4, SceneTitled(P, "Return").Day_Renamed)
+            Assert.Equal(3, SceneTitled(P, "Return").Field(1))
+            Assert.Equal("He came back.", SceneTitled(P, "Return").Markup)
         Finally
             F.Dispose()
         End Try
@@ -171,6 +182,17 @@ Public Class ImportTests
         Assert.Equal("Dock", P.LocationByID(Quay.LocationIDByIndex(1)).Title)
         Assert.Equal("Rope", P.ItemByID(Quay.ItemIDByIndex(1)).Title)
         Assert.Equal("Idea", P.NotesAsList.Single().Title)
+
+        ' A .ywc4 file holds each scene's RTF in the scene: it is read from SCENERTF, not from the notes' CDATA before it.
+        Dim FourC As String = NewFolder()
+        WriteLines(Path.Combine(FourC, "Old4.ywc4"), "<YWRITER4><PROJECT><Title>Old Four</Title></PROJECT>",
+                   "<SCENES><SCENE><ID>7</ID><Title>Knots</Title><Notes><![CDATA[Check the knots]]></Notes>",
+                   "<SCENERTF><![CDATA[e1xydGYxXGFuc2l7XGZvbnR0Ymx7XGYwIEFyaWFsO319XGYwIEtub3RzIGhlbGQuXHBhcn0=]]></SCENERTF></SCENE></SCENES>",
+                   "<CHAPTERS><CHAPTER><ID>8</ID><Title>Part Two</Title><SCENES><SCID>7</SCID></SCENES></CHAPTER></CHAPTERS></YWRITER4>")
+        P = New clsProject
+        P.StopAutoSaveTimer()
+        Assert.True(P.LoadProjectFromXML(FourC, New clsImportYW4().YW4toCurrent(Path.Combine(FourC, "Old4.ywc4"))))
+        Assert.Equal("Knots held.", ScenesOf(P, Chapter(P, "Part Two")).Single().Markup.Trim())
     End Sub
 
     <Fact>

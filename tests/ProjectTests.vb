@@ -139,6 +139,19 @@ Public Class ProjectTests
             Loop
             Pump()
             Assert.Equal("By timer", ReadBack(ProjectFile).Title)
+            ' A save that fails (here the folder refuses the test write) keeps the pending change for the timer.
+            F.cProject.Title = "After failure"
+            F.cProject.QuickSave()
+            Dim Blocker As String = Path.Combine(Path.GetDirectoryName(ProjectFile), "TestWrite.dat")
+            Directory.CreateDirectory(Blocker)
+            Assert.False(F.cProject.CriticalSave())
+            Directory.Delete(Blocker)
+            Until = Now.AddSeconds(5)
+            Do While Not File.ReadAllText(ProjectFile).Contains("After failure") AndAlso Now < Until
+                Pump(100)
+            Loop
+            Pump()
+            Assert.Equal("After failure", ReadBack(ProjectFile).Title)
         Finally
             F.Dispose()
         End Try

@@ -169,6 +169,50 @@ Public Class ExportTests
         Assert.Equal("dusk", RunsWith(Body, "i"))
     End Sub
 
+    ''' <summary>The scene dividers in the RTF, .docx and HTML exports of the picked chapters.</summary>
+    Private Function Dividers(O As clsPickOpts) As Integer()
+        Dim B As String = "", I As String = ""
+        O.ExportFilename = Exported("Dividers.rtf")
+        Call New clsExportToRTFNew().ExportToRTF(P, O)
+        Dim Rtf As String = ReadRtf(O.ExportFilename, B, I)
+        O.ExportFilename = Exported("Dividers.docx")
+        Call New clsExportToDocX().ExportToDocX(P, O)
+        Dim Docx As String = DocxBody(O.ExportFilename)
+        O.ExportFilename = Exported("Dividers.html")
+        Call New clsExportToHTML().ExportToHTML(P, O)
+        Return {Rtf, Docx, File.ReadAllText(O.ExportFilename)}.Select(Function(S) Text.RegularExpressions.Regex.Matches(S, "\* \* \*").Count).ToArray
+    End Function
+
+    <Fact>
+    Public Sub J17_J18_J20_DividersAndPageBreaksAroundSkippedScenes()
+        ' With unused scenes written, the cut scene at the end of chapter one gets its divider.
+        Dim O = X.AllChapters() : O.WithUnused = True
+        Assert.Equal({2, 2, 2}, Dividers(O))
+        ' An unused scene between two written ones is passed over, and one divider joins them.
+        P.SceneByID(X.Sc2).Unused = True : P.SceneByID(X.Sc4).Unused = False
+        Try
+            Assert.Equal({1, 1, 1}, Dividers(X.AllChapters()))
+        Finally
+            P.SceneByID(X.Sc2).Unused = False : P.SceneByID(X.Sc4).Unused = True
+        End Try
+        ' A first scene left out by its export flags puts no divider at the chapter's start.
+        P.SceneByID(X.Sc1).ExportCondSpecific = True
+        Try
+            Assert.Equal({0, 0, 0}, Dividers(X.AllChapters()))
+        Finally
+            P.SceneByID(X.Sc1).ExportCondSpecific = False
+        End Try
+        ' A chapter left out as unused adds no page break to the RTF.
+        P.ChapterByID(X.Ch2).Unused = True
+        Try
+            O = X.AllChapters() : O.ExportFilename = Exported("Pages.rtf")
+            Call New clsExportToRTFNew().ExportToRTF(P, O)
+            Assert.Single(Text.RegularExpressions.Regex.Matches(File.ReadAllText(O.ExportFilename), "\\page\b"))
+        Finally
+            P.ChapterByID(X.Ch2).Unused = False
+        End Try
+    End Sub
+
     <Fact>
     Public Sub J19_SelectedChapters()
         ' To DocX: the selected chapter only, into ExportedChapters.docx.
@@ -254,6 +298,32 @@ Public Class ExportTests
             Assert.Contains(S, T)
         Next
         Assert.DoesNotContain("This was cut.", T)
+
+        ' Special characters in titles are escaped; a title already escaped stays as it is.
+        P.ChapterByID(X.Ch2).Title = "Salt & Tar" : P.AuthorName = "Ann \& Bob"
+        Try
+            T = File.ReadAllText(New clsExportToLaTeX().Export(P, O))
+            Assert.Contains("\chapter{Salt \& Tar}", T) : Assert.Contains("\author{Ann \& Bob}", T)
+        Finally
+            P.ChapterByID(X.Ch2).Title = "Chapter Two" : P.AuthorName = "Ann Author"
+        End Try
+
+        ' Inline TeX over two lines of CRLF text leaves no blank line between them.
+        Dim Markup As String = P.SceneByID(X.Sc2).Markup
+        P.SceneByID(X.Sc2).Markup = "Rain fell." & vbCrLf & "<TEX \vspace{1em}" & vbCrLf & "\noindent /TEX>"
+        Try
+            Assert.Matches("\\vspace\{1em\}(\r\n|\r|\n)\\noindent", File.ReadAllText(New clsExportToLaTeX().Export(P, O)))
+        Finally
+            P.SceneByID(X.Sc2).Markup = Markup
+        End Try
+
+        ' An end-of-front-matter chapter that no longer exists leaves the pages numbered.
+        P.EndFrontMatterChID = 999
+        Try
+            Assert.DoesNotContain("\thispagestyle{empty}", File.ReadAllText(New clsExportToLaTeX().Export(P, O)))
+        Finally
+            P.EndFrontMatterChID = 0
+        End Try
     End Sub
 
     <Fact>

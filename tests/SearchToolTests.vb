@@ -190,6 +190,9 @@ Public Class SearchToolTests
             Raise(Board.picStoryBoard, "OnDoubleClick", EventArgs.Empty)
             Assert.True(F.colEditors.ContainsKey("3"))
             F.colEditors.Item("3").Dispose()
+            ' Onto a later scene of the same chapter: the card goes in before that scene.
+            Drag(Board, 164, 90, 492, 90)
+            Assert.Equal({1, 3, 2}, F.cProject.ChapterByID(1).SceneIDs.Cast(Of Integer))
 
             ' File - Page setup, then Print preview draws the board (a printer is needed: CUPS with its PDF printer).
             Dim Pages As Integer = 0

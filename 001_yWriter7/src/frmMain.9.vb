@@ -227,6 +227,7 @@ Partial Friend Class frmMain
         Try
             cHelp.ShowHelp()
         Catch ex As Exception
+            LogAndShow(ex, MethodInfo.GetCurrentMethod)
         End Try
     End Sub
 
@@ -551,9 +552,9 @@ Partial Friend Class frmMain
             Dim l As clsCollection(Of Integer) = GetSelectedChapterIDs(Me)
             If l.Count() > 0 Then
                 For Each i As Integer In l
-                    cProject.DeleteChapterANDScenesByID(i)
                     ' Each removed chapter is logged by title as it goes.
                     cLog.AddAction("Removed chapter " & cProject.ChapterByID(i).Title)
+                    cProject.DeleteChapterANDScenesByID(i)
                 Next
                 ' The project is saved once, after every selected chapter has been removed, rather
                 ' than once per chapter.

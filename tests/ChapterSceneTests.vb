@@ -254,11 +254,17 @@ Public Class ChapterSceneTests
         Dim F = Open()
         Try
             F.cProject.SceneByID(2).Markup = "Thunder rolled. The storm broke."
+            F.cProject.SceneByID(3).Markup = "<htm>x</htm>Gulls cried. She left."
             SelectRows(F.SJLScenes, 1, 2)
             WithDialog(Of Form)(Sub() F.mnuToSelectedScenesTitle.PerformClick(), Reply(DialogResult.Yes))
             Assert.Equal("Anna came to the harbour with the lantern.", F.cProject.SceneByID(1).Title)
             Assert.Equal("Thunder rolled.", F.cProject.SceneByID(2).Title)
             Assert.Equal("Departure", F.cProject.SceneByID(3).Title)
+            ' Raw code at the start of the text is left out of the title.
+            ClickRow(F.SJLChapters, 2)
+            SelectRows(F.SJLScenes, 3)
+            WithDialog(Of Form)(Sub() F.mnuToSelectedScenesTitle.PerformClick(), Reply(DialogResult.Yes))
+            Assert.Equal("Gulls cried.", F.cProject.SceneByID(3).Title)
         Finally
             F.Dispose()
         End Try

@@ -302,6 +302,33 @@ Public Class ImportTests
         End Try
     End Sub
 
+    ''' <summary>The appended chapters take IDs the appended project also uses; each scene stays in its own chapter.</summary>
+    <Fact>
+    Public Sub J14_AppendedScenesStayInTheirChapters()
+        Dim Other As New clsProject
+        Assert.True(Other.CreateEmptyProject(Path.Combine(NewFolder(), "Parts.yw7")))
+        Dim Chs As Integer() = Enumerable.Range(1, 5).Select(Function(N) Other.AddNewChapter()).ToArray()
+        For N As Integer = 0 To 4
+            Other.ChapterByID(Chs(N)).Title = "Part " & (N + 1)
+            Assert.True(Other.AddSceneToProjectAndChapter(New clsScene With {.Title = "Scene " & (N + 1)}, Chs(N)))
+        Next
+        Assert.True(Other.CriticalSave())
+        Dim OtherFile As String = Other.FileWithPath
+        Other.Clear(True)
+
+        Dim F As yWriter7.frmMain = StartMainWindow(WriteSampleProject(NewFolder()))
+        Try
+            Answering(Sub() F.AppendYWriter5ProjectToolStripMenuItem.PerformClick(), PickFile(OtherFile))
+            Dim P As clsProject = F.cProject
+            For N As Integer = 1 To 5
+                Assert.Equal(Chapter(P, "Part " & N).ID, SceneTitled(P, "Scene " & N).BelongsToChID)
+                Assert.Contains("Scene " & N, ScenesOf(P, Chapter(P, "Part " & N)).Select(Function(S) S.Title))
+            Next
+        Finally
+            F.Dispose()
+        End Try
+    End Sub
+
     ''' <summary>
     ''' Every character, location and item of the appended scene takes a new ID (Martha the ID of Anna here, Eli the
     ''' ID Martha then gets, and so on); the saved scene lists them in its own order, Martha still the viewpoint.
@@ -343,7 +370,7 @@ Public Class ImportTests
             Answering(Sub() F.ApplyOutlineToolStripMenuItem.PerformClick(),
                       Sub(D)
                           Dim O As yWriter7.frmImportOutline = CType(D, yWriter7.frmImportOutline)
-                          O.txtMain.Text = String.Join(vbLf, "[chapter] Act One", "[desc] The start", "[scene] Meeting", "[desc] They meet", "[scene] Quarrel", "[chapter] Act Two", "[scene] Parting")
+                          O.txtMain.Text = String.Join(vbLf, "[chapter] Act One", "[desc] The start", "[scene] Meeting", "[desc] They meet", "[scene] Quarrel", "[chapter] Act Two", "[scene] Parting", "[Chapter] Act Three", "[SCENE] Return", "[Desc] Home again")
                           O.cmdPreview.PerformClick()
                           O.cmdOkay.PerformClick()
                       End Sub,
@@ -357,6 +384,9 @@ Public Class ImportTests
             Assert.Equal({"Meeting", "Quarrel"}, ScenesOf(P, Chapter(P, "Act One")).Select(Function(S) S.Title))
             Assert.Equal("They meet", SceneTitled(P, "Meeting").DescText)
             Assert.Equal("Parting", ScenesOf(P, Chapter(P, "Act Two")).Single().Title)
+            ' Tags are read in any case and left out of the titles and descriptions.
+            Assert.Equal("Return", ScenesOf(P, Chapter(P, "Act Three")).Single().Title)
+            Assert.Equal("Home again", SceneTitled(P, "Return").DescText)
         Finally
             F.Dispose()
         End Try

@@ -120,6 +120,16 @@ Public Class SearchToolTests
                              {.SceneByID(1).DescText, .SceneByID(2).Notes, .SceneByID(3).Title, .ChapterByID(2).DescText})
             End With
 
+            ' With the search box left empty nothing is asked and no text changes.
+            WithDialog(Of yWriter7.frmGlobalReplace)(Sub() F.mnuGlobalReplace.PerformClick(),
+                                                     Sub(D)
+                                                         D.txtLookfor.Text = ""
+                                                         D.txtReplaceWith.Text = "AT"
+                                                         Answering(Sub() D.cmdOK.PerformClick())
+                                                         D.cmdExit.PerformClick()
+                                                     End Sub)
+            Assert.Equal("The storm broke AT night.", F.cProject.SceneByID(2).PlainText)
+
             Assert.True(F.EditScene(2))
             GlobalReplaceAtWithAT(F, Read(Said))
             Assert.Contains("One or more scenes are open in edit windows", Said(1))

@@ -73,6 +73,30 @@ Public Class SearchToolTests
     End Sub
 
     <Fact>
+    Public Sub J52_F5SwapsOnlyTheWholeProblemWordTheSearchFound()
+        Dim F = Open()
+        Try
+            F.cProject.SceneByID(2).Markup = "The storm broke at night over Knightsbridge at midnight."
+            WithDialog(Of yWriter7.frmProblemWords)(Sub() F.mnuUD.DropDownItems(0).PerformClick(),
+                                                    Sub(D)
+                                                        WithDialog(Of yWriter7.frmProblemWord)(Sub() D.cmdAdd.PerformClick(),
+                                                                                               Sub(W)
+                                                                                                   W.txtProblemWord.Text = "night"
+                                                                                                   W.txtReplacement.Text = "evening"
+                                                                                                   W.cmdOK.PerformClick()
+                                                                                               End Sub)
+                                                        D.cmdOK.PerformClick()
+                                                    End Sub)
+            F.mnuUD.DropDownItems(1).PerformClick()
+            Assert.Equal({2, "night"}, New Object() {F.CurrentScID, F.txtBody.SelectedText})
+            Answering(Sub() Raise(F, "OnKeyDown", New KeyEventArgs(Keys.F5)), Read(New List(Of String)))
+            Assert.Equal("The storm broke at evening over Knightsbridge at midnight.", F.cProject.SceneByID(2).PlainText)
+        Finally
+            F.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub J52_PredefinedDuplicateWordAndOddQuoteSearchesGoToTheirScene()
         Dim F = Open()
         Try
@@ -382,7 +406,7 @@ Public Class SearchToolTests
             Pump(1500)
             Assert.Equal("Total words: 17 (Added today: 0)", F.tssWordcount.Text)
             Dim Lines As String() = Clipboard.GetText().Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries)
-            Assert.Equal({"Date" & vbTab & "Progressive" & vbTab & "Count" & vbTab & "With Unused" & vbTab & "With Unused",
+            Assert.Equal({"Date" & vbTab & "Progressive" & vbTab & "Count" & vbTab & "With Unused" & vbTab & "Daily",
                           Today.AddDays(-1).ToString("yyyy-MM-dd") & vbTab & "17" & vbTab & "17" & vbTab & "17" & vbTab & "17",
                           Today.ToString("yyyy-MM-dd") & vbTab & "17" & vbTab & "0" & vbTab & "17" & vbTab & "0"}, Lines)
 

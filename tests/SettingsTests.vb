@@ -228,6 +228,7 @@ Public Class SettingsTests
                                           End Sub)
             Assert.Equal({F.cProject.TempFolder, modGlobals.cLog.CurrentLogFilename, yWriter7.DATAPATH, F.cProject.ProjectPath}.OrderBy(Function(P) P), Seen.OrderBy(Function(P) P))
             Assert.Contains("\b harbour\b0", File.ReadAllText(Path.Combine(F.cProject.TempFolder, "ContentBox.rtf")))
+            Assert.Equal(F.txtBody.Text, File.ReadAllText(Path.Combine(F.cProject.TempFolder, "ContentBox.txt")))
 
             ' A change waits in the queue until the timer runs it, or the refresh button while a batch runs.
             F.TimerHandleQ.Stop()

@@ -123,8 +123,8 @@ Public Class ImportTests
             Assert.Equal(Bob.ID, SceneTitled(P, "Departure").ViewPointID)
             Assert.Equal("He left.", SceneTitled(P, "Departure").Markup)
             ' Each scene keeps its own tags, a field tag before the status tag included.
-            Assert.Equal(0, SceneTitled(P, "Departure").Day_Renamed)
-            Assert.Equal(4, SceneTitled(P, "Return").Day_Renamed)
+            Assert.Equal(0, SceneTitled(P, "Departure").Day)
+            Assert.Equal(4, SceneTitled(P, "Return").Day)
             Assert.Equal(3, SceneTitled(P, "Return").Field(1))
             Assert.Equal("He came back.", SceneTitled(P, "Return").Markup)
         Finally

@@ -45,7 +45,7 @@ Public Class ReportProject
             .AddLocationByID(LocID) : .AddItemByID(ItemID)
             .Notes = "Check the tide." : .Tags = "storm" : .Goal = "Reach the quay"
         End With
-        P.SceneByID(Sc2).SetViewpointByID(Anna) : P.SceneByID(Sc2).Day_Renamed = 2
+        P.SceneByID(Sc2).SetViewpointByID(Anna) : P.SceneByID(Sc2).Day = 2
         P.SceneByID(Sc3).SetViewpointByID(Ben) : P.SceneByID(Sc3).Tags = "calm"
     End Sub
 

@@ -267,11 +267,11 @@ Partial Friend Class frmEditor
 
         txtTags.Text = CurrentScene.Tags
 
-        txtDay.Text = CStr(CurrentScene.Day_Renamed)
+        txtDay.Text = CStr(CurrentScene.Day)
         ' The stored hour is used directly as the item index. The save reads the item text back
         ' through Val, so item i must display the number i.
-        cmbHour.SelectedIndex = CurrentScene.Hour_Renamed
-        cmbMinute.SelectedIndex = CurrentScene.Minute_Renamed
+        cmbHour.SelectedIndex = CurrentScene.Hour
+        cmbMinute.SelectedIndex = CurrentScene.Minute
 
         Try
             If CurrentScene.SpecificDateMode Then
@@ -281,7 +281,7 @@ Partial Friend Class frmEditor
             Else
                 ' A time of day 0, 0:00 reads the date mode setting instead of forcing the
                 ' day/hour/minute frame.
-                If CurrentScene.Day_Renamed = 0 And CurrentScene.Hour_Renamed = 0 And CurrentScene.Minute_Renamed = 0 Then
+                If CurrentScene.Day = 0 And CurrentScene.Hour = 0 And CurrentScene.Minute = 0 Then
                     ReadDateModeSetting()
                 Else
                     ShowDHMFrame()
@@ -487,9 +487,9 @@ Partial Friend Class frmEditor
 
             ' Val reads only a leading number, so "12 days" gives 12 and non-numeric text gives 0.
             ' CInt then rounds any fraction.
-            cScene.Day_Renamed = CInt(Val(txtDay.Text))
-            cScene.Hour_Renamed = CInt(Val(cmbHour.Text))
-            cScene.Minute_Renamed = CInt(Val(cmbMinute.Text))
+            cScene.Day = CInt(Val(txtDay.Text))
+            cScene.Hour = CInt(Val(cmbHour.Text))
+            cScene.Minute = CInt(Val(cmbMinute.Text))
             cScene.LastsDays = CInt(Val(txtLastsDays.Text))
             cScene.LastsHours = CInt(Val(cmbLastsHours.Text))
             cScene.LastsMinutes = CInt(Val(cmbLastsMinutes.Text))

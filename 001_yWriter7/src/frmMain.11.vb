@@ -518,7 +518,7 @@ ExitFunction:
 
             Else
 
-                oItem.Subitems(10).Text = "D:" & sc.Day_Renamed & " H:" & sc.Hour_Renamed & " M:" & sc.Minute_Renamed
+                oItem.Subitems(10).Text = "D:" & sc.Day & " H:" & sc.Hour & " M:" & sc.Minute
 
             End If
 

@@ -408,9 +408,9 @@ Friend Class frmSceneList
                 Item.SubItems(6).Text = ""
             Else
 
-                Item.SubItems(4).Text = CStr(cScene.Day_Renamed)
-                Item.SubItems(5).Text = CStr(cScene.Hour_Renamed)
-                Item.SubItems(6).Text = CStr(cScene.Minute_Renamed)
+                Item.SubItems(4).Text = CStr(cScene.Day)
+                Item.SubItems(5).Text = CStr(cScene.Hour)
+                Item.SubItems(6).Text = CStr(cScene.Minute)
 
             End If
 

@@ -69,9 +69,9 @@ Public Class clsImportYW2
                 cScene.Field(2) = YW2Scene.Field2
                 cScene.Field(3) = YW2Scene.Field3
                 cScene.Field(4) = YW2Scene.Field4
-                cScene.Day_Renamed = YW2Scene.Day_Renamed
-                cScene.Hour_Renamed = YW2Scene.Hour_Renamed
-                cScene.Minute_Renamed = YW2Scene.Minute_Renamed
+                cScene.Day = YW2Scene.Day
+                cScene.Hour = YW2Scene.Hour
+                cScene.Minute = YW2Scene.Minute
                 cScene.LastsDays = YW2Scene.LastsDays
                 cScene.LastsHours = YW2Scene.LastsHours
                 cScene.LastsMinutes = YW2Scene.LastsMinutes

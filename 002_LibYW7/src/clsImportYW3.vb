@@ -80,9 +80,9 @@ Public Class clsImportYW3
         cScene.Status = YW3Scene.Status
         cScene.ReactionScene = YW3Scene.ReactionScene
         cScene.SubPlot = YW3Scene.SubPlot
-        cScene.Day_Renamed = YW3Scene.Day
-        cScene.Hour_Renamed = YW3Scene.Hour
-        cScene.Minute_Renamed = YW3Scene.Minute
+        cScene.Day = YW3Scene.Day
+        cScene.Hour = YW3Scene.Hour
+        cScene.Minute = YW3Scene.Minute
         cScene.LastsDays = YW3Scene.LastsDays
         cScene.LastsHours = YW3Scene.LastsHours
         cScene.LastsMinutes = YW3Scene.LastsMinutes

@@ -88,9 +88,9 @@ Public Class clsImportYW4
         cScene.Status = YW4Scene.Status
         cScene.ReactionScene = YW4Scene.ReactionScene
         cScene.SubPlot = YW4Scene.SubPlot
-        cScene.Day_Renamed = YW4Scene.Day_Renamed
-        cScene.Hour_Renamed = YW4Scene.Hour_Renamed
-        cScene.Minute_Renamed = YW4Scene.Minute_Renamed
+        cScene.Day = YW4Scene.Day
+        cScene.Hour = YW4Scene.Hour
+        cScene.Minute = YW4Scene.Minute
         cScene.LastsDays = YW4Scene.LastsDays
         cScene.LastsHours = YW4Scene.LastsHours
         cScene.LastsMinutes = YW4Scene.LastsMinutes

@@ -203,7 +203,7 @@ Public Class clsScene
     End Sub
     Public ReadOnly Property StartDate() As Date
         Get
-            Return Date.MinValue.AddDays(Day_Renamed).AddHours(Hour_Renamed).AddMinutes(Minute_Renamed)
+            Return Date.MinValue.AddDays(Day).AddHours(Hour).AddMinutes(Minute)
         End Get
     End Property
     Public Property ExportWhenRTF As Boolean
@@ -315,7 +315,7 @@ Public Class clsScene
             mvarBelongsToChID = Value
         End Set
     End Property
-    Public Property Minute_Renamed() As Integer
+    Public Property Minute() As Integer
         Get
             Return mvarMinute
         End Get
@@ -323,7 +323,7 @@ Public Class clsScene
             mvarMinute = Value
         End Set
     End Property
-    Public Property Hour_Renamed() As Integer
+    Public Property Hour() As Integer
         Get
             Return mvarHour
         End Get
@@ -331,21 +331,13 @@ Public Class clsScene
             mvarHour = Value
         End Set
     End Property
-    Public Property Day_Renamed() As Integer
+    Public Property Day() As Integer
         Get
             Return mvarDay
         End Get
         Set(ByVal Value As Integer)
             mvarDay = Value
         End Set
-    End Property
-    ''' <summary>
-    ''' The name the reports read Day_Renamed by.
-    ''' </summary>
-    Public ReadOnly Property Day() As Integer
-        Get
-            Return mvarDay
-        End Get
     End Property
     Public Property LastsMinutes() As Integer
         Get

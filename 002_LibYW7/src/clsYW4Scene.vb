@@ -130,31 +130,31 @@ Public Class clsYW4Scene
 
     Public ReadOnly Property StartDate() As Date
         Get
-            StartDate = Date.MinValue.AddDays(Day_Renamed).AddHours(Hour_Renamed).AddMinutes(Minute_Renamed)
+            StartDate = Date.MinValue.AddDays(Day).AddHours(Hour).AddMinutes(Minute)
         End Get
     End Property
 
-    Public Property Minute_Renamed() As Integer
+    Public Property Minute() As Integer
         Get
-            Minute_Renamed = mvarMinute
+            Minute = mvarMinute
         End Get
         Set(ByVal Value As Integer)
             mvarMinute = Value
         End Set
     End Property
 
-    Public Property Hour_Renamed() As Integer
+    Public Property Hour() As Integer
         Get
-            Hour_Renamed = mvarHour
+            Hour = mvarHour
         End Get
         Set(ByVal Value As Integer)
             mvarHour = Value
         End Set
     End Property
 
-    Public Property Day_Renamed() As Integer
+    Public Property Day() As Integer
         Get
-            Day_Renamed = mvarDay
+            Day = mvarDay
         End Get
         Set(ByVal Value As Integer)
             mvarDay = Value

@@ -336,7 +336,7 @@ Public Class clsYW2Text
                 PlaceHolder = Instr(BodyText, "[DAY:", CompareMethod.Text)
                 If PlaceHolder > 0 Then
                     col_end = Instr(PlaceHolder, BodyText, "]", CompareMethod.Text)
-                    Scene.Day_Renamed = Val(Mid(BodyText, PlaceHolder + 5, col_end - (PlaceHolder + 5)))
+                    Scene.Day = Val(Mid(BodyText, PlaceHolder + 5, col_end - (PlaceHolder + 5)))
                     BodyText = Left(BodyText, PlaceHolder - 1) & Mid(BodyText, col_end + 1)
                 Else
                     PlaceHolder = 1
@@ -345,7 +345,7 @@ Public Class clsYW2Text
                 PlaceHolder = Instr(BodyText, "[HOUR:", CompareMethod.Text)
                 If PlaceHolder > 0 Then
                     col_end = Instr(PlaceHolder, BodyText, "]", CompareMethod.Text)
-                    Scene.Hour_Renamed = Val(Mid(BodyText, PlaceHolder + 6, col_end - (PlaceHolder + 6)))
+                    Scene.Hour = Val(Mid(BodyText, PlaceHolder + 6, col_end - (PlaceHolder + 6)))
                     BodyText = Left(BodyText, PlaceHolder - 1) & Mid(BodyText, col_end + 1)
                 Else
                     PlaceHolder = 1
@@ -354,7 +354,7 @@ Public Class clsYW2Text
                 PlaceHolder = Instr(BodyText, "[MIN:", CompareMethod.Text)
                 If PlaceHolder > 0 Then
                     col_end = Instr(PlaceHolder, BodyText, "]", CompareMethod.Text)
-                    Scene.Minute_Renamed = Val(Mid(BodyText, PlaceHolder + 5, col_end - (PlaceHolder + 5)))
+                    Scene.Minute = Val(Mid(BodyText, PlaceHolder + 5, col_end - (PlaceHolder + 5)))
                     BodyText = Left(BodyText, PlaceHolder - 1) & Mid(BodyText, col_end + 1)
                 Else
                     PlaceHolder = 1

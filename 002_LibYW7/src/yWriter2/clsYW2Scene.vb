@@ -39,11 +39,8 @@ Public Class clsYW2Scene
     Public SceneIndex As Integer
     Public StackPos As Integer
 
-    'UPGRADE_NOTE: Day was upgraded to Day_Renamed. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="A9E4979A-37FA-4718-9994-97DD76ED70A7"'
     Public Day As Integer
-    'UPGRADE_NOTE: Hour was upgraded to Hour_Renamed. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="A9E4979A-37FA-4718-9994-97DD76ED70A7"'
     Public Hour As Integer
-    'UPGRADE_NOTE: Minute was upgraded to Minute_Renamed. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="A9E4979A-37FA-4718-9994-97DD76ED70A7"'
     Public Minute As Integer
     Public LastsDays As Integer
     Public LastsHours As Integer

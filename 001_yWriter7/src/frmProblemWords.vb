@@ -114,7 +114,7 @@ Friend Class frmProblemWords
         ListView1.Items.Clear()
         Try
             Dim wd As String
-            For i As Integer = 1 To 30
+            For i As Integer = 1 To MAXPROBLEMWORDS
                 wd = cSettings.sGet("BadWord" & i, "")
                 ' Empty slots are skipped, so gaps close up and the list keeps the stored order.
                 If wd <> "" Then
@@ -136,7 +136,7 @@ Friend Class frmProblemWords
 			' Every one of the 30 slots is written. Slots past the list count are blanked, so
 			' deleted entries do not come back on the next load. For example, 5 items fill slots 1
 			' to 5 and clear 6 to 30.
-			For i As Integer = 1 To 30
+			For i As Integer = 1 To MAXPROBLEMWORDS
 				If i <= ListView1.Items.Count Then
 					cSettings.sSet("BadWord" & i, ListView1.Items.Item(i - 1).Text)
 					cSettings.sSet("BadWordReplacement" & i, ListView1.Items.Item(i - 1).SubItems(1).Text)

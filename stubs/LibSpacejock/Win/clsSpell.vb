@@ -68,7 +68,7 @@ Namespace LibSpacejockWin
             Dim Disabled As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
             Dim Settings = LibSpacejock.Globals.modGlobals.cSettings
             For i As Integer = 1 To Settings.SetCount(DictSettingTitle)
-                Disabled.Add(CStr(Settings.ReadFromSet(DictSettingTitle, i)))
+                Disabled.Add(Settings.ReadFromSet(DictSettingTitle, i))
             Next
             If IO.Directory.Exists(mDictPath) Then
                 Dim Files As String() = IO.Directory.GetFiles(mDictPath, "*.txt")

@@ -77,7 +77,7 @@ Namespace LibSpacejockWin.SJSpeech
 
         ''' <summary>Reads the voice, speed and volume from the settings.</summary>
         Public Sub ReadSettings()
-            mVoice = CStr(CoreGlobals.cSettings.sGet(VoiceSetting, ""))
+            mVoice = CoreGlobals.cSettings.sGet(VoiceSetting, "")
             mRate = CInt(Val(CoreGlobals.cSettings.sGet(RateSetting, CStr(DefaultRate))))
             mVolume = CInt(Val(CoreGlobals.cSettings.sGet(VolumeSetting, CStr(DefaultVolume))))
             If mRate <= 0 Then mRate = DefaultRate

@@ -42,7 +42,7 @@ Namespace LibSpacejockWin
         Friend Function UpdateServer() As String
             Dim s As String = ""
             Try
-                s = CStr(CoreGlobals.cSettings.sGet(UpdateServerSetting, DefaultUpdateServer))
+                s = CoreGlobals.cSettings.sGet(UpdateServerSetting, DefaultUpdateServer)
             Catch
             End Try
             If s Is Nothing OrElse s.Trim = "" Then s = DefaultUpdateServer

@@ -74,7 +74,7 @@ Namespace LibSpacejockWin
         ' The one dialog is shown again and again for different settings, so the values are read each time it appears.
         Private Sub frmPickFont_VisibleChanged(ByVal sender As Object, ByVal e As EventArgs) Handles Me.VisibleChanged
             If Not Visible Then Exit Sub
-            Dim fontName As String = CStr(CoreGlobals.cSettings.sGet(mNameKey, ""))
+            Dim fontName As String = CoreGlobals.cSettings.sGet(mNameKey, "")
             If fontName = "" Then fontName = Control.DefaultFont.Name
             Dim size As Decimal = CDec(Val(CoreGlobals.cSettings.sGet(mSizeKey, "0")))
             If size <= 0 Then size = CDec(Control.DefaultFont.Size)

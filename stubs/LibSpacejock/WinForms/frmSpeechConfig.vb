@@ -52,7 +52,7 @@ Namespace LibSpacejockWin
             CancelButton = cmdCancel
 
             FillVoices()
-            Dim voice As String = CStr(CoreGlobals.cSettings.sGet(VoiceSetting, ""))
+            Dim voice As String = CoreGlobals.cSettings.sGet(VoiceSetting, "")
             cmbVoice.SelectedIndex = 0
             For i As Integer = 0 To cmbVoice.Items.Count - 1
                 If CType(cmbVoice.Items(i), VoiceItem).Code = voice Then cmbVoice.SelectedIndex = i

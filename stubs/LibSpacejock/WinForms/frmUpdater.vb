@@ -78,7 +78,7 @@ Namespace LibSpacejockWin
         ''' <summary>Whether the automatic check at startup is switched off (a setting).</summary>
         Public Property NoAutoCheck As Boolean
             Get
-                Return CBool(CoreGlobals.cSettings.sGet(NoAutoCheckSetting, mNoAutoCheckDefault))
+                Return CoreGlobals.cSettings.sGet(NoAutoCheckSetting, mNoAutoCheckDefault)
             End Get
             Set(ByVal value As Boolean)
                 CoreGlobals.cSettings.sSet(NoAutoCheckSetting, value)
@@ -89,7 +89,7 @@ Namespace LibSpacejockWin
         ''' <summary>True when the last completed check is older than the check interval (7 days unless set).</summary>
         Public Function DoCheckNow() As Boolean
             Dim last As Date
-            Dim s As String = CStr(CoreGlobals.cSettings.sGet(LastCheckSetting, ""))
+            Dim s As String = CoreGlobals.cSettings.sGet(LastCheckSetting, "")
             If Not Date.TryParseExact(s, DateFormat, CultureInfo.InvariantCulture, DateTimeStyles.None, last) Then Return True
             Dim days As Integer = CInt(Val(CoreGlobals.cSettings.sGet(CheckDaysSetting, CStr(DefaultCheckDays))))
             Return Now.Subtract(last).TotalDays >= days

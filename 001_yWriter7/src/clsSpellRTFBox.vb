@@ -30,7 +30,7 @@ Public Class clsSpellRTFBox
             txtMain.SelectionColor = FGColour
             txtMain.Select(0, 0)
 
-            Dim strWholeText As String = CType(txtMain.Text, String)
+            Dim strWholeText As String = txtMain.Text
             ' Word positions found in the cleaned text are used to select in the box, so they line
             ' up only while cleaning keeps each character at its place.
             strWholeText = LibSpacejockWin.Globals.modGlobals.cSpell.CleanPunctuationF(strWholeText)

@@ -32,8 +32,8 @@ Friend Class frmEditChapter
                 Image1.Image = My.Resources.New_form_Chapter_Sml
             End If
             'Fill the form with data
-            txtTitle.Text = CType(CurrentChapter, clsBase).Title
-            txtDesc.Text = CType(CurrentChapter, clsBase).DescText
+            txtTitle.Text = CurrentChapter.Title
+            txtDesc.Text = CurrentChapter.DescText
 
             chkSectionStart.Checked = CurrentChapter.SectionStart
             ' This box is only ever ticked here, for a chapter that is not regular. Otherwise it
@@ -44,10 +44,10 @@ Friend Class frmEditChapter
             chkSuppressChapterTitle.Checked = CurrentChapter.SuppressChapterTitle
             chkSuppressChapterBreak.Checked = CurrentChapter.SuppressChapterBreak
             'special check for chapters created before fields were added!
-            If CType(CurrentChapter, clsBase).Title.StartsWith("@#") And Not CurrentChapter.SuppressChapterBreak Then
+            If CurrentChapter.Title.StartsWith("@#") And Not CurrentChapter.SuppressChapterBreak Then
                 chkSuppressChapterBreak.Checked = True
                 chkSuppressChapterTitle.Checked = True
-            ElseIf CType(CurrentChapter, clsBase).Title.StartsWith("@") And Not CurrentChapter.SuppressChapterTitle Then
+            ElseIf CurrentChapter.Title.StartsWith("@") And Not CurrentChapter.SuppressChapterTitle Then
                 chkSuppressChapterTitle.Checked = True
             End If
 
@@ -105,7 +105,7 @@ Friend Class frmEditChapter
         End Try
 
         'save
-        CType(CurrentChapter, clsBase).Save()
+        CurrentChapter.Save()
     End Sub
 
     Private Sub cmdExit_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles cmdExit.Click
@@ -176,7 +176,7 @@ Friend Class frmEditChapter
 
         ' For an unknown ID the constructor stops here. CurrentChapter stays Nothing and the form
         ' keeps its designer defaults.
-        If CType(cProject.Chapters, clsChapters).IDUsed(ChID) = True Then
+        If cProject.Chapters.IDUsed(ChID) = True Then
 
         Else
             Exit Sub
@@ -215,7 +215,7 @@ Friend Class frmEditChapter
         If SaveOK() Then
             Me.DialogResult = Windows.Forms.DialogResult.OK
             Me.Hide()
-            RaiseEvent PrevChapter(CType(CurrentChapter, clsBase).ID)
+            RaiseEvent PrevChapter(CurrentChapter.ID)
 
         End If
     End Sub
@@ -225,7 +225,7 @@ Friend Class frmEditChapter
         If SaveOK() Then
             Me.DialogResult = Windows.Forms.DialogResult.OK
             Me.Hide()
-            RaiseEvent NextChapter(CType(CurrentChapter, clsBase).ID)
+            RaiseEvent NextChapter(CurrentChapter.ID)
         End If
     End Sub
 

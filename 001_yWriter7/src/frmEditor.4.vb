@@ -351,7 +351,7 @@ Partial Friend Class frmEditor
         Maxed = Not Maxed
         Try
             ' The toggled state is stored at once as EditorMaxed.
-            cSettings.sSet("EditorMaxed", CBool(Maxed))
+            cSettings.sSet("EditorMaxed", Maxed)
 
             txtMain.Focus()
         Catch

@@ -341,7 +341,7 @@ Partial Friend Class frmEditor
             ip = StartingPos
             ' The reverse search between 0 and caret+1 finds the last occurrence at or before the
             ' caret, which is the word just typed. Earlier copies are left alone.
-            p = txtMain.Find(WordTyped, CInt(0), ip + 1, RichTextBoxFinds.Reverse)
+            p = txtMain.Find(WordTyped, 0, ip + 1, RichTextBoxFinds.Reverse)
             If p >= 0 Then
                 txtMain.SuspendLayout()
                 txtMain.SelectionStart = p
@@ -361,7 +361,7 @@ Partial Friend Class frmEditor
         ' A full-screen editor is TopMost. It is dropped so the page the link opens is not hidden
         ' behind it.
         If Me.FullScreenEditorWithMarginsToolStripMenuItem.Checked = True Or Me.FullScreenEditorToolStripMenu.Checked = True Then Me.TopMost = False
-        cWWW.WebSiteVisit(CType(e.LinkText, String))
+        cWWW.WebSiteVisit(e.LinkText)
 
     End Sub
 

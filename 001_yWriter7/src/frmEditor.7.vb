@@ -277,7 +277,7 @@ Partial Friend Class frmEditor
             If CurrentScene.SpecificDateMode Then
                 ShowSpecificDateFrame()
                 lblSpecificDate.Text = CurrentScene.SpecificDateTime.Date
-                lblSpecificTime.Text = CStr(Format(CurrentScene.SpecificDateTime, "HH:mm"))
+                lblSpecificTime.Text = Format(CurrentScene.SpecificDateTime, "HH:mm")
             Else
                 ' A time of day 0, 0:00 reads the date mode setting instead of forcing the
                 ' day/hour/minute frame.
@@ -295,8 +295,8 @@ Partial Friend Class frmEditor
         Try
             ' Negative durations are shown as 0.
             txtLastsDays.Text = IIf(CurrentScene.LastsDays > 0, CurrentScene.LastsDays, 0)
-            cmbLastsHours.SelectedIndex = IIf(CurrentScene.LastsHours > 0, CInt(CurrentScene.LastsHours), 0)
-            cmbLastsMinutes.SelectedIndex = IIf(CurrentScene.LastsMinutes > 0, CInt(CurrentScene.LastsMinutes), 0)
+            cmbLastsHours.SelectedIndex = IIf(CurrentScene.LastsHours > 0, CurrentScene.LastsHours, 0)
+            cmbLastsMinutes.SelectedIndex = IIf(CurrentScene.LastsMinutes > 0, CurrentScene.LastsMinutes, 0)
         Catch ex As Exception
             cLog.AddAction(ex, MethodBase.GetCurrentMethod())
         End Try

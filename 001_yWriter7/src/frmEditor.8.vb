@@ -525,7 +525,7 @@ Partial Friend Class frmEditor
 
             'Get setting from registry
 
-            PanelDescMain.Height = cSettings.sGet("EditorDescPanelHeight", CInt(250))
+            PanelDescMain.Height = cSettings.sGet("EditorDescPanelHeight", 250)
 
             'Force to legal value
             RestrictDescSize()

@@ -496,20 +496,20 @@ Partial Friend Class frmEditor
         For Each u As LibYW7.ProjectUpdate In colUpdateQ
             Select Case u.ToWhat
                 Case LibYW7.eRecord.chapters
-                    ChapterEvent(CType(u, LibYW7.IProjectUpdate))
+                    ChapterEvent(u)
                 Case LibYW7.eRecord.chars
-                    CharacterEvent(CType(u, LibYW7.IProjectUpdate))
+                    CharacterEvent(u)
                     ' Each character update also adds character names to the custom dictionary.
                     ' Items and locations below do the same.
                     AddCharsToCustomDictionary()
                 Case LibYW7.eRecord.items
-                    ItemEvent(CType(u, LibYW7.IProjectUpdate))
+                    ItemEvent(u)
                     AddItemsToCustomDictionary()
                 Case LibYW7.eRecord.locations
-                    LocationEvent(CType(u, LibYW7.IProjectUpdate))
+                    LocationEvent(u)
                     AddLocationsToCustomDictionary()
                 Case LibYW7.eRecord.scenes
-                    SceneEvent(CType(u, LibYW7.IProjectUpdate))
+                    SceneEvent(u)
             End Select
 
         Next

@@ -561,7 +561,7 @@ Partial Class frmMain
         Try
             ' The editor collection is 1-based. The new editor takes the position of the first
             ' open editor in Normal state; if none is Normal, its position is left as it is.
-            Dim Count As Int32 = CInt(colEditors.Count)
+            Dim Count As Int32 = colEditors.Count
             For Index As Int32 = 1 To Count
                 Dim tEdit As frmEditor = colEditors.Item(Index)
                 If tEdit.WindowState = FormWindowState.Normal Then

@@ -277,7 +277,7 @@ Public Class clsChapters
     ''' Saved carries only an ID, so it is wrapped as a chapter save update.
     ''' </summary>
     Private Sub Handle_Saved(ByVal ID As Integer)
-        RaiseEvent DidSomething(CType(New ProjectUpdateSaved(eRecord.eChapter, ID), IProjectUpdate))
+        RaiseEvent DidSomething(New ProjectUpdateSaved(eRecord.eChapter, ID))
     End Sub
 
     Private Sub Handle_DidSomething(ByVal Update As IProjectUpdate)

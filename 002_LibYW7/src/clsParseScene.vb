@@ -376,14 +376,14 @@ Public Class clsParseScene
 
                     SubProject.ExtractEntireProjectFromXML(cFile.PathOnly(ToAdd), strFileContent)
                     If IsScene Then
-                        strFileContent = CStr(SubProject.SceneByID(CInt(strParam)).Markup)
+                        strFileContent = SubProject.SceneByID(CInt(strParam)).Markup
 
                     ElseIf IsChapter Then
                         Dim s As New Text.StringBuilder
                         Dim cnt As Integer = SubProject.ScenesInChapter(CInt(strParam), False).Count
                         Dim i As Integer = 0
                         For Each Sc As clsScene In SubProject.ScenesInChapter(CInt(strParam), False)
-                            s.Append(CStr(Sc.Markup))
+                            s.Append(Sc.Markup)
                             i += 1
                             If i < cnt Then s.Append(SceneSep)
                         Next

@@ -30,13 +30,11 @@ Public Class clsSceneCards
     End Sub
 
     Public Function Count() As Integer
-        Dim i As Integer = mvarCards.Count
-        Return i
+        Return mvarCards.Count
     End Function
 
     Public Function Contains(ByVal ID As String) As Boolean
-        Dim i As Boolean = mvarCards.Contains(ID)
-        Return i
+        Return mvarCards.Contains(ID)
     End Function
 
     Public Sub Add(ByVal SceneCard As clsSceneCard)
@@ -73,7 +71,6 @@ Public Class clsSceneCards
     End Function
 
     Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-        Dim i As System.Collections.IEnumerator = mvarCards.GetEnumerator()
-        Return i
+        Return mvarCards.GetEnumerator()
     End Function
 End Class

@@ -28,8 +28,7 @@ Public Class clsItems
     ''' </summary>
     Public Function CreateFromXML(ByVal XMLData As String) As Boolean
         Clear()
-        Dim result As Boolean = UpdateFromXML(XMLData, False, False)
-        Return result
+        Return UpdateFromXML(XMLData, False, False)
     End Function
 
     ''' <summary>

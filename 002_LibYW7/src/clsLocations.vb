@@ -98,8 +98,7 @@ Public Class clsLocations
     ''' </summary>
     Public Function CreateFromXML(ByVal XMLData As String) As Boolean
         Clear()
-        Dim result As Boolean = UpdateFromXML(XMLData, False, False)
-        Return result
+        Return UpdateFromXML(XMLData, False, False)
     End Function
     ''' <summary>
     ''' Merges locations from XML. It stops at the first location that cannot be added, and those

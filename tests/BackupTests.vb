@@ -115,7 +115,7 @@ Public Class BackupTests
     End Class
 
     <Fact>
-    Public Sub J61_BackupEntireProjectZipsTheProjectFolderAndCopiesItToTheAlternativeFolder()
+    Public Sub BackupEntireProjectZipsTheProjectFolderAndCopiesItToTheAlternativeFolder()
         Dim ProjectFile As String = WriteSampleProject(NewFolder())
         Dim Folder As String = Path.GetDirectoryName(ProjectFile)
         Dim F As yWriter7.frmMain = StartMainWindow(ProjectFile)
@@ -142,7 +142,7 @@ Public Class BackupTests
     End Sub
 
     <Fact>
-    Public Sub J61_WithoutDailyBackupsTheStatusBarButtonRemindsAndBacksUp()
+    Public Sub WithoutDailyBackupsTheStatusBarButtonRemindsAndBacksUp()
         Dim Other As String = WriteSampleProject(NewFolder())
         Dim F As yWriter7.frmMain = StartMainWindow(WriteSampleProject(NewFolder()))
         Try
@@ -172,7 +172,7 @@ Public Class BackupTests
     End Sub
 
     <Fact>
-    Public Sub J61_ABackupIsTakenBeforeFormattingIsRemovedFromAllScenes()
+    Public Sub ABackupIsTakenBeforeFormattingIsRemovedFromAllScenes()
         Dim ProjectFile As String = WriteSampleProject(NewFolder())
         Dim F As yWriter7.frmMain = StartMainWindow(ProjectFile)
         Try
@@ -188,7 +188,7 @@ Public Class BackupTests
     End Sub
 
     <Fact>
-    Public Sub J62_TheViewerListsLooseAndZippedSceneBackupsFiltersAndPreviews()
+    Public Sub TheViewerListsLooseAndZippedSceneBackupsFiltersAndPreviews()
         Dim ProjectFile As String = WriteSampleProject(NewFolder())
         Dim F As yWriter7.frmMain = StartMainWindow(ProjectFile)
         Try
@@ -226,7 +226,7 @@ Public Class BackupTests
     End Sub
 
     <Fact>
-    Public Sub J63_RestoringAFullBackupUnpacksTheProjectIntoAnEmptyFolder()
+    Public Sub RestoringAFullBackupUnpacksTheProjectIntoAnEmptyFolder()
         Dim F As yWriter7.frmMain = StartMainWindow(WriteSampleProject(NewFolder()))
         Try
             File.WriteAllText(Path.Combine(F.cProject.ProjectPath, "Images", "map.txt"), "harbour map")
@@ -249,7 +249,7 @@ Public Class BackupTests
     End Sub
 
     <Fact>
-    Public Sub J64_BackupToFTPUploadsTheFullBackupToTheConfiguredSite()
+    Public Sub BackupToFTPUploadsTheFullBackupToTheConfiguredSite()
         Dim Root As String = NewFolder()
         Dim Port As Integer
         Using Server As LocalServer = LocalServer.Start("pyftpdlib", "-i 127.0.0.1 -p PORT -w -u backup -P secret -d """ & Root & """", Port)
@@ -280,7 +280,7 @@ Public Class BackupTests
     End Sub
 
     <Fact>
-    Public Sub J65_BackupByEmailSendsTheFullBackupThroughTheConfiguredServer()
+    Public Sub BackupByEmailSendsTheFullBackupThroughTheConfiguredServer()
         Dim Port As Integer
         Using Server As LocalServer = LocalServer.Start("aiosmtpd", "-n -l 127.0.0.1:PORT", Port)
             If Server Is Nothing Then Return ' python3-aiosmtpd is not installed
@@ -308,7 +308,7 @@ Public Class BackupTests
     End Sub
 
     <Fact>
-    Public Sub J66_SavingInTheEditorZipsSceneBackupsAsTheSettingsSay()
+    Public Sub SavingInTheEditorZipsSceneBackupsAsTheSettingsSay()
         Dim ProjectFile As String = WriteSampleProject(NewFolder())
         Dim F As yWriter7.frmMain = StartMainWindow(ProjectFile)
         Try

@@ -58,7 +58,7 @@ Public Class ChapterSceneTests
     End Function
 
     <Fact>
-    Public Sub J34_NewChapterIsNamedInItsDialogAndCombiningMovesTheScenesIntoTheFirst()
+    Public Sub NewChapterIsNamedInItsDialogAndCombiningMovesTheScenesIntoTheFirst()
         Dim F = Open()
         Try
             WithDialog(Of yWriter7.frmEditChapter)(Sub() F.mnuChapterNew.PerformClick(),
@@ -78,7 +78,7 @@ Public Class ChapterSceneTests
     End Sub
 
     <Fact>
-    Public Sub J34_RenumberedChapterTitlesShowInTheChapterList()
+    Public Sub RenumberedChapterTitlesShowInTheChapterList()
         Dim F = Open()
         Try
             F.cProject.ChapterByID(1).Title = "Chapter 5"
@@ -92,7 +92,7 @@ Public Class ChapterSceneTests
     End Sub
 
     <Fact>
-    Public Sub J34_RemovingAChapterBacksUpTheProjectAndMovesItsScenesToTrash()
+    Public Sub RemovingAChapterBacksUpTheProjectAndMovesItsScenesToTrash()
         Dim F = Open()
         Try
             Dim Backups As String = Path.Combine(F.cProject.ProjectPath, "Autobackups")
@@ -108,7 +108,7 @@ Public Class ChapterSceneTests
     End Sub
 
     <Fact>
-    Public Sub J35_StructureMarksAreStoredAndColourTheProgressiveCounts()
+    Public Sub StructureMarksAreStoredAndColourTheProgressiveCounts()
         Dim F = Open()
         Try
             ClickRow(F.SJLChapters, 1)
@@ -128,7 +128,7 @@ Public Class ChapterSceneTests
     End Sub
 
     <Fact>
-    Public Sub J36_NewSceneOpensTheEditorAndClonedOrDeletedScenesLandInTheirChapterOrTrash()
+    Public Sub NewSceneOpensTheEditorAndClonedOrDeletedScenesLandInTheirChapterOrTrash()
         Dim F = Open()
         Try
             ClickRow(F.SJLChapters, 1)
@@ -155,7 +155,7 @@ Public Class ChapterSceneTests
     End Sub
 
     <Fact>
-    Public Sub J37_StatusMenuItemsAndSceneTypeChangeTheSelectedScenes()
+    Public Sub StatusMenuItemsAndSceneTypeChangeTheSelectedScenes()
         Dim F = Open()
         Try
             SelectRows(F.SJLScenes, 1, 2)
@@ -174,7 +174,7 @@ Public Class ChapterSceneTests
     End Sub
 
     <Fact>
-    Public Sub J38_CutScenesPasteIntoAnotherChapterAndARecordDroppedOnAChapterJoinsItsScenes()
+    Public Sub CutScenesPasteIntoAnotherChapterAndARecordDroppedOnAChapterJoinsItsScenes()
         Dim F = Open()
         Try
             ClickRow(F.SJLChapters, 1)
@@ -207,7 +207,7 @@ Public Class ChapterSceneTests
     End Sub
 
     <Fact>
-    Public Sub J39_ScenesCopiedFromOneProjectArePastedIntoAnother()
+    Public Sub ScenesCopiedFromOneProjectArePastedIntoAnother()
         Dim Source = Open()
         Try
             SelectRows(Source.SJLScenes, 2)
@@ -228,7 +228,7 @@ Public Class ChapterSceneTests
     End Sub
 
     <Fact>
-    Public Sub J40_SceneTabFieldsAreSavedWhenTheyLoseFocusAndTheirLinksOpen()
+    Public Sub SceneTabFieldsAreSavedWhenTheyLoseFocusAndTheirLinksOpen()
         Dim Record As String = StandInOpener()
         Dim F = Open()
         Try
@@ -250,7 +250,7 @@ Public Class ChapterSceneTests
     End Sub
 
     <Fact>
-    Public Sub J41_FirstSentenceBecomesTheTitleOfEachSelectedScene()
+    Public Sub FirstSentenceBecomesTheTitleOfEachSelectedScene()
         Dim F = Open()
         Try
             F.cProject.SceneByID(2).Markup = "Thunder rolled. The storm broke."
@@ -271,7 +271,7 @@ Public Class ChapterSceneTests
     End Sub
 
     <Fact>
-    Public Sub J42_BlankLinesGoFromOneSceneAndFormattingFromAll()
+    Public Sub BlankLinesGoFromOneSceneAndFormattingFromAll()
         Dim F = Open()
         Try
             F.cProject.SceneByID(2).Markup = "One." & vbCrLf & vbCrLf & "Two."
@@ -290,7 +290,7 @@ Public Class ChapterSceneTests
     End Sub
 
     <Fact>
-    Public Sub J43_SceneEditedInAnExternalEditorIsTakenBack()
+    Public Sub SceneEditedInAnExternalEditorIsTakenBack()
         Dim Record As String = StandInOpener()
         Dim F = Open()
         Try
@@ -310,7 +310,7 @@ Public Class ChapterSceneTests
     End Sub
 
     <Fact>
-    Public Sub J36_SceneSavedInTheEditorRecountsItsChapterAndTheTotal()
+    Public Sub SceneSavedInTheEditorRecountsItsChapterAndTheTotal()
         Dim F = Open()
         Try
             Assert.True(F.EditScene(2))
@@ -329,7 +329,7 @@ Public Class ChapterSceneTests
     End Sub
 
     <Fact>
-    Public Sub J38_SceneDraggedOntoAnotherChapterShowsInItsSceneList()
+    Public Sub SceneDraggedOntoAnotherChapterShowsInItsSceneList()
         Dim F = Open()
         Try
             ClickRow(F.SJLChapters, 1)
@@ -361,7 +361,7 @@ Public Class ChapterSceneTests
     End Sub
 
     <Fact>
-    Public Sub J38_ChapterDraggedOntoAnotherWithTheMouseMovesWhetherReleasedAtOnceOrAfterAPause()
+    Public Sub ChapterDraggedOntoAnotherWithTheMouseMovesWhetherReleasedAtOnceOrAfterAPause()
         Dim F = Open()
         Try
             For Each Hold As String In {"0", "0.5", "1.5"}
@@ -379,7 +379,7 @@ Public Class ChapterSceneTests
     End Sub
 
     <Fact>
-    Public Sub J50_NewNoteIsSavedAndDeletedNotesLeaveTheList()
+    Public Sub NewNoteIsSavedAndDeletedNotesLeaveTheList()
         Dim F = Open()
         Try
             F.TabControlMain.SelectedTab = F.tabProjectNotes

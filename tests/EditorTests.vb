@@ -59,7 +59,7 @@ Public Class EditorTests
     End Sub
 
     <Fact>
-    Public Sub J74_TypedTextIsSavedAndShownAgain()
+    Public Sub TypedTextIsSavedAndShownAgain()
         Dim F As yWriter7.frmMain = Nothing
         Dim E As yWriter7.frmEditor = OpenEditor(F)
         Try
@@ -93,7 +93,7 @@ Public Class EditorTests
     End Sub
 
     <Fact>
-    Public Sub J75_SceneDetailsAreSaved()
+    Public Sub SceneDetailsAreSaved()
         Dim F As yWriter7.frmMain = Nothing
         Dim E As yWriter7.frmEditor = OpenEditor(F)
         Try
@@ -120,7 +120,7 @@ Public Class EditorTests
     End Sub
 
     <Fact>
-    Public Sub J75_EditedCharacterIsShownInTheEditorsLists()
+    Public Sub EditedCharacterIsShownInTheEditorsLists()
         Dim F As yWriter7.frmMain = Nothing
         Dim E As yWriter7.frmEditor = OpenEditor(F)
         Try
@@ -141,7 +141,7 @@ Public Class EditorTests
     End Sub
 
     <Fact>
-    Public Sub J76_FormattingButtonsGiveMarkup()
+    Public Sub FormattingButtonsGiveMarkup()
         Dim F As yWriter7.frmMain = Nothing
         Dim E As yWriter7.frmEditor = OpenEditor(F)
         Try
@@ -177,7 +177,7 @@ Public Class EditorTests
     End Sub
 
     <Fact>
-    Public Sub J76_CtrlBAndCtrlIFormatTheTextTypedNext()
+    Public Sub CtrlBAndCtrlIFormatTheTextTypedNext()
         Dim F As yWriter7.frmMain = Nothing
         Dim E As yWriter7.frmEditor = OpenEditor(F, 2)
         Try
@@ -190,7 +190,7 @@ Public Class EditorTests
     End Sub
 
     <Fact>
-    Public Sub J76_ParagraphSpacingKeepsTheAlignment()
+    Public Sub ParagraphSpacingKeepsTheAlignment()
         Dim F As yWriter7.frmMain = Nothing
         Dim E As yWriter7.frmEditor = OpenEditor(F)
         Try
@@ -211,7 +211,7 @@ Public Class EditorTests
     End Sub
 
     <Fact>
-    Public Sub J77_TextTools()
+    Public Sub TextTools()
         Dim F As yWriter7.frmMain = Nothing
         Dim E As yWriter7.frmEditor = OpenEditor(F)
         Try
@@ -234,7 +234,7 @@ Public Class EditorTests
     End Sub
 
     <Fact>
-    Public Sub J77_UndoTakesBackTheTypingAndNoOlderText()
+    Public Sub UndoTakesBackTheTypingAndNoOlderText()
         Dim F As yWriter7.frmMain = Nothing
         Dim E As yWriter7.frmEditor = OpenEditor(F)
         Try
@@ -264,7 +264,7 @@ Public Class EditorTests
     End Sub
 
     <Fact>
-    Public Sub J77_FormatIsAnUndoStepOfItsOwn()
+    Public Sub FormatIsAnUndoStepOfItsOwn()
         Dim F As yWriter7.frmMain = Nothing
         Dim E As yWriter7.frmEditor = OpenEditor(F)
         Try
@@ -286,7 +286,7 @@ Public Class EditorTests
     End Sub
 
     <Fact>
-    Public Sub J78_FindAndReplace()
+    Public Sub FindAndReplace()
         Dim F As yWriter7.frmMain = Nothing
         Dim E As yWriter7.frmEditor = OpenEditor(F)
         Try
@@ -310,7 +310,7 @@ Public Class EditorTests
     End Sub
 
     <Fact>
-    Public Sub J79_SpellCheckMarksAndLearnsWords()
+    Public Sub SpellCheckMarksAndLearnsWords()
         Dim F As yWriter7.frmMain = Nothing
         Dim E As yWriter7.frmEditor = OpenEditor(F)
         Try
@@ -337,7 +337,7 @@ Public Class EditorTests
     End Sub
 
     <Fact>
-    Public Sub J80_LookupOpensTheUrlTemplateFromTheSettings()
+    Public Sub LookupOpensTheUrlTemplateFromTheSettings()
         Dim Opened As String = StandInOpener()
         Dim F As yWriter7.frmMain = Nothing
         Dim E As yWriter7.frmEditor = OpenEditor(F)
@@ -360,7 +360,7 @@ Public Class EditorTests
     End Sub
 
     <Fact>
-    Public Sub J81_PronunciationsAreStoredAndUsed()
+    Public Sub PronunciationsAreStoredAndUsed()
         Dim F As yWriter7.frmMain = Nothing
         Dim E As yWriter7.frmEditor = OpenEditor(F)
         Try
@@ -379,7 +379,7 @@ Public Class EditorTests
     End Sub
 
     <Fact>
-    Public Sub J82_SplitOnPresetMarkerMakesScenesAfterTheCurrentOne()
+    Public Sub SplitOnPresetMarkerMakesScenesAfterTheCurrentOne()
         Dim F As yWriter7.frmMain = Nothing
         Dim E As yWriter7.frmEditor = OpenEditor(F)
         Try
@@ -397,7 +397,7 @@ Public Class EditorTests
     End Sub
 
     <Fact>
-    Public Sub J83_KnownNamesAreMarkedAndNewCharacterFromSelection()
+    Public Sub KnownNamesAreMarkedAndNewCharacterFromSelection()
         Dim F As yWriter7.frmMain = Nothing
         Dim E As yWriter7.frmEditor = OpenEditor(F)
         Try
@@ -413,7 +413,7 @@ Public Class EditorTests
     End Sub
 
     <Fact>
-    Public Sub J84_FullScreenAndSettingsPassedToOtherEditors()
+    Public Sub FullScreenAndSettingsPassedToOtherEditors()
         Dim F As yWriter7.frmMain = Nothing
         Dim E As yWriter7.frmEditor = OpenEditor(F)
         Try

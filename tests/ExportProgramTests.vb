@@ -10,7 +10,7 @@ Imports LibSpacejockControls.CustomControls
 Public Class ExportProgramTests
 
     <Fact>
-    Public Sub J28_SelectedScenesBecomeAProjectThatAppendReads()
+    Public Sub SelectedScenesBecomeAProjectThatAppendReads()
         Dim F As yWriter7.frmMain = StartMainWindow(WriteSampleProject(NewFolder()))
         Try
             Dim B As Drawing.Rectangle = F.SJLChapters.Items("1").Bounds
@@ -39,7 +39,7 @@ Public Class ExportProgramTests
     End Sub
 
     <Fact>
-    Public Sub J85_ProjectNamedRelativeToTheCurrentFolderListsItsEbookExporters()
+    Public Sub ProjectNamedRelativeToTheCurrentFolderListsItsEbookExporters()
         Dim FileName As String = WriteSampleProject(NewFolder())
         Dim Exporter As New clsSettings
         Exporter.sSet("Title", "Sample")
@@ -77,7 +77,7 @@ Public Class ExportProgramTests
     End Sub
 
     <Fact>
-    Public Sub J85_EbookAndPresetSwitchesExportAndQuit()
+    Public Sub EbookAndPresetSwitchesExportAndQuit()
         Dim Folder As String = NewFolder()
         Dim FileName As String = WriteSampleProject(Folder)
         Dim P As New clsProject

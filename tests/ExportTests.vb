@@ -135,7 +135,7 @@ Public Class ExportTests
     End Function
 
     <Fact>
-    Public Sub J17_Rtf_OneFile_And_PerChapter()
+    Public Sub Rtf_OneFile_And_PerChapter()
         Dim O = X.AllChapters()
         O.ExportFilename = Exported("Exported Project.rtf")
         Call New clsExportToRTFNew().ExportToRTF(P, O)
@@ -156,7 +156,7 @@ Public Class ExportTests
     End Sub
 
     <Fact>
-    Public Sub J18_Docx()
+    Public Sub Docx()
         Dim O = X.AllChapters()
         O.ExportFilename = Exported("Exported Project.docx")
         Call New clsExportToDocX().ExportToDocX(P, O)
@@ -184,7 +184,7 @@ Public Class ExportTests
     End Function
 
     <Fact>
-    Public Sub J17_J18_J20_DividersAndPageBreaksAroundSkippedScenes()
+    Public Sub DividersAndPageBreaksAroundSkippedScenes()
         ' With unused scenes written, the cut scene at the end of chapter one gets its divider.
         Dim O = X.AllChapters() : O.WithUnused = True
         Assert.Equal({2, 2, 2}, Dividers(O))
@@ -214,7 +214,7 @@ Public Class ExportTests
     End Sub
 
     <Fact>
-    Public Sub J19_SelectedChapters()
+    Public Sub SelectedChapters()
         ' To DocX: the selected chapter only, into ExportedChapters.docx.
         Dim O As New clsPickOpts With {.SceneTextOnly = True, .ExportFilename = Exported("ExportedChapters.docx")}
         O.colPickedChIDs.Add(X.Ch2)
@@ -232,7 +232,7 @@ Public Class ExportTests
     End Sub
 
     <Fact>
-    Public Sub J20_Html()
+    Public Sub Html()
         Dim O = X.AllChapters()
         O.ExportFilename = Exported("Exported Project.html")
         Call New clsExportToHTML().ExportToHTML(P, O)
@@ -247,7 +247,7 @@ Public Class ExportTests
     End Sub
 
     <Fact>
-    Public Sub J21_PlainText()
+    Public Sub PlainText()
         Dim O = X.AllChapters()
         O.ExportFilename = Exported("Exported Project.txt")
         Call New clsExportToText().ExportToText(P, O)
@@ -282,7 +282,7 @@ Public Class ExportTests
     End Sub
 
     <Fact>
-    Public Sub J22_Latex()
+    Public Sub Latex()
         File.WriteAllText(Path.Combine(P.ProjectPath, "Classic.tex"), "\documentclass{book}" & vbCrLf & "\usepackage[normalem]{ulem}" & vbCrLf)
         ' The profile as frmLatexProfile.FormToData writes it.
         SaveLatexExporter(P, "<Title>Classic</Title>" & vbCrLf & "<ISBNVar></ISBNVar>" & vbCrLf & "<PubVar></PubVar>" & vbCrLf & "<LatexFile>Classic.tex</LatexFile>" & vbCrLf & "<Tags></Tags>" & vbCrLf)
@@ -327,7 +327,7 @@ Public Class ExportTests
     End Sub
 
     <Fact>
-    Public Sub J23_Ebook()
+    Public Sub Ebook()
         ' The exporter profile as frmMobiEpub saves it.
         Dim Exporter As New clsSettings
         Exporter.sSet("Title", "Harbour Lights") : Exporter.sSet("Author", "Ann Author")
@@ -367,7 +367,7 @@ Public Class ExportTests
     End Sub
 
     <Fact>
-    Public Sub J24_Presets()
+    Public Sub Presets()
         Dim Preset As New clsExport With {.Title = "Part Two", .ExporterFilename = "PartTwo"}
         Preset.AddChID(X.Ch2)
         AddExport(P, Preset)
@@ -387,7 +387,7 @@ Public Class ExportTests
     End Sub
 
     <Fact>
-    Public Sub J25_Nano()
+    Public Sub Nano()
         Dim Ex = Assert.ThrowsAny(Of Exception)(Sub() ExportNano(P, X.AllChapters()))
         Dim FName As String = Path.Combine(P.ProjectPath, "Exported Nano Text.txt")
         Assert.Contains(FName, Ex.Message)
@@ -398,7 +398,7 @@ Public Class ExportTests
     End Sub
 
     <Fact>
-    Public Sub J26_Outline_Synopsis_Descriptions_Timeline()
+    Public Sub Outline_Synopsis_Descriptions_Timeline()
         ExportOutline(P)
         Dim T As String = File.ReadAllText(Path.Combine(P.ProjectPath, "auto_outline.txt"))
         Assert.Contains("[chapter] Chapter One." & NL & "[scene] Arrival." & NL & "Mara lands.", T)
@@ -425,7 +425,7 @@ Public Class ExportTests
     End Sub
 
     <Fact>
-    Public Sub J27_CharsLocationsItems_Xml_And_Notes()
+    Public Sub CharsLocationsItems_Xml_And_Notes()
         Dim Other As New clsProject
         Dim FChar As String = Exported("ExportedCharacters.xml"), FLoc As String = Exported("ExportedLocations.xml"), FItem As String = Exported("ExportedItems.xml")
         Assert.True(ExportCharacters(P, FChar)) : Assert.True(ExportLocations(P, FLoc)) : Assert.True(ExportItems(P, FItem))
@@ -442,7 +442,7 @@ Public Class ExportTests
     End Sub
 
     <Fact>
-    Public Sub J28_SelectedScenes_AsProject()
+    Public Sub SelectedScenes_AsProject()
         ' The steps of frmMain's "Export selected scenes", with the third scene selected.
         Dim FName As String = Exported("ExportedScenes_007.yw7")
         Dim Exp As New clsProject

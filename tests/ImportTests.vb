@@ -33,7 +33,7 @@ Public Class ImportTests
 #End Region
 
     <Fact>
-    Public Sub J09_WorkInProgressIsSplitIntoChaptersAndScenes()
+    Public Sub WorkInProgressIsSplitIntoChaptersAndScenes()
         Dim Folder As String = NewFolder()
         Dim Wip As String = Path.Combine(Folder, "Novel.docx")
         Assert.True(New clsWriteDocX().WriteMarkup(String.Join(vbCrLf, "My Novel", "Chapter 1", "Anna came [b]home[/b].",
@@ -71,7 +71,7 @@ Public Class ImportTests
     End Sub
 
     <Fact>
-    Public Sub J10_OutlineFileBecomesANewProjectOfThreeScenesAChapter()
+    Public Sub OutlineFileBecomesANewProjectOfThreeScenesAChapter()
         Dim Folder As String = NewFolder()
         Dim Outline As String = Path.Combine(Folder, "Outline.txt")
         WriteLines(Outline, "Anna arrives. She looks around.", "", "The storm breaks! Boats sink.", "Anna finds the lantern", "She meets the keeper.")
@@ -98,7 +98,7 @@ Public Class ImportTests
 
     ''' <summary>Two scenes by one actor, and the Charlist naming him again: each actor becomes one character.</summary>
     <Fact>
-    Public Sub J11_OpenProjectConvertsAYWriter2Project()
+    Public Sub OpenProjectConvertsAYWriter2Project()
         Dim Old As String = NewFolder()
         Dim Yw2 As String = Path.Combine(Old, "Old2.yw2")
         WriteLines(Yw2, "Old Two", "AUTHOR", "Two Author", """Chapter One""", "ch1.txt", """Chapter Two""", "ch2.txt")
@@ -134,7 +134,7 @@ Public Class ImportTests
 
     ''' <summary>yWriter3 (settings files under Data, RTF under RTF) and yWriter4 (one XML file): scenes keep their links.</summary>
     <Fact>
-    Public Sub J11_YWriter3And4ProjectsKeepTheirLinks()
+    Public Sub YWriter3And4ProjectsKeepTheirLinks()
         Dim Three As String = NewFolder()
         WriteLines(Path.Combine(Three, "Old3.yw3"), "Title=Old Three", "Desc=An old &amp; dusty book", "ChapterFile=Chapters.ini",
                    "SceneFile=Scenes.ini", "CharacterFile=Characters.ini", "LocationFile=Locations.ini", "ItemFile=Items.ini")
@@ -196,7 +196,7 @@ Public Class ImportTests
     End Sub
 
     <Fact>
-    Public Sub J12_TextAndRtfFilesBecomeScenesOfTheFocusedChapter()
+    Public Sub TextAndRtfFilesBecomeScenesOfTheFocusedChapter()
         Dim Folder As String = NewFolder()
         Dim F As yWriter7.frmMain = StartMainWindow(WriteSampleProject(Folder))
         Try
@@ -217,7 +217,7 @@ Public Class ImportTests
 
     ''' <summary>A file dropped low on the scene list, where no chapter row lies level with it, still becomes a scene.</summary>
     <Fact>
-    Public Sub J12_FileDroppedOnTheSceneListBecomesAScene()
+    Public Sub FileDroppedOnTheSceneListBecomesAScene()
         Dim Folder As String = NewFolder()
         Dim F As yWriter7.frmMain = StartMainWindow(WriteSampleProject(Folder))
         Try
@@ -237,7 +237,7 @@ Public Class ImportTests
 
     ''' <summary>Characters, locations and items exported from another project are added beside the ones here.</summary>
     <Fact>
-    Public Sub J13_ExportedCharactersLocationsAndItemsAreAdded()
+    Public Sub ExportedCharactersLocationsAndItemsAreAdded()
         Dim Other As New clsProject
         Other.StopAutoSaveTimer()
         Other.CharByID(Other.AddNewChar()).Title = "Mara"
@@ -269,7 +269,7 @@ Public Class ImportTests
     ''' same ID and title in both, is not doubled.
     ''' </summary>
     <Fact>
-    Public Sub J14_AppendedProjectKeepsItsLinksUnderNewIDs()
+    Public Sub AppendedProjectKeepsItsLinksUnderNewIDs()
         Dim Other As New clsProject
         Assert.True(Other.CreateEmptyProject(Path.Combine(NewFolder(), "Other.yw7")))
         Dim Anna As Integer = Other.AddNewChar() : Other.CharByID(Anna).Title = "Anna"
@@ -304,7 +304,7 @@ Public Class ImportTests
 
     ''' <summary>The appended chapters take IDs the appended project also uses; each scene stays in its own chapter.</summary>
     <Fact>
-    Public Sub J14_AppendedScenesStayInTheirChapters()
+    Public Sub AppendedScenesStayInTheirChapters()
         Dim Other As New clsProject
         Assert.True(Other.CreateEmptyProject(Path.Combine(NewFolder(), "Parts.yw7")))
         Dim Chs As Integer() = Enumerable.Range(1, 5).Select(Function(N) Other.AddNewChapter()).ToArray()
@@ -334,7 +334,7 @@ Public Class ImportTests
     ''' ID Martha then gets, and so on); the saved scene lists them in its own order, Martha still the viewpoint.
     ''' </summary>
     <Fact>
-    Public Sub J14_AppendedSceneKeepsTheOrderOfItsLinks()
+    Public Sub AppendedSceneKeepsTheOrderOfItsLinks()
         Dim Other As New clsProject
         Assert.True(Other.CreateEmptyProject(Path.Combine(NewFolder(), "Copper.yw7")))
         Dim Sc As New clsScene With {.Title = "The sample"}
@@ -364,7 +364,7 @@ Public Class ImportTests
     End Sub
 
     <Fact>
-    Public Sub J15_OutlineInsideTheProjectAddsChaptersAndScenes()
+    Public Sub OutlineInsideTheProjectAddsChaptersAndScenes()
         Dim F As yWriter7.frmMain = StartMainWindow(WriteSampleProject(NewFolder()))
         Try
             Answering(Sub() F.ApplyOutlineToolStripMenuItem.PerformClick(),
@@ -394,7 +394,7 @@ Public Class ImportTests
 
     ''' <summary>Each line of the current scene becomes a scene; a blank line starts the next chapter.</summary>
     <Fact>
-    Public Sub J15_LinesOfTheCurrentSceneBecomeScenesAndChapters()
+    Public Sub LinesOfTheCurrentSceneBecomeScenesAndChapters()
         Dim F As yWriter7.frmMain = StartMainWindow(WriteSampleProject(NewFolder()))
         Try
             Dim Storm As clsScene = SceneTitled(F.cProject, "Storm")
@@ -413,7 +413,7 @@ Public Class ImportTests
 
     ''' <summary>Chapters exported for proofing, edited outside and imported back, replace the scenes' text.</summary>
     <Fact>
-    Public Sub J16_ProofedChaptersReplaceTheScenesText()
+    Public Sub ProofedChaptersReplaceTheScenesText()
         Dim Folder As String = NewFolder()
         Dim F As yWriter7.frmMain = StartMainWindow(WriteSampleProject(Folder))
         Try

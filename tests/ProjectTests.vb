@@ -16,7 +16,7 @@ Public Class ProjectTests
     End Function
 
     <Fact>
-    Public Sub J01_CreateEmptyProject_SavesTheOpenOneFirst()
+    Public Sub CreateEmptyProject_SavesTheOpenOneFirst()
         Dim OldFile As String = WriteSampleProject(NewFolder())
         Dim NewFile As String = Path.Combine(NewFolder(), "Empty.yw7")
         Dim F As yWriter7.frmMain = StartMainWindow(OldFile)
@@ -48,7 +48,7 @@ Public Class ProjectTests
     End Sub
 
     <Fact>
-    Public Sub J02_ProjectWizard_MakesTheSampleProjectWithTitleAndAuthor()
+    Public Sub ProjectWizard_MakesTheSampleProjectWithTitleAndAuthor()
         Dim Folder As String = NewFolder()
         Dim F As yWriter7.frmMain = StartMainWindow(WriteSampleProject(NewFolder()))
         Try
@@ -65,7 +65,7 @@ Public Class ProjectTests
     End Sub
 
     <Fact>
-    Public Sub J02_ProjectWizard_RefusesAFolderThatHoldsAProject()
+    Public Sub ProjectWizard_RefusesAFolderThatHoldsAProject()
         Dim Folder As String = NewFolder()
         File.WriteAllText(Path.Combine(Folder, "Other.yw7"), "")
         Dim F As yWriter7.frmMain = StartMainWindow(WriteSampleProject(NewFolder()))
@@ -78,7 +78,7 @@ Public Class ProjectTests
     End Sub
 
     <Fact>
-    Public Sub J03_OpenDialog_RecentList_AndReopenAtStart()
+    Public Sub OpenDialog_RecentList_AndReopenAtStart()
         Dim A As String = WriteSampleProject(NewFolder())
         Dim B As String = WriteSampleProject(NewFolder())
         Dim F As yWriter7.frmMain = StartMainWindow(A)
@@ -114,7 +114,7 @@ Public Class ProjectTests
     End Sub
 
     <Fact>
-    Public Sub J04_Save_Menu_Keys_AndAutosave()
+    Public Sub Save_Menu_Keys_AndAutosave()
         Dim ProjectFile As String = WriteSampleProject(NewFolder())
         Dim F As yWriter7.frmMain = StartMainWindow(ProjectFile)
         Try
@@ -158,7 +158,7 @@ Public Class ProjectTests
     End Sub
 
     <Fact>
-    Public Sub J05_Close_SavesBacksUpAndUnlocks()
+    Public Sub Close_SavesBacksUpAndUnlocks()
         Dim ProjectFile As String = WriteSampleProject(NewFolder())
         Dim F As yWriter7.frmMain = StartMainWindow(ProjectFile)
         Try
@@ -176,7 +176,7 @@ Public Class ProjectTests
     End Sub
 
     <Fact>
-    Public Sub J07_ProjectSettings_AreSavedAndReadBack()
+    Public Sub ProjectSettings_AreSavedAndReadBack()
         Dim ProjectFile As String = WriteSampleProject(NewFolder())
         Dim Folder As String = Path.GetDirectoryName(ProjectFile)
         Dim F As yWriter7.frmMain = StartMainWindow(ProjectFile)
@@ -238,7 +238,7 @@ Public Class ProjectTests
     End Sub
 
     <Fact>
-    Public Sub J08_ProjectAndGlobalVariables()
+    Public Sub ProjectAndGlobalVariables()
         Dim ProjectFile As String = WriteSampleProject(NewFolder())
         Dim F As yWriter7.frmMain = StartMainWindow(ProjectFile)
         Try

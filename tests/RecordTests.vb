@@ -41,7 +41,7 @@ Public Class RecordTests
     End Sub
 
     <Fact>
-    Public Sub J44_NewCharacterWithPictureIsListedEditedSavedAndCounted()
+    Public Sub NewCharacterWithPictureIsListedEditedSavedAndCounted()
         Dim Folder As String = NewFolder()
         Dim F As yWriter7.frmMain = StartMainWindow(WriteSampleProject(Folder))
         Try
@@ -87,7 +87,7 @@ Public Class RecordTests
     End Sub
 
     <Fact>
-    Public Sub J45_LocationAddedInTheListWindowWithPicture_CancelledAddLeavesNone()
+    Public Sub LocationAddedInTheListWindowWithPicture_CancelledAddLeavesNone()
         Dim Folder As String = NewFolder()
         Dim F As yWriter7.frmMain = StartMainWindow(WriteSampleProject(Folder))
         Try
@@ -117,7 +117,7 @@ Public Class RecordTests
     End Sub
 
     <Fact>
-    Public Sub J46_ItemAddedFromTheMenuAndEditedFromTheItemsTab()
+    Public Sub ItemAddedFromTheMenuAndEditedFromTheItemsTab()
         Dim Folder As String = NewFolder()
         Dim F As yWriter7.frmMain = StartMainWindow(WriteSampleProject(Folder))
         Try
@@ -150,7 +150,7 @@ Public Class RecordTests
     End Sub
 
     <Fact>
-    Public Sub J47_CharactersAttachedThroughTheChooserTheContextMenuAndTheDeleteKey()
+    Public Sub CharactersAttachedThroughTheChooserTheContextMenuAndTheDeleteKey()
         Dim F As yWriter7.frmMain = StartMainWindow(WriteSampleProject(NewFolder()))
         Try
             F.cProject.CharByID(F.cProject.AddNewChar()).Title = "Bob"
@@ -191,7 +191,7 @@ Public Class RecordTests
     End Sub
 
     <Fact>
-    Public Sub J48_CharactersAreAttachedWhereTheirNameOrAlternateNameIsUsed()
+    Public Sub CharactersAreAttachedWhereTheirNameOrAlternateNameIsUsed()
         Dim F As yWriter7.frmMain = StartMainWindow(WriteSampleProject(NewFolder()))
         Try
             F.cProject.CharByID(1).AKA = "She"
@@ -204,7 +204,7 @@ Public Class RecordTests
     End Sub
 
     <Fact>
-    Public Sub J49_CharacterCopiedFromOneProjectIsPastedIntoAnother()
+    Public Sub CharacterCopiedFromOneProjectIsPastedIntoAnother()
         Clipboard.Clear()
         Dim A As yWriter7.frmMain = StartMainWindow(WriteSampleProject(NewFolder()))
         Try

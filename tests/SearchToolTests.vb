@@ -19,7 +19,7 @@ Public Class SearchToolTests
     End Function
 
     <Fact>
-    Public Sub J51_FindShowsEachHitSelectedInItsSceneForwardsAndBackwards()
+    Public Sub FindShowsEachHitSelectedInItsSceneForwardsAndBackwards()
         Dim F = Open()
         Try
             F.ToolStripItemFind.PerformClick()
@@ -45,7 +45,7 @@ Public Class SearchToolTests
     End Sub
 
     <Fact>
-    Public Sub J52_UserProblemWordIsFoundAndF5SwapsInItsReplacement()
+    Public Sub UserProblemWordIsFoundAndF5SwapsInItsReplacement()
         Dim F = Open()
         Try
             ' Search - Find problem words - User defined - Edit problem words: add "night" with "evening".
@@ -73,7 +73,7 @@ Public Class SearchToolTests
     End Sub
 
     <Fact>
-    Public Sub J52_F5SwapsOnlyTheWholeProblemWordTheSearchFound()
+    Public Sub F5SwapsOnlyTheWholeProblemWordTheSearchFound()
         Dim F = Open()
         Try
             F.cProject.SceneByID(2).Markup = "The storm broke at night over Knightsbridge at midnight."
@@ -97,7 +97,7 @@ Public Class SearchToolTests
     End Sub
 
     <Fact>
-    Public Sub J52_PredefinedDuplicateWordAndOddQuoteSearchesGoToTheirScene()
+    Public Sub PredefinedDuplicateWordAndOddQuoteSearchesGoToTheirScene()
         Dim F = Open()
         Try
             F.cProject.SceneByID(3).Markup = "Then she said ""go the the way."
@@ -125,7 +125,7 @@ Public Class SearchToolTests
     End Sub
 
     <Fact>
-    Public Sub J53_GlobalReplaceChangesEveryTextFieldButIsRefusedWhileASceneIsOpen()
+    Public Sub GlobalReplaceChangesEveryTextFieldButIsRefusedWhileASceneIsOpen()
         Dim F = Open()
         Try
             With F.cProject
@@ -165,7 +165,7 @@ Public Class SearchToolTests
     End Sub
 
     <Fact>
-    Public Sub J54_SpellingListFindsTheWordAndEditedCustomDictionaryDropsIt()
+    Public Sub SpellingListFindsTheWordAndEditedCustomDictionaryDropsIt()
         Dim OldPath As String = Environment.GetEnvironmentVariable("PATH")
         StandInOpener("echo wierd >> ""$1""")
         Dim F = Open()
@@ -208,7 +208,7 @@ Public Class SearchToolTests
     End Sub
 
     <Fact>
-    Public Sub J55_StoryboardCardsMoveToAnotherViewpointOrPlaceOpenTheSceneAndPreview()
+    Public Sub StoryboardCardsMoveToAnotherViewpointOrPlaceOpenTheSceneAndPreview()
         Dim F = Open()
         Try
             F.mnuStoryboard.PerformClick()
@@ -252,7 +252,7 @@ Public Class SearchToolTests
     End Sub
 
     <Fact>
-    Public Sub J56_SceneListSetsStatusCopiesPrintsAndEditsAndTheGridListsTheScenes()
+    Public Sub SceneListSetsStatusCopiesPrintsAndEditsAndTheGridListsTheScenes()
         Dim OldPath As String = Environment.GetEnvironmentVariable("PATH")
         Dim Record As String = StandInOpener()
         Dim F = Open()
@@ -302,7 +302,7 @@ Public Class SearchToolTests
     End Sub
 
     <Fact>
-    Public Sub J57_RatingsChartDrawsTheFourFieldsAndItsLegendTogglesEachLine()
+    Public Sub RatingsChartDrawsTheFourFieldsAndItsLegendTogglesEachLine()
         Dim F = Open()
         Try
             F.cProject.SceneByID(2).Field(2) = 9
@@ -328,7 +328,7 @@ Public Class SearchToolTests
     End Sub
 
     <Fact>
-    Public Sub J58_WordUsageCountsSortsCopiesAndShowsAWordInItsSceneAndTheEditorCountsItsScene()
+    Public Sub WordUsageCountsSortsCopiesAndShowsAWordInItsSceneAndTheEditorCountsItsScene()
         Dim F = Open()
         Try
             Dim Seen As New List(Of String)
@@ -365,7 +365,7 @@ Public Class SearchToolTests
     End Sub
 
     <Fact>
-    Public Sub J59_WordTargetWorksOutTheDailyWordsBetweenPickedDatesAndIsSaved()
+    Public Sub WordTargetWorksOutTheDailyWordsBetweenPickedDatesAndIsSaved()
         Dim F = Open()
         Try
             Dim Seen As New List(Of String)
@@ -390,7 +390,7 @@ Public Class SearchToolTests
     End Sub
 
     <Fact>
-    Public Sub J60_DailyLogResetsTodayCopiesAndWipesAndTheStatusBarShowsTodaysWords()
+    Public Sub DailyLogResetsTodayCopiesAndWipesAndTheStatusBarShowsTodaysWords()
         Dim F = Open()
         Try
             Assert.Equal("Total words: 17 (Added today: 17)", F.tssWordcount.Text)

@@ -23,7 +23,7 @@ Public Class SettingsTests
     End Function
 
     <Fact>
-    Public Sub J67_PathsAndInterfaceFontSizeAreKeptForTheNextStart()
+    Public Sub PathsAndInterfaceFontSizeAreKeptForTheNextStart()
         Dim Inc As String = NewFolder(), Ebook As String = NewFolder()
         Dim F As yWriter7.frmMain = StartMainWindow(WriteSampleProject(NewFolder()))
         Dim F2 As yWriter7.frmMain = Nothing
@@ -68,7 +68,7 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
-    Public Sub J68_ThemeIsAppliedSavedAndLoadedAgainFromTheEditor()
+    Public Sub ThemeIsAppliedSavedAndLoadedAgainFromTheEditor()
         Dim F As yWriter7.frmMain = StartMainWindow(WriteSampleProject(NewFolder()))
         Dim Field As String = LibSpacejockWin.ColourNamesBase.FieldBG
         Dim Applied As Integer() = Nothing
@@ -110,7 +110,7 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
-    Public Sub J69_LanguageFileSwitchesTheTextsAndIsRewrittenFromTheTemplate()
+    Public Sub LanguageFileSwitchesTheTextsAndIsRewrittenFromTheTemplate()
         Dim Folder As String = Path.Combine(LibSpacejockWin.App.Path, "Languages")
         Directory.CreateDirectory(Folder)
         Dim French As String = Path.Combine(Folder, "French.txt")
@@ -141,7 +141,7 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
-    Public Sub J69_TemplateAndLanguageLeaveTheRecordsDataInTheEditWindows()
+    Public Sub TemplateAndLanguageLeaveTheRecordsDataInTheEditWindows()
         Dim Folder As String = Path.Combine(LibSpacejockWin.App.Path, "Languages")
         Directory.CreateDirectory(Folder)
         Dim French As String = Path.Combine(Folder, "French.txt")
@@ -198,7 +198,7 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
-    Public Sub J70_DebugZipContentRtfLoggingFoldersAndRefresh()
+    Public Sub DebugZipContentRtfLoggingFoldersAndRefresh()
         Dim F As yWriter7.frmMain = StartMainWindow(WriteSampleProject(NewFolder()))
         Try
             F.EnableExtraLoggingToolStripMenuItem.PerformClick()

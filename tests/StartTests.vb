@@ -23,7 +23,7 @@ Public Class StartTests
     End Sub
 
     <Fact>
-    Public Sub J06_ClosingTheMainWindowStoresTheLayoutBacksUpUnlocksAndEnds()
+    Public Sub ClosingTheMainWindowStoresTheLayoutBacksUpUnlocksAndEnds()
         Dim Folder As String = NewFolder()
         Dim ProjectFile As String = WriteSampleProject(Folder)
         Dim Config As String = NewFolder()

@@ -68,7 +68,7 @@ Public Class WebTests
     ''' <summary>J71: the check at start reports a newer version in the status bar; clicking it shows the notes, and
     ''' Download saves the installer in the data folder and records it to run at exit.</summary>
     <Fact>
-    Public Sub J71_NewerVersionIsReportedDownloadedAndRecordedToRunAtExit()
+    Public Sub NewerVersionIsReportedDownloadedAndRecordedToRunAtExit()
         ServeUpdates("release/version.txt", "# latest" & vbLf & "99.1" & vbLf & "setup.bin", "release/details.txt", "Faster saving.", "release/setup.bin", "installer")
         cSettings.DeleteSettingByName("UpdaterLastCheck")
         F.TimerUpdate.Interval = 50
@@ -91,7 +91,7 @@ Public Class WebTests
     ''' <summary>J71: "no newer version" (beta channel, Debug menu) and "server not reachable" (Tools menu) each give
     ''' their message and status.</summary>
     <Fact>
-    Public Sub J71_LatestVersionAndUnreachableServerEachGiveTheirMessage()
+    Public Sub LatestVersionAndUnreachableServerEachGiveTheirMessage()
         ServeUpdates("beta/version.txt", LibSpacejockWin.App.App.Version)
         Dim Message As String = ""
         Dim Check = Sub(Item As ToolStripMenuItem)
@@ -117,7 +117,7 @@ Public Class WebTests
     ''' <summary>J72: a name and serial typed into Register are refused, so the title keeps the unregistered text;
     ''' About turns its link into "Register ..." and opens the register page.</summary>
     <Fact>
-    Public Sub J72_RegistrationIsRefusedAndAboutLinksToRegistering()
+    Public Sub RegistrationIsRefusedAndAboutLinksToRegistering()
         WithDialog(Of LibSpacejockWin.frmReg)(Sub() F.RegisterToolStripMenuItem.PerformClick(),
                                               Sub(D)
                                                   Dim Boxes = D.Controls(0).Controls.OfType(Of TextBox).ToArray
@@ -140,7 +140,7 @@ Public Class WebTests
     ''' <summary>J73: keyboard shortcuts and command-line options are shown as text; the manuals, the sample project and
     ''' every web link (the two author links included) are handed to the system's opener as the code names them.</summary>
     <Fact>
-    Public Sub J73_HelpAndLinksOpenWhatTheCodeNames()
+    Public Sub HelpAndLinksOpenWhatTheCodeNames()
         Dim Texts As New List(Of String)
         For Each Item In {F.KeyboardShortcutsToolStripMenuItem, F.CommandlineOptionsToolStripMenuItem, F.ViewYWriter7SampleProjectZIPFileToolStripMenuItem}
             WithDialog(Of Form)(Sub() Item.PerformClick(), Sub(D)
@@ -169,7 +169,7 @@ Public Class WebTests
     ''' <summary>J73: Help > Manual and the sample project item name files beside the program; the sample zip,
     ''' extracted into an empty folder, opens through Project > Open Project with its chapter and two scenes.</summary>
     <Fact>
-    Public Sub J73_ManualAndSampleProjectAreFilesBesideTheProgram()
+    Public Sub ManualAndSampleProjectAreFilesBesideTheProgram()
         F.mnuManual.PerformClick()
         Answering(Sub() F.ViewYWriter7SampleProjectZIPFileToolStripMenuItem.PerformClick(), Reply(DialogResult.OK))
         ' The runner runs a shadow copy of the assemblies alone: the files are looked for in the program's own folder.

@@ -4,7 +4,7 @@ Imports System.Windows.Forms
 Imports LibSpacejockControls.CustomControls
 
 ''' <summary>
-''' [chapters]: chapters, scenes and project notes in the main window (J34-J43, J50), driven through the menus, lists and
+''' [chapters]: chapters, scenes and project notes in the main window, driven through the menus, lists and
 ''' scene tabs of a main window opened on the sample project (chapters 1 "Chapter One" [scenes 1 Arrival, 2 Storm] and
 ''' 2 "Chapter Two" [scene 3 Departure]).
 ''' </summary>

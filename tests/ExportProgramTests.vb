@@ -4,8 +4,8 @@ Imports System.Windows.Forms
 Imports LibSpacejockControls.CustomControls
 
 ''' <summary>
-''' [export], the program side: the selected-scenes project through the main window's menu (J28) and the unattended
-''' command-line exports (J85 part 2) through the real program run as a child process, since they end with End.
+''' [export], the program side: the selected-scenes project through the main window's menu and the unattended
+''' command-line exports through the real program run as a child process, since they end with End.
 ''' </summary>
 Public Class ExportProgramTests
 

@@ -464,7 +464,7 @@ Public Class ExportTests
         Exp.ClearWordLogs()
         Assert.True(Exp.CriticalSave)
 
-        ' Read back as Append (J14) loads the second project.
+        ' Read back as Append loads the second project.
         Dim Back As New clsProject
         Assert.True(Back.LoadProjV7(FName))
         Assert.Equal("She left [b]early[/b] with the lantern.", Back.SceneByID(X.Sc3).Markup)

@@ -102,7 +102,7 @@ End Class
 ''' <summary>Each report run as its menu item runs it; the HTML must hold the project's data.</summary>
 Public Class ReportTests
 
-    ''' <summary>J29: whole project, selected chapters, chapter notes, with the report width setting.</summary>
+    ''' <summary>Whole project, selected chapters, chapter notes, with the report width setting.</summary>
     <Fact>
     Public Sub ProjectAndChapterReports()
         Using R As New ReportProject
@@ -129,7 +129,7 @@ Public Class ReportTests
         End Using
     End Sub
 
-    ''' <summary>J30: scene, scene notes, index cards, scene list (plain and with tags), scenes per tag, editor print and yBook.</summary>
+    ''' <summary>Scene, scene notes, index cards, scene list (plain and with tags), scenes per tag, editor print and yBook.</summary>
     <Fact>
     Public Sub SceneReports()
         Using R As New ReportProject
@@ -190,7 +190,7 @@ Public Class ReportTests
         End Using
     End Sub
 
-    ''' <summary>J31: summary, brief synopsis, full synopsis, selected highlights.</summary>
+    ''' <summary>Summary, brief synopsis, full synopsis, selected highlights.</summary>
     <Fact>
     Public Sub SynopsisReports()
         Using R As New ReportProject
@@ -223,7 +223,7 @@ Public Class ReportTests
         End Using
     End Sub
 
-    ''' <summary>J32: work schedule for one status and for all, daily writing target, one-day worksheet.</summary>
+    ''' <summary>Work schedule for one status and for all, daily writing target, one-day worksheet.</summary>
     <Fact>
     Public Sub PlanningReports()
         Using R As New ReportProject
@@ -269,7 +269,7 @@ Public Class ReportTests
     End Sub
 
     ''' <summary>
-    ''' J33: the character, item and location lists as their menu items ask for them (PrintList),
+    ''' The character, item and location lists as their menu items ask for them (PrintList),
     ''' the lists per tag, scenes per character, location and item, and notes (selected and all).
     ''' </summary>
     <Fact>

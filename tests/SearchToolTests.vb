@@ -3,8 +3,8 @@ Imports System.Reflection
 Imports System.Windows.Forms
 
 ''' <summary>
-''' [search] and [tools]: find, problem words, global replace, spelling list (J51-J54); storyboard, scene list and grid,
-''' ratings chart, word usage, word target, daily log (J55-J60), driven through the menus of a main window opened on the
+''' [search] and [tools]: find, problem words, global replace, spelling list; storyboard, scene list and grid,
+''' ratings chart, word usage, word target, daily log, driven through the menus of a main window opened on the
 ''' sample project (chapters 1 "Chapter One" [scenes 1 Arrival "Anna came to the harbour with the lantern.", 2 Storm
 ''' "The storm broke at night."] and 2 "Chapter Two" [scene 3 Departure "She left at dawn."]).
 ''' </summary>

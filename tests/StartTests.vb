@@ -2,7 +2,7 @@ Imports System.Diagnostics
 Imports System.Runtime.InteropServices
 
 ''' <summary>
-''' [start]: the program opens its main window on the project named on its command line; closing that window (J06)
+''' [start]: the program opens its main window on the project named on its command line; closing that window
 ''' saves, backs up, unlocks and ends the program, so it runs as a child process and is closed through X as a window
 ''' manager closes a window.
 ''' </summary>

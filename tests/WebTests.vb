@@ -65,7 +65,7 @@ Public Class WebTests
         Return If(File.Exists(Record), File.ReadAllLines(Record), {})
     End Function
 
-    ''' <summary>J71: the check at start reports a newer version in the status bar; clicking it shows the notes, and
+    ''' <summary>The check at start reports a newer version in the status bar; clicking it shows the notes, and
     ''' Download saves the installer in the data folder and records it to run at exit.</summary>
     <Fact>
     Public Sub NewerVersionIsReportedDownloadedAndRecordedToRunAtExit()
@@ -88,7 +88,7 @@ Public Class WebTests
         Assert.Equal(Installer, GetType(yWriter7.frmMain).GetField("RunOnExit", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(F))
     End Sub
 
-    ''' <summary>J71: "no newer version" (beta channel, Debug menu) and "server not reachable" (Tools menu) each give
+    ''' <summary>"No newer version" (beta channel, Debug menu) and "server not reachable" (Tools menu) each give
     ''' their message and status.</summary>
     <Fact>
     Public Sub LatestVersionAndUnreachableServerEachGiveTheirMessage()
@@ -114,7 +114,7 @@ Public Class WebTests
         Assert.Equal("Update check failed", F.tssStatus.Text)
     End Sub
 
-    ''' <summary>J72: a name and serial typed into Register are refused, so the title keeps the unregistered text;
+    ''' <summary>A name and serial typed into Register are refused, so the title keeps the unregistered text;
     ''' About turns its link into "Register ..." and opens the register page.</summary>
     <Fact>
     Public Sub RegistrationIsRefusedAndAboutLinksToRegistering()
@@ -137,7 +137,7 @@ Public Class WebTests
         Assert.Equal({"http://www.author.example/" & F.ProgName & "_Register.html"}, Opened(1))
     End Sub
 
-    ''' <summary>J73: keyboard shortcuts and command-line options are shown as text; the manuals, the sample project and
+    ''' <summary>Keyboard shortcuts and command-line options are shown as text; the manuals, the sample project and
     ''' every web link (the two author links included) are handed to the system's opener as the code names them.</summary>
     <Fact>
     Public Sub HelpAndLinksOpenWhatTheCodeNames()
@@ -166,7 +166,7 @@ Public Class WebTests
         Assert.Equal(Expected.OrderBy(Function(S) S), Opened(Expected.Length).OrderBy(Function(S) S))
     End Sub
 
-    ''' <summary>J73: Help > Manual and the sample project item name files beside the program; the sample zip,
+    ''' <summary>Help > Manual and the sample project item name files beside the program; the sample zip,
     ''' extracted into an empty folder, opens through Project > Open Project with its chapter and two scenes.</summary>
     <Fact>
     Public Sub ManualAndSampleProjectAreFilesBesideTheProgram()

@@ -48,6 +48,7 @@ Public Class SearchToolTests
     Public Sub UserProblemWordIsFoundAndF5SwapsInItsReplacement()
         Dim F = Open()
         Try
+            F.cProject.SceneByID(2).Markup = "The storm broke at night over Knightsbridge."
             ' Search - Find problem words - User defined - Edit problem words: add "night" with "evening".
             WithDialog(Of yWriter7.frmProblemWords)(Sub() F.mnuUD.DropDownItems(0).PerformClick(),
                                                     Sub(D)
@@ -64,33 +65,10 @@ Public Class SearchToolTests
             Assert.Equal({2, "night"}, New Object() {F.CurrentScID, F.txtBody.SelectedText})
             Dim Said As New List(Of String)
             Answering(Sub() Raise(F, "OnKeyDown", New KeyEventArgs(Keys.F5)), Read(Said))
-            Assert.Equal("The storm broke at evening.", F.cProject.SceneByID(2).PlainText)
-            Assert.Equal("The storm broke at evening.", F.txtBody.Text)
+            ' Only the whole word that the search found is swapped, not the "night" inside "Knightsbridge".
+            Assert.Equal("The storm broke at evening over Knightsbridge.", F.cProject.SceneByID(2).PlainText)
+            Assert.Equal("The storm broke at evening over Knightsbridge.", F.txtBody.Text)
             Assert.Contains("No more matches", Said.Single())
-        Finally
-            F.Dispose()
-        End Try
-    End Sub
-
-    <Fact>
-    Public Sub F5SwapsOnlyTheWholeProblemWordTheSearchFound()
-        Dim F = Open()
-        Try
-            F.cProject.SceneByID(2).Markup = "The storm broke at night over Knightsbridge at midnight."
-            WithDialog(Of yWriter7.frmProblemWords)(Sub() F.mnuUD.DropDownItems(0).PerformClick(),
-                                                    Sub(D)
-                                                        WithDialog(Of yWriter7.frmProblemWord)(Sub() D.cmdAdd.PerformClick(),
-                                                                                               Sub(W)
-                                                                                                   W.txtProblemWord.Text = "night"
-                                                                                                   W.txtReplacement.Text = "evening"
-                                                                                                   W.cmdOK.PerformClick()
-                                                                                               End Sub)
-                                                        D.cmdOK.PerformClick()
-                                                    End Sub)
-            F.mnuUD.DropDownItems(1).PerformClick()
-            Assert.Equal({2, "night"}, New Object() {F.CurrentScID, F.txtBody.SelectedText})
-            Answering(Sub() Raise(F, "OnKeyDown", New KeyEventArgs(Keys.F5)), Read(New List(Of String)))
-            Assert.Equal("The storm broke at evening over Knightsbridge at midnight.", F.cProject.SceneByID(2).PlainText)
         Finally
             F.Dispose()
         End Try

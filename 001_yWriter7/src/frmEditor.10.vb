@@ -10,13 +10,8 @@ Imports LibSpacejockWin.cDelay
 Imports LibSpacejockWin.modMy
 Imports LibSpacejockWin.SJSpeech
 Imports LibSpacejockWin.SJSpeech.modAvailable
-Imports LibSpacejockWin.SJShell.modFonts
 Imports LibSpacejockWin.Globals.modGlobals
-Imports LibSpacejockWin.cRTF.modRTF
 Imports LibYW7.modFormatting
-Imports yWriter7.cProject
-Imports yWriter7.modAutosave
-Imports yWriter7.modConstants
 Imports yWriter7.modEditorSubs
 Imports yWriter7.modVariables
 

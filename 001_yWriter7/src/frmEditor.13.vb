@@ -3,7 +3,6 @@ Option Explicit On
 Imports LibYW7
 Imports LibSpacejock
 Imports LibSpacejock.SJFind
-Imports LibSpacejock.SJDictionary
 Imports LibSpacejock.SJSpell
 Imports LibSpacejockControls.CustomControls
 Imports LibSpacejockWin

@@ -7,7 +7,6 @@ Imports LibSpacejock
 Imports LibSpacejock.Compat.CompatStd
 Imports LibSpacejockWin.Globals
 Imports LibSpacejockWin
-Imports LibYW7.Structures
 Imports LibYW7.clsScene
 Imports LibYW7
 Imports yWriter7.YWSubs

@@ -8,8 +8,6 @@ Imports LibSpacejock
 Imports LibSpacejockControls
 Imports LibSpacejockWin
 Imports LibSpacejockWin.Globals
-Imports LibSpacejock.Extensions
-Imports LibSpacejockWin.Extensions
 Imports LibYW7
 Imports System.ComponentModel
 Imports LibSpacejock.SJFind

@@ -1,7 +1,6 @@
 Imports System.Xml
 Imports LibSpacejock
 Imports LibSpacejock.XMLClasses
-Imports LibSpacejock.Win32
 Imports LibSpacejock.Compat
 Imports LibYW7
 Imports LibSpacejockWin

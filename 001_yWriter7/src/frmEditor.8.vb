@@ -3,12 +3,10 @@
 Imports LIBYW7
 Imports LibSpacejock.clsRTF
 Imports LibSpacejock.Compat
-Imports LibSpacejock.Enums
 Imports LibSpacejock.XMLClasses
 Imports LibSpacejockWin.clsComboSubs
 
 Imports CM = System.ComponentModel
-Imports LibSpacejock.Modules
 
 #End Region
 

@@ -5,7 +5,6 @@ Imports LibYW7
 Imports LibSpacejock
 Imports LibSpacejock.RTB
 Imports LibSpacejockControls
-Imports LibSpacejockWin.Speech
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Friend Class frmEditor

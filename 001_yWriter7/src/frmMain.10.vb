@@ -5,7 +5,6 @@ Imports LibSpacejock
 Imports LibSpacejockWin
 Imports LibSpacejockWin.Globals
 Imports LibSpacejockControls.CustomControls
-Imports LibYW7.Constants
 Imports yWriter7.modConst
 Imports yWriter7.MainFormSubs
 Imports Microsoft.VisualBasic.ApplicationServices

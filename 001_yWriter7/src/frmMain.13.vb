@@ -7,23 +7,11 @@ Imports LibSpacejockControls.CustomControls
 Imports LibSpacejockWin
 Imports LibSpacejockWin.Globals.modGlobals
 Imports LibYW7
-Imports LibYW7.SupportingProcedures
 Imports Timer = System.Threading.Timer
-Imports DebugOutput = LibYW7.SupportingProcedures
 Imports System.Text.Encoding
-Imports LibYW7.modProjectSubs
-Imports Spell = LibYW7.modSpellChecker
 
-Imports yWriter7.MainFormSubs.modMainChapters
-Imports yWriter7.MainFormSubs.modMainCharacters
 Imports yWriter7.MainFormSubs.modMainCutPaste
 Imports yWriter7.MainFormSubs.modMainDisplay
-Imports yWriter7.MainFormSubs.modMainForm
-Imports yWriter7.MainFormSubs.modMainLocations
-Imports yWriter7.MainFormSubs.modMainNotes
-Imports yWriter7.MainFormSubs.modMainProjectItems
-Imports yWriter7.MainFormSubs.modMainScenes
-Imports yWriter7.MainFormSubs.modSpellCheck
 
 Partial Friend Class frmMain
 	Inherits Form

@@ -1,9 +1,7 @@
-Imports yWriter7.WriterEngine
 Imports yWriter7.MainFormSubs
 Imports System.ComponentModel
 Imports System.Reflection
 Imports System.Web
-Imports Spring_Control
 Imports LibSpacejockControls
 Imports LibSpacejockControls.CustomControls
 Imports LibSpacejock.Globals
@@ -12,8 +10,6 @@ Imports LibSpacejockWin
 Imports LibSpacejockWin.Globals
 Imports LibSpacejock.SJFile
 Imports LibYW7
-Imports LibYW7.Imports_Export
-Imports LibYW7.Reports
 Partial Class frmMain
     Inherits System.Windows.Forms.Form
 

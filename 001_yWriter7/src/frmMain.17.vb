@@ -2,21 +2,13 @@ Imports System.ComponentModel
 Imports System.Reflection
 Imports System.Threading
 Imports LibSpacejock
-Imports LibSpacejock.Mobile
 Imports LibSpacejock.XMLClasses
 Imports LibSpacejockControls.CustomControls
 Imports LibSpacejockWin
 Imports LibSpacejockWin.App
-Imports LibSpacejockWin.DataBinding
 Imports LibSpacejockWin.Globals
 Imports LibYW7
-Imports yWriter7.MainFormSubs.modEditorForm
 Imports yWriter7.MainFormSubs.modMainDisplay
-Imports yWriter7.MainFormSubs.modMainChapters
-Imports yWriter7.MainFormSubs.modMainEditorList
-Imports yWriter7.MainFormSubs.modMainFileOps
-Imports yWriter7.MainFormSubs.modMainUpdateCheck
-Imports yWriter7.MainFormSubs.modSceneReodering
 Imports yWriter7.MainFormSubs.modMainCutPaste
 
 Partial Class frmMain

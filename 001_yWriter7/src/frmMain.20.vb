@@ -8,7 +8,6 @@ Imports LibSpacejockWin.App
 Imports LibSpacejockWin.Globals
 Imports LibSpacejockWin
 Imports LibYW7
-Imports LibYW7.modAPI
 Imports LibYW7.modFormatting
 Imports LibYW7.modGlobals
 Imports yWriter7.MainFormSubs.modMainCutPaste

@@ -2,9 +2,7 @@
 
 Imports System.Collections.Generic
 Imports System.IO
-Imports LibSpacejock.clsCommandLine
 Imports LibSpacejock.SJFile
-Imports LibSpacejockControls.modGlobals
 Imports LibSpacejockControls.CustomControls
 Imports LibSpacejockWin
 Imports LibSpacejockWin.Globals

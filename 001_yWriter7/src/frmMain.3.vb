@@ -3,8 +3,6 @@ Imports System.Web
 Imports System.Runtime.Serialization.Formatters.Binary
 Imports System.Xml.XPath
 Imports System.Windows.Forms
-Imports synoza
-Imports yWriter7.TextBlockCollection
 
 Partial Class frmMain
     Inherits System.Windows.Forms.Form

@@ -1,4 +1,3 @@
-Imports LibYW7DotNet35
 Imports System.Web
 
 Partial Class frmMain

@@ -4,7 +4,6 @@ Imports System.Windows.Forms
 Imports LibSpacejock.SJFind
 Imports LibSpacejockWin
 Imports LibSpacejockWin.Globals
-Imports LibYW7.classes
 Imports yWriter7.MainFormSubs
 Imports LibYW7
 

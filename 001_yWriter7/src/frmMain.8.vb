@@ -5,19 +5,9 @@ Imports LibYW7
 Imports LibSpacejockWin
 Imports LibSpacejockWin.cSubs
 Imports LibSpacejockWin.Globals.modGlobals
-Imports yWriter7.MainFormSubs.modMainCollapse
-Imports yWriter7.MainFormSubs.modMainCut
 Imports yWriter7.MainFormSubs.modMainCutPaste
 Imports yWriter7.MainFormSubs.modMainDisplay
-Imports yWriter7.MainFormSubs.modMainExport
-Imports yWriter7.MainFormSubs.modMainOrder
-Imports yWriter7.MainFormSubs.modMainSetup
-Imports yWriter7.MainFormSubs.modMainXML
-Imports yWriter7.SceneContentSubs
 Imports yWriter7.YWSubs
-Imports yWriter7.LoadSaveSubs.modLoadSaveScenes
-Imports yWriter7.modEditScene
-Imports yWriter7.MainFormSubs.modMainProject
 Imports yWriter7.YWSubs.modSubs
 
 Partial Friend Class frmMain

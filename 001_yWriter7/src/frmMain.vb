@@ -1,5 +1,4 @@
 Imports System.Windows.Forms
-Imports LibYW7.clsEnums
 Imports LibSpacejock
 Imports LibSpacejockWin
 Imports System.Threading

@@ -1,4 +1,3 @@
-Imports LibSpacejock.FileHandling
 
 Public Module modIcon
     Public Function ProgIco() As Drawing.Icon

@@ -3,7 +3,6 @@ Imports System.Text.RegularExpressions
 Imports LibSpacejock.Compat.CompatStd
 Imports LibSpacejock.Compat.modCompatGlobals
 Imports LibSpacejock.Globals.modGlobals
-Imports LibSpacejock.SJFile.modFileSubs
 
 Public Class clsParseScene
     Private colVarSwitch As New LibSpacejock.clsCollection(Of VarSwitch)

@@ -1,8 +1,6 @@
 Imports System.IO
 Imports LibSpacejock
 Imports LibSpacejock.Globals.modGlobals
-Imports LibSpacejock.Globals.modXML
-Imports LibSpacejock.Globals.modFile
 Imports LibSpacejock.clsSettings
 
 Public Class clsYW4Project

@@ -1,7 +1,0 @@
-Imports System.Web
-
-Partial Class frmMain
-    Inherits System.Windows.Forms.Form
-
-
-End Class

@@ -251,7 +251,7 @@ Partial Friend Class frmEditor
         End If
 
         Try
-            For n = 1 To 4
+            For n = 1 To YW7Const.MAX_FIELD_COUNT
                 ' Field values are stored 1-based and combo indexes are 0-based, so a stored 3
                 ' selects index 2. A stored 0 gives -1, which falls back to the first entry. Too
                 ' large a value throws and leaves the remaining combos unchanged.
@@ -460,7 +460,7 @@ Partial Friend Class frmEditor
                 cScene.SaveRTFV5(cProject.ProjectPath)
             End If
 
-            For n = 1 To 4
+            For n = 1 To YW7Const.MAX_FIELD_COUNT
                 ' This is the inverse of the load mapping, so index 2 saves as 3. A combo with no
                 ' selection saves as 0.
                 cScene.Field(n) = cmbFieldVal(n - 1).SelectedIndex + 1

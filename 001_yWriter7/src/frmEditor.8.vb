@@ -477,7 +477,7 @@ Partial Friend Class frmEditor
                 cmbFieldVal(i).Items.Clear()
                 ' The values run from 1 to 10, so the selected index is always the value minus 1.
                 ' For example, index 0 means 1.
-                For j As Integer = 1 To 10
+                For j As Integer = 1 To YW7Const.MAX_FIELD_SCORE
                     cmbFieldVal(i).Items.Add(j)
                 Next
                 'list starts at 1 so equals controlarray index +  1
@@ -487,7 +487,7 @@ Partial Friend Class frmEditor
             Next i
             'Fill the labels
 
-            For i As Integer = 1 To 4
+            For i As Integer = 1 To YW7Const.MAX_FIELD_COUNT
                 ' FieldTitle is 1-based and the label array is 0-based, so label 0 shows field 1.
                 lblFieldTitle(i - 1).Text = cProject.FieldTitle(i) & ":"
             Next i

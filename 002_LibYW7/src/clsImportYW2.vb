@@ -26,7 +26,7 @@ Public Class clsImportYW2
         cProject.WordCountStart = YW2.WordCountStart
         cProject.WordTargetStartDate = YW2.WordTargetStartDate
         cProject.WordTargetEndDate = YW2.WordTargetEndDate
-        For i As Integer = 1 To 5
+        For i As Integer = 1 To YW7Const.MAXSTATUSNAMES
             cProject.DeadlineDate(i) = YW2.DeadlineDate(i)
             cProject.DeadlineStartDate(i) = YW2.DeadlineStartDate(i)
         Next

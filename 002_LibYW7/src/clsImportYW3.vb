@@ -21,11 +21,11 @@ Public Class clsImportYW3
         cProject.WordCountStart = YW3.WordCountStart
         cProject.WordTargetStartDate = YW3.WordTargetStartDate
         cProject.WordTargetEndDate = YW3.WordTargetEndDate
-        For i As Integer = 1 To 5
+        For i As Integer = 1 To YW3Const.MAXSTATUSNAMES
             cProject.DeadlineDate(i) = YW3.DeadlineDate(i)
             cProject.DeadlineStartDate(i) = YW3.DeadlineStartDate(i)
         Next
-        For i As Integer = 1 To 4
+        For i As Integer = 1 To YW3Const.MAX_FIELD_COUNT
             cProject.FieldTitle(i) = YW3.FieldTitle(i)
         Next
 
@@ -74,7 +74,7 @@ Public Class clsImportYW3
         cScene.Outcome = YW3Scene.Outcome
         cScene.Conflict = YW3Scene.Conflict
         cScene.Goal = YW3Scene.Goal
-        For i As Integer = 1 To 4
+        For i As Integer = 1 To YW3Const.MAX_FIELD_COUNT
             cScene.Field(i) = YW3Scene.Field(i)
         Next
         cScene.Status = YW3Scene.Status

@@ -24,11 +24,11 @@ Public Class clsImportYW4
         cProject.WordCountStart = YW4.WordCountStart
         cProject.WordTargetStartDate = YW4.WordTargetStartDate
         cProject.WordTargetEndDate = YW4.WordTargetEndDate
-        For i As Integer = 1 To 5
+        For i As Integer = 1 To YW4Const.MAXSTATUSNAMES
             cProject.DeadlineDate(i) = YW4.DeadlineDate(i)
             cProject.DeadlineStartDate(i) = YW4.DeadlineStartDate(i)
         Next
-        For i As Integer = 1 To 4
+        For i As Integer = 1 To YW4Const.MAX_FIELD_COUNT
             cProject.FieldTitle(i) = YW4.FieldTitle(i)
         Next
 
@@ -82,7 +82,7 @@ Public Class clsImportYW4
         cScene.Outcome = YW4Scene.Outcome
         cScene.Conflict = YW4Scene.Conflict
         cScene.Goal = YW4Scene.Goal
-        For i As Integer = 1 To 4
+        For i As Integer = 1 To YW4Const.MAX_FIELD_COUNT
             cScene.Field(i) = YW4Scene.Field(i)
         Next
         cScene.Status = YW4Scene.Status

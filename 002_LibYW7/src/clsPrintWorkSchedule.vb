@@ -107,7 +107,7 @@ Public Class clsPrintWorkSchedule
 
             ' These arrays count scenes, not words. Example: 10 scenes over 4 days gives 2 per day
             ' with a remainder of 2.
-            For intCount As Integer = 1 To 5
+            For intCount As Integer = 1 To YW7Const.MAXSTATUSNAMES
                 Dim intDaysTo As Integer
 
                 intDaysTo = NumberDaysLeft(cProject, intCount, dteRunStart)

@@ -1747,7 +1747,7 @@ Public Class clsProject
             strDummy = vbTab & vbTab & cXML.EncloseCData(mvarDesc, "Desc")
             strOutput.AppendLine(strDummy)
 
-            For n = 1 To 4
+            For n = 1 To YW7Const.MAX_FIELD_COUNT
                 strDummy = vbTab & vbTab & cXML.EncloseCData(mvarFieldTitle(n), "FieldTitle" & n)
                 strOutput.AppendLine(strDummy)
             Next
@@ -1796,11 +1796,11 @@ Public Class clsProject
             strOutput.AppendLine(strDummy)
 
             'Deadline Dates
-            For n = 1 To 5
+            For n = 1 To YW7Const.MAXSTATUSNAMES
                 strDummy = vbTab & vbTab & cXML.EncloseDate(mvarDeadlineDate(n), "DeadlineDate" & n)
                 strOutput.AppendLine(strDummy)
             Next
-            For n = 1 To 5
+            For n = 1 To YW7Const.MAXSTATUSNAMES
                 strDummy = vbTab & vbTab & cXML.EncloseDate(mvarDeadlineStartDate(n), "DeadlineStartDate" & n)
                 strOutput.AppendLine(strDummy)
             Next
@@ -1848,7 +1848,7 @@ Public Class clsProject
             mvarAuthorName = cXML.ExtractCData(XMLData, "<AuthorName>", "</AuthorName>")
             mvarBio = cXML.ExtractCData(XMLData, "<Bio>", "</Bio>")
             mvarDesc = cXML.ExtractCData(XMLData, "<Desc>", "</Desc>")
-            For n As Integer = 1 To 4
+            For n As Integer = 1 To YW7Const.MAX_FIELD_COUNT
                 mvarFieldTitle(n) = cXML.ExtractCData(XMLData, "<FieldTitle" & n & ">", "</FieldTitle" & n & ">")
             Next
             mvarWordTarget = cXML.ExtractInt(XMLData, "<WordTarget>", "</WordTarget>")
@@ -1862,7 +1862,7 @@ Public Class clsProject
             mvarEndBeginningChID = cXML.ExtractInt(XMLData, "<EndBeginningChID>", "</EndBeginningChID>")
             mvarEndFrontMatterChID = cXML.ExtractInt(XMLData, "<EndFrontMatterChID>", "</EndFrontMatterChID>")
 
-            For n As Integer = 1 To 5
+            For n As Integer = 1 To YW7Const.MAXSTATUSNAMES
                 mvarDeadlineDate(n) = cXML.ExtractDate(XMLData, "<DeadlineDate" & n & ">", "</DeadlineDate" & n & ">")
                 mvarDeadlineStartDate(n) = cXML.ExtractDate(XMLData, "<DeadlineStartDate" & n & ">", "</DeadlineStartDate" & n & ">")
             Next

@@ -626,9 +626,9 @@ Public Class clsPrintScene
                 Report.AddBR(1)
             End If
             ' All four fields are always printed on one line, even when they are empty.
-            For c = 1 To 4
+            For c = 1 To YW7Const.MAX_FIELD_COUNT
                 Report.AddText(cProject.FieldTitle(c) & ": " & cSc.Field(c).ToString, True)
-                If c < 4 Then
+                If c < YW7Const.MAX_FIELD_COUNT Then
                     Report.AddText(", ", True)
                 End If
             Next

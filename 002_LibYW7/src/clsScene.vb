@@ -705,7 +705,7 @@ Public Class clsScene
 
             ' Only Field1 to Field4 are saved; elements 0 and 5 of the array are never written or
             ' read.
-            For i = 1 To 4
+            For i = 1 To YW7Const.MAX_FIELD_COUNT
                 If mvarField(i) = 0 Then mvarField(i) = 1
                 strTempData = vbTab + vbTab + cXML.EncloseInt(mvarField(i), "Field" + CStr(i))
                 sb.AppendLine(strTempData)
@@ -852,7 +852,7 @@ Public Class clsScene
                 Else
                     UpdateCount = False
                 End If
-                For i = 1 To 4
+                For i = 1 To YW7Const.MAX_FIELD_COUNT
                     mvarField(i) = cXML.ExtractInt(XMLData, "<Field" + CStr(i) + ">", "</Field" + CStr(i) + ">")
                     ' Zero is stored as 1 for Field1 to Field4, the same rule DataAsXML applies on
                     ' save.

@@ -466,12 +466,12 @@ Public Class clsYW3Project
 
             ' Keys are DeadlineDate1 to DeadlineDate5 and DeadlineStartDate1 to
             ' DeadlineStartDate5.
-            For intX = 1 To 5
+            For intX = 1 To MAXSTATUSNAMES
                 mvarDeadlineDate(intX) = pData.sGet("DeadlineDate" & intX, Date.Now)
                 mvarDeadlineStartDate(intX) = pData.sGet("DeadlineStartDate" & intX, Date.Now)
             Next
 
-            For intX = 1 To 4
+            For intX = 1 To MAX_FIELD_COUNT
                 ' A missing FieldN key falls back to the matching YW3FieldDefault entry.
                 mvarFieldTitle(intX) = pData.sGet("Field" & intX, YW3FieldDefault(intX))
             Next

@@ -422,7 +422,7 @@ Public Class clsYW3Scene
 
             Dim i As Integer
             ' A missing FieldN key defaults to 1.
-            For i = 1 To 4
+            For i = 1 To MAX_FIELD_COUNT
                 mvarField(i) = CInt(sData.sGet("Field" & i, 1))
             Next
             mvarREACTIONSCENE = sData.sGet("ReactionScene", False)

@@ -410,7 +410,7 @@ Public Class clsYW4Project
 
             ' Tags FieldTitle1 to FieldTitle4 fill slots 1 to 4, matching the 1-based use
             ' elsewhere.
-            For I As Integer = 1 To 4
+            For I As Integer = 1 To YW4Const.MAX_FIELD_COUNT
                 mvarFieldTitle(I) = cXML.ExtractString(XMLData, "<FieldTitle" & I & ">", "</FieldTitle" & I & ">")
             Next
 
@@ -426,7 +426,7 @@ Public Class clsYW4Project
 
             ' Five deadline pairs. For example, DeadlineDate3 and DeadlineStartDate3 go into slot
             ' 3 of each array.
-            For I As Integer = 1 To 5
+            For I As Integer = 1 To YW4Const.MAXSTATUSNAMES
                 mvarDeadlineDate(I) = cXML.ExtractDate(XMLData, "<DeadlineDate" & I & ">", "</DeadlineDate" & I & ">")
                 mvarDeadlineStartDate(I) = cXML.ExtractDate(XMLData, "<DeadlineStartDate" & I & ">", "</DeadlineStartDate" & I & ">")
             Next

@@ -423,7 +423,7 @@ Public Class clsYW4Scene
             Dim Q As Integer
             ' Only Field1 to Field4 are read, into indices 1 to 4. A value read as 0 is stored as
             ' 1.
-            For Q = 1 To 4
+            For Q = 1 To YW4Const.MAX_FIELD_COUNT
                 mvarField(Q) = cXML.ExtractInt(XMLData, "<Field" & Q & ">", "</Field" & Q & ">")
                 If mvarField(Q) = 0 Then
                     mvarField(Q) = 1

@@ -235,6 +235,17 @@ Public Class ImportTests
         End Try
     End Sub
 
+    ''' <summary>A second project, written with LibYW7 in a new folder by Fill and saved, to be appended; gives its file.</summary>
+    Private Shared Function SavedProject(ByVal Name As String, ByVal Fill As Action(Of clsProject)) As String
+        Dim Other As New clsProject
+        Assert.True(Other.CreateEmptyProject(Path.Combine(NewFolder(), Name)))
+        Fill(Other)
+        Assert.True(Other.CriticalSave())
+        Dim OtherFile As String = Other.FileWithPath
+        Other.Clear(True)
+        Return OtherFile
+    End Function
+
     ''' <summary>Characters, locations and items exported from another project are added beside the ones here.</summary>
     <Fact>
     Public Sub ExportedCharactersLocationsAndItemsAreAdded()
@@ -270,20 +281,18 @@ Public Class ImportTests
     ''' </summary>
     <Fact>
     Public Sub AppendedProjectKeepsItsLinksUnderNewIDs()
-        Dim Other As New clsProject
-        Assert.True(Other.CreateEmptyProject(Path.Combine(NewFolder(), "Other.yw7")))
-        Dim Anna As Integer = Other.AddNewChar() : Other.CharByID(Anna).Title = "Anna"
-        Dim Mara As Integer = Other.AddNewChar() : Other.CharByID(Mara).Title = "Mara"
-        Dim Tess As Integer = Other.AddNewChar() : Other.CharByID(Tess).Title = "Tess"
-        Dim Quay As Integer = Other.AddNewLocation(False) : Other.LocationByID(Quay).Title = "Quay"
-        Dim Rope As Integer = Other.AddNewItem(False) : Other.ItemByID(Rope).Title = "Rope"
-        Dim Ch As Integer = Other.AddNewChapter() : Other.ChapterByID(Ch).Title = "Part Two"
-        Dim Sc As New clsScene With {.Title = "Mooring"}
-        Assert.True(Other.AddSceneToProjectAndChapter(Sc, Ch))
-        Sc.AddCharByID(Mara) : Sc.AddCharByID(Tess) : Sc.AddCharByID(Anna) : Sc.AddLocationByID(Quay) : Sc.AddItemByID(Rope)
-        Assert.True(Other.CriticalSave())
-        Dim OtherFile As String = Other.FileWithPath
-        Other.Clear(True)
+        Dim OtherFile As String = SavedProject("Other.yw7",
+            Sub(Other)
+                Dim Anna As Integer = Other.AddNewChar() : Other.CharByID(Anna).Title = "Anna"
+                Dim Mara As Integer = Other.AddNewChar() : Other.CharByID(Mara).Title = "Mara"
+                Dim Tess As Integer = Other.AddNewChar() : Other.CharByID(Tess).Title = "Tess"
+                Dim Quay As Integer = Other.AddNewLocation(False) : Other.LocationByID(Quay).Title = "Quay"
+                Dim Rope As Integer = Other.AddNewItem(False) : Other.ItemByID(Rope).Title = "Rope"
+                Dim Ch As Integer = Other.AddNewChapter() : Other.ChapterByID(Ch).Title = "Part Two"
+                Dim Sc As New clsScene With {.Title = "Mooring"}
+                Assert.True(Other.AddSceneToProjectAndChapter(Sc, Ch))
+                Sc.AddCharByID(Mara) : Sc.AddCharByID(Tess) : Sc.AddCharByID(Anna) : Sc.AddLocationByID(Quay) : Sc.AddItemByID(Rope)
+            End Sub)
 
         Dim F As yWriter7.frmMain = StartMainWindow(WriteSampleProject(NewFolder()))
         Try
@@ -305,16 +314,14 @@ Public Class ImportTests
     ''' <summary>The appended chapters take IDs the appended project also uses; each scene stays in its own chapter.</summary>
     <Fact>
     Public Sub AppendedScenesStayInTheirChapters()
-        Dim Other As New clsProject
-        Assert.True(Other.CreateEmptyProject(Path.Combine(NewFolder(), "Parts.yw7")))
-        Dim Chs As Integer() = Enumerable.Range(1, 5).Select(Function(N) Other.AddNewChapter()).ToArray()
-        For N As Integer = 0 To 4
-            Other.ChapterByID(Chs(N)).Title = "Part " & (N + 1)
-            Assert.True(Other.AddSceneToProjectAndChapter(New clsScene With {.Title = "Scene " & (N + 1)}, Chs(N)))
-        Next
-        Assert.True(Other.CriticalSave())
-        Dim OtherFile As String = Other.FileWithPath
-        Other.Clear(True)
+        Dim OtherFile As String = SavedProject("Parts.yw7",
+            Sub(Other)
+                Dim Chs As Integer() = Enumerable.Range(1, 5).Select(Function(N) Other.AddNewChapter()).ToArray()
+                For N As Integer = 0 To 4
+                    Other.ChapterByID(Chs(N)).Title = "Part " & (N + 1)
+                    Assert.True(Other.AddSceneToProjectAndChapter(New clsScene With {.Title = "Scene " & (N + 1)}, Chs(N)))
+                Next
+            End Sub)
 
         Dim F As yWriter7.frmMain = StartMainWindow(WriteSampleProject(NewFolder()))
         Try
@@ -335,18 +342,16 @@ Public Class ImportTests
     ''' </summary>
     <Fact>
     Public Sub AppendedSceneKeepsTheOrderOfItsLinks()
-        Dim Other As New clsProject
-        Assert.True(Other.CreateEmptyProject(Path.Combine(NewFolder(), "Copper.yw7")))
-        Dim Sc As New clsScene With {.Title = "The sample"}
-        Assert.True(Other.AddSceneToProjectAndChapter(Sc, Other.AddNewChapter()))
-        For Each Name As String In {"Martha", "Eli"}
-            Dim ID As Integer = Other.AddNewChar() : Other.CharByID(ID).Title = Name : Sc.AddCharByID(ID)
-            ID = Other.AddNewLocation(False) : Other.LocationByID(ID).Title = Name & "'s house" : Sc.AddLocationByID(ID)
-            ID = Other.AddNewItem(False) : Other.ItemByID(ID).Title = Name & "'s key" : Sc.AddItemByID(ID)
-        Next
-        Assert.True(Other.CriticalSave())
-        Dim OtherFile As String = Other.FileWithPath
-        Other.Clear(True)
+        Dim OtherFile As String = SavedProject("Copper.yw7",
+            Sub(Other)
+                Dim Sc As New clsScene With {.Title = "The sample"}
+                Assert.True(Other.AddSceneToProjectAndChapter(Sc, Other.AddNewChapter()))
+                For Each Name As String In {"Martha", "Eli"}
+                    Dim ID As Integer = Other.AddNewChar() : Other.CharByID(ID).Title = Name : Sc.AddCharByID(ID)
+                    ID = Other.AddNewLocation(False) : Other.LocationByID(ID).Title = Name & "'s house" : Sc.AddLocationByID(ID)
+                    ID = Other.AddNewItem(False) : Other.ItemByID(ID).Title = Name & "'s key" : Sc.AddItemByID(ID)
+                Next
+            End Sub)
 
         Dim F As yWriter7.frmMain = StartMainWindow(WriteSampleProject(NewFolder()))
         Try

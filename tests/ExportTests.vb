@@ -364,6 +364,17 @@ Public Class ExportTests
             Dim All As String = String.Concat(From F In Z.Entries Where F.Name.EndsWith("html") Select New StreamReader(F.Open).ReadToEnd)
             Assert.Contains("came in at", All) : Assert.Contains("with the lantern.", All)
         End Using
+
+        ' A project variable overrides a global one of the same title.
+        LibYW7.modGlobals.cVarsGlobal.Added(New clsVar With {.Title = "Town", .DescText = "Global town"})
+        P.cVars.Added(New clsVar With {.Title = "Town", .DescText = "Project town"})
+        P.ChapterByID(X.Ch2).Title = "Leaving [Town]"
+        Try
+            Assert.True(E.ExportToEbook(P, Settings, O, "Tablet", X.Folder))
+            Assert.Contains("Leaving Project town", File.ReadAllText(Exported("Harbour_epub.html")))
+        Finally
+            LibYW7.modGlobals.cVarsGlobal.Clear() : P.cVars.Clear() : P.ChapterByID(X.Ch2).Title = "Chapter Two"
+        End Try
     End Sub
 
     <Fact>

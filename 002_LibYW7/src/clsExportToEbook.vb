@@ -552,15 +552,15 @@ Public Class clsExportToEbook
 
             ' a variable can have only one instance/sessionnumber so only one value; store that value
             ' in a collection with disregard to what folder it's in. Project variables will override
-            ' the session (global) variables
+            ' the session (global) variables: they come first, so their value is the one substituted.
 
             Dim strVar As String
             Dim colVars As New clsCollection(Of clsVar)
 
-			For Each v As clsVar In cVarsGlobal
+			For Each v As clsVar In cProject.cVars
                 colVars.Add(v, "")
             Next
-            For Each v As clsVar In cProject.cVars
+            For Each v As clsVar In cVarsGlobal
                 colVars.Add(v, "")
             Next
 

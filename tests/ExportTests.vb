@@ -406,6 +406,9 @@ Public Class ExportTests
         Assert.Contains("Nnn nnnn nnnn nn nn nnnn.", T)
         Assert.Contains("Nnnn nnnn nn Nnnn Nnnnnn nnn nnnnn.", T)
         Assert.Contains("Nnn nnnn nnnnn nnnn nnn nnnnnnn.", T)
+        ' A file that can't be written (here a folder stands in its place) is not reported as saved.
+        File.Delete(FName) : Directory.CreateDirectory(FName)
+        Assert.DoesNotContain("has been saved", Assert.ThrowsAny(Of Exception)(Sub() ExportNano(P, X.AllChapters())).Message)
     End Sub
 
     <Fact>

@@ -187,6 +187,9 @@ Public Class ReportTests
             Dim YBook As String = Path.Combine(R.P.ProjectPath(), "ybook_temp_" & R.Sc2 & ".ybhtm")
             Assert.True(PS.PrintSceneToFile(YBook, R.Sc2))
             Assert.Contains("Rain fell on Quay Street", File.ReadAllText(YBook))
+            ' A file that can't be written (here a folder stands in its place) gives False, and the editor its error.
+            Directory.CreateDirectory(YBook & "x")
+            Assert.False(PS.PrintSceneToFile(YBook & "x", R.Sc2))
         End Using
     End Sub
 

@@ -470,7 +470,7 @@ Public Class clsPrintScene
             cReport = New clsReport("")
 
             LocalPrintSceneText(cSc, cReport)
-            cFile.WriteAsciiForced(ExportFilename, cReport.ReportContent)
+            If Not cFile.WriteAsciiForced(ExportFilename, cReport.ReportContent) Then Exit Try
 
             PrintSceneToFile = True
 

@@ -35,7 +35,7 @@ Public Module modExportToNano
                 End If
             Next
             'saving file
-            cFile.WriteUnicodeForced(FileOut, sDoc.ToString)
+            If Not cFile.WriteUnicodeForced(FileOut, sDoc.ToString) Then Throw New IO.IOException("Unable to write " & FileOut)
             ' The cursor is reset before the throw below, because control doesn't come back here.
             cSubs.NormalMouse()
             ' Success is reported to the caller as an exception carrying the saved path. This Sub

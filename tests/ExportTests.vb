@@ -317,6 +317,16 @@ Public Class ExportTests
             P.SceneByID(X.Sc2).Markup = Markup
         End Try
 
+        ' A scene appended to the previous one gets no separator, though a separate scene came before it.
+        P.SceneByID(X.Sc4).Unused = False : P.SceneByID(X.Sc4).AppendToPrevious = True
+        Try
+            T = File.ReadAllText(New clsExportToLaTeX().Export(P, O))
+            Assert.Contains("This was cut.", T)
+            Assert.Single(Text.RegularExpressions.Regex.Matches(T, "\\begin\{center\}\\#\\end\{center\}"))
+        Finally
+            P.SceneByID(X.Sc4).Unused = True : P.SceneByID(X.Sc4).AppendToPrevious = False
+        End Try
+
         ' An end-of-front-matter chapter that no longer exists leaves the pages numbered.
         P.EndFrontMatterChID = 999
         Try

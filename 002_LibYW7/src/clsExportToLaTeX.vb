@@ -172,11 +172,11 @@ Public Class clsExportToLaTeX
                                 End If
                             End If
                             ' Reset for each chapter, so the first written scene of a chapter
-                            ' never gets a scene separator. Once SceneOnNewPage is set, it stays
-                            ' set for the rest of the chapter.
+                            ' never gets a scene separator. SceneOnNewPage is reset for each
+                            ' scene, so a scene that appends to the previous one gets none.
                             FirstSceneWasWritten = False
-                            Dim SceneOnNewPage As Boolean = False
                             For N As Integer = 1 To cCh.SceneCount
+                                Dim SceneOnNewPage As Boolean = False
                                 Dim SNum As Integer = cCh(N)
                                 Dim cScene As clsScene = cProject.SceneByID(SNum)
                                 If Not cScene.Unused Then

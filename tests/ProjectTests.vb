@@ -132,13 +132,17 @@ Public Class ProjectTests
             F.cProject.Title = "By timer"
             F.cProject.QuickSave()
             Assert.Equal("By keys", ReadBack(ProjectFile).Title)
-            CType(GetType(clsProject).GetProperty("SaveTimer", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(F.cProject), Timers.Timer).Interval = 100
+            CType(GetType(clsProject).GetProperty("SaveTimer", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(F.cProject), Timer).Interval = 100
+            ' The timer's save runs on the window's thread, not beside the user's edits.
+            Dim SavedOn As Integer = -1
+            AddHandler F.cProject.Progress, Sub(What) If What = "Autosaving project" Then SavedOn = Threading.Thread.CurrentThread.ManagedThreadId
             Dim Until As Date = Now.AddSeconds(5)
             Do While Not File.ReadAllText(ProjectFile).Contains("By timer") AndAlso Now < Until
                 Pump(100)
             Loop
             Pump()
             Assert.Equal("By timer", ReadBack(ProjectFile).Title)
+            Assert.Equal(Threading.Thread.CurrentThread.ManagedThreadId, SavedOn)
             ' A save that fails (here the folder refuses the test write) keeps the pending change for the timer.
             F.cProject.Title = "After failure"
             F.cProject.QuickSave()

@@ -20,7 +20,7 @@ Public Class clsProject
     Private Const MaxYWFileVersion As Integer = 7
 
     Private SaveTokens As New Stack(Of Boolean)
-    Private WithEvents SaveTimer As New Timers.Timer
+    Private WithEvents SaveTimer As New Windows.Forms.Timer
 
     Public Event Progress(ByVal ProgressString As String)
     Public Event DidSomething(ByVal Update As IProjectUpdate)
@@ -2276,7 +2276,7 @@ Public Class clsProject
     Public Event DoEdit(ByVal EditedWhat As eRecord, ByVal ID As Integer)
     Public Event HideSplash()
 
-    Private Sub SaveTimer_Tick(sender As Object, e As System.EventArgs) Handles SaveTimer.Elapsed
+    Private Sub SaveTimer_Tick(sender As Object, e As System.EventArgs) Handles SaveTimer.Tick
         Try
             If SaveTokens.Count > 0 Then
                 cLog.AddAction("Triggering auto save. Token count: " & SaveTokens.Count)

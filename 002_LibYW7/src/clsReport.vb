@@ -440,7 +440,8 @@ Public Class clsReport
 
 	Public ReadOnly Property TableWidth() As Integer
 		Get
-			Return CInt(mvarTableWidth)
+			' A percent width ('50%') gives its number.
+			Return CInt(Val(mvarTableWidth.Trim("'"c)))
 		End Get
 	End Property
 
